@@ -6,7 +6,7 @@ Imports GMIIdac
 ''' FillTable, recreating any that are missing, older than expected, or carry a different name in
 ''' their header.
 ''' </summary>
-Public Class SPverCheckG2M
+Partial Public Class SPverCheckG2M
     ''' <summary>
     ''' Shared by all definitions in FillTable and cleared before each one, so no text carries over
     ''' between procedures.
@@ -720,6 +720,7 @@ Public Class SPverCheckG2M
     sb.AppendLine("")
     dt.Rows.Add(New Object() {"MstPOStransSave_sp", "200907273", sb.ToString})
 
+        FillTableMaster(dt)
         Return dt
     End Function
 End Class
