@@ -96,7 +96,7 @@ Module LoadHub
                 EventLog.CreateEventSource("GMII", GMIIlogName)
                 GMIIlog.Log = GMIIlogName
                 GMIIlog.Source = "GMII"
-                GMIIlog.WriteEntry("Event Source Loaded", EventLogEntryType.Information, 1000, 1)
+                GMIIlog.WriteEntry("Event Source Loaded", EventLogEntryType.Information, 1000, 1S)
             Else
                 GMIIlog.Log = GMIIlogName
                 GMIIlog.Source = "GMII"
@@ -124,7 +124,7 @@ Module LoadHub
             If Not EventLog.SourceExists(EventName) Then
                 EventLog.CreateEventSource(EventName, GMlogName)
                 GMIIlog.Source = EventName
-                GMIIlog.WriteEntry("Event Source Loaded", EventLogEntryType.Information, 1000, 1)
+                GMIIlog.WriteEntry("Event Source Loaded", EventLogEntryType.Information, 1000, 1S)
             Else
                 GMIIlog.Source = EventName
             End If

@@ -1,3 +1,6 @@
+' The programs' forms and shared settings are not made for several tests at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the README's test command started for the tests: the folder of the run state and the
 ''' local SMTP server (aiosmtpd) with its mail folder.
