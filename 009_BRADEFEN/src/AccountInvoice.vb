@@ -333,6 +333,12 @@ Public Class AccountInvoice
 
 #Region " Public Shared Factory Methods "
     ''' <summary>
+    ''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+    ''' </summary>
+    Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As AccountInvoice
+        Return Create(CInt(dr(CN_UnqID)))
+    End Function
+    ''' <summary>
     ''' Builds an invoice for the given id. A non-zero id is looked up in the database. If a row is
     ''' found, the object is filled and marked Unchanged with Exist True. Otherwise it is marked
     ''' Added with Exist False and keeps the requested id.

@@ -139,3 +139,11 @@ Public ReadOnly Property Exist() As Boolean
     End Sub
 
 End Class
+
+''' <summary>
+''' The change-log event numbers FullGuest.Save writes: those Guest.Save uses.
+''' </summary>
+Public Enum EventID
+    Created = 1003
+    Amended = 1004
+End Enum

@@ -24,8 +24,10 @@ Public Class GMBObase
     ' stored process field names
     Protected Const CN_LastUpdateUser As String = "LastUpdateUser"
     Protected Const CN_RowState As String = "RowState"
-    Protected AutoKey As String
-    Protected DefaultDate As Date
+    ' AutoKey: the Windows Run key the Autorun settings write under. DefaultDate: the "no date"
+    ' value (31 Dec 2099 00:00:01), as the procedures and the interfaces read it.
+    Protected AutoKey As String = "HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Run"
+    Protected Shared ReadOnly DefaultDate As Date = New Date(2099, 12, 31, 0, 0, 1)
 
 #End Region
 #Region " State Indicators "
@@ -49,7 +51,7 @@ Public Class GMBObase
             Return EntityState <> EntityStateEnum.Unchanged
         End Get
     End Property
-    Private _ValidationInstance As Validation
+    Private _ValidationInstance As New Validation
     Protected Property ValidationInstance() As Validation
         Get
             Return _ValidationInstance
@@ -74,13 +76,13 @@ Public Class GMBObase
     End Property
     Public ReadOnly Property Item(ByVal propertyName As String) As String Implements System.ComponentModel.IDataErrorInfo.Item
         Get
-            Return ValidationInstance.Item(propertyName)
+            Return ValidationInstance(propertyName)
         End Get
     End Property
 
 #Region " Data Changes "
 
-    Private _UpdateInstance As ColumnUpdate
+    Private _UpdateInstance As New ColumnUpdate
 
     Protected Property UpdateInstance() As ColumnUpdate
         Get
@@ -124,13 +126,22 @@ Public Class GMBObase
         End If
 
     End Sub
+    ''' <summary>
+    ''' The same, for callers that also name the changed column (in either order).
+    ''' </summary>
+    Protected Sub DataStateChanged(ByVal dataState As EntityStateEnum, ByVal columnName As String)
+        DataStateChanged(dataState)
+    End Sub
+    Protected Sub DataStateChanged(ByVal columnName As String, ByVal dataState As EntityStateEnum)
+        DataStateChanged(dataState)
+    End Sub
 
 #End Region
     ''' <summary>
     ''' Writes the pending column changes as TransactionLog rows, each carrying the business date
     ''' read once from the BusDate option. Nothing is written when no columns changed.
     ''' </summary>
-    Protected Sub WriteLog(ByVal ResNo As String, ByVal GuestNo As Int16, ByVal LogType As String, ByVal TransID As Integer, Optional ByVal Dept As String = "", Optional ByVal AccNo As String = "")
+    Protected Friend Sub WriteLog(ByVal ResNo As String, ByVal GuestNo As Int16, ByVal LogType As String, ByVal TransID As Integer, Optional ByVal Dept As String = "", Optional ByVal AccNo As String = "")
         If UpdateInstance.Count = 0 Then Exit Sub
         Dim rec As Options = Options.Create("BusDate")
         Dim tmp As String = String.Empty

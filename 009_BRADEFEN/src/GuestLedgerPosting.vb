@@ -414,6 +414,12 @@ Public Class GuestLedgerPosting
 #End Region
 
     ''' <summary>
+    ''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+    ''' </summary>
+    Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As GuestLedgerPosting
+        Return Create(CInt(dr(CN_UnqId)))
+    End Function
+    ''' <summary>
     ''' Loads one posting by id through the retrieve-by-id procedure. It always returns an object,
     ''' and Exist tells whether a row was found.
     ''' </summary>

@@ -79,6 +79,12 @@ Public Class GuestRoomOccupation
     Private Sub New()
     End Sub
     ''' <summary>
+    ''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+    ''' </summary>
+    Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As GuestRoomOccupation
+        Return Create(dr(CN_ResNumber).ToString, CShort(dr(CN_Guestno)))
+    End Function
+    ''' <summary>
     ''' Loads the occupation for ResNumber and Guestno. Builds a new one in Added state when
     ''' ResNumber is empty, no row comes back, or the query fails and ProcessException returns.
     ''' Both paths set Guest and RPDlist.

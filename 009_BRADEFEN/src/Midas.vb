@@ -629,6 +629,7 @@ Public Class Midas
         TCP_IP = 0
         Serial
         File
+        TCP = TCP_IP ' the name GMtmsInterface uses
     End Enum
 
     Public Enum BaudRate
@@ -681,6 +682,8 @@ Public Class Midas
         Midas
         MAN3000
         MStel
+        TNG
+        MES = Midas ' the name GMtmsInterface uses
     End Enum
 #End Region
 

@@ -335,12 +335,10 @@ Public Class MstPOStrans
 
         If UnqID <> 0 Then
             Try
-                With GMIIdac.DAC
-                    dt = .ExecuteDataTable(.Dbtype.GMIIA, _
+                    dt = GMIIdac.DAC.ExecuteDataTable(GMIIdac.DAC.Dbtype.GMIIA, _
                         My.Resources.SP_MstPOStransRetrieveByID, _
                         GMIIdac.DAC.Parameter(CN_UnqID, UnqID))
 
-                End With
             Catch ex As Exception
                 ' A failed lookup is reported and not rethrown. dt stays Nothing, so the caller
                 ' gets a new Added item carrying the requested UnqID.
@@ -405,34 +403,33 @@ Public Class MstPOStrans
         Dim bSaved As Boolean = False
 
         Try
-            With GMIIdac.DAC
                 ' Every field goes out with the current entity state as text, for example "Added"
                 ' or "Modified". True is returned only when the call and the state update below
                 ' both finish.
-                dt = .ExecuteDataTable( _
-                .Dbtype.GMIIA, _
+                dt = GMIIdac.DAC.ExecuteDataTable( _
+                GMIIdac.DAC.Dbtype.GMIIA, _
                 My.Resources.SP_MstPOStransSave, _
-                .Parameter(CN_UnqID, UnqID), _
-                .Parameter(CN_AccountNo, AccountNo), _
-                .Parameter(CN_DBname, DBname), _
-                .Parameter(CN_DeptS1, DeptS1), _
-                .Parameter(CN_DeptS2, DeptS2), _
-                .Parameter(CN_DeptS3, DeptS3), _
-                .Parameter(CN_DeptS4, DeptS4), _
-                .Parameter(CN_DeptTips, DeptTips), _
-                .Parameter(CN_GuestNo, GuestNo), _
-                .Parameter(CN_Guid, Guid), _
-                .Parameter(CN_POSid, POSid), _
-                .Parameter(CN_RawMess, RawMess), _
-                .Parameter(CN_ResNumber, ResNumber), _
-                 .Parameter(CN_Room, Room), _
-                     .Parameter(CN_Sales1, Sales1), _
-                .Parameter(CN_Sales2, Sales2), _
-                .Parameter(CN_Sales3, Sales3), _
-                .Parameter(CN_Sales4, Sales4), _
-                .Parameter(CN_Tips, Tips), _
-                .Parameter(CN_TransID, TransID), _
-                .Parameter(CN_RowState, EntityState.ToString()) _
+                GMIIdac.DAC.Parameter(CN_UnqID, UnqID), _
+                GMIIdac.DAC.Parameter(CN_AccountNo, AccountNo), _
+                GMIIdac.DAC.Parameter(CN_DBname, DBname), _
+                GMIIdac.DAC.Parameter(CN_DeptS1, DeptS1), _
+                GMIIdac.DAC.Parameter(CN_DeptS2, DeptS2), _
+                GMIIdac.DAC.Parameter(CN_DeptS3, DeptS3), _
+                GMIIdac.DAC.Parameter(CN_DeptS4, DeptS4), _
+                GMIIdac.DAC.Parameter(CN_DeptTips, DeptTips), _
+                GMIIdac.DAC.Parameter(CN_GuestNo, GuestNo), _
+                GMIIdac.DAC.Parameter(CN_Guid, Guid), _
+                GMIIdac.DAC.Parameter(CN_POSid, POSid), _
+                GMIIdac.DAC.Parameter(CN_RawMess, RawMess), _
+                GMIIdac.DAC.Parameter(CN_ResNumber, ResNumber), _
+                 GMIIdac.DAC.Parameter(CN_Room, Room), _
+                     GMIIdac.DAC.Parameter(CN_Sales1, Sales1), _
+                GMIIdac.DAC.Parameter(CN_Sales2, Sales2), _
+                GMIIdac.DAC.Parameter(CN_Sales3, Sales3), _
+                GMIIdac.DAC.Parameter(CN_Sales4, Sales4), _
+                GMIIdac.DAC.Parameter(CN_Tips, Tips), _
+                GMIIdac.DAC.Parameter(CN_TransID, TransID), _
+                GMIIdac.DAC.Parameter(CN_RowState, EntityState.ToString()) _
                 )
                 ' For a new row, the procedure must return a first row holding the new UnqID. An
                 ' empty result throws here and is caught below, so Save returns False and the
@@ -443,7 +440,6 @@ Public Class MstPOStrans
                 ' This must come after the UnqID assignment, because that setter marks the item
                 ' Modified. The Added check above must also read the state before this reset.
                 DataStateChanged(EntityStateEnum.Unchanged)
-            End With
 
             Me.Exist = True
 

@@ -475,6 +475,12 @@ Public Class Payment
 
 #Region " Methods "
 	''' <summary>
+	''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+	''' </summary>
+	Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As Payment
+		Return Create(CInt(dr(CN_UnqId)))
+	End Function
+	''' <summary>
 	''' Loads the payment with this id. A failed query goes to the error handler and is treated like
 	''' a missing row, so the caller always gets an object back: Exist False, state Added, UnqId set
 	''' to the requested id.

@@ -99,6 +99,12 @@ Public Class RoomType
 
     End Sub
 
+    ''' <summary>
+    ''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+    ''' </summary>
+    Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As RoomType
+        Return Create(dr(CN_TypeName).ToString)
+    End Function
     Public Shared Function Create(ByVal TypeName As String) As RoomType
         Dim dTbl As DataTable = Nothing
         Dim sp As String

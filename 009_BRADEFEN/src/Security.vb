@@ -377,7 +377,7 @@ Public Class SecurityList
                 SqlConnectionString.UserID = "sa"
                 SqlConnectionString.Password = s.Password
                 SqlConnectionString.Pooling = True
-                _Settings.DBconn(SqlConnectionString.ConnectionString)
+                _Settings.DBconnGM2(SqlConnectionString.ConnectionString)
                 Try
                     selectstmt = "Select CompanyName,ShortName from company"
                     dtlist = DAC.ExecuteQuery(selectstmt)
@@ -426,3 +426,248 @@ Public Class SecurityList
     End Function
 
 End Class
+
+#Region "TMSlog Class"
+
+Public Class TMSlog
+    Inherits GMBObase
+
+#Region "Declarations"
+
+#Region "Column Names"
+    Private Const CN_TMStransID As String = "TMStransID"
+    Private Const CN_TMSid As String = "TMSid"
+    Private Const CN_TMStrans As String = "TMStrans"
+    Private Const CN_TMStransTime As String = "TMStransTime"
+#End Region
+
+#Region "Fields"
+    Private _TMStransID As Integer = 0
+    Private _TMSid As Integer = 0
+    Private _TMStrans As String = String.Empty
+    Private _TMStransTime As Date = DefaultDate
+    Private _Exist As Boolean = False
+#End Region
+
+#End Region
+
+#Region "Properties"
+    Public Property TMStransID() As Integer
+        Get
+            Return _TMStransID
+        End Get
+        Set(ByVal value As Integer)
+            Dim ColumnName As String = CN_TMStransID
+            If _TMStransID <> value Then
+                DataStateChanged(GMBObase.EntityStateEnum.Modified)
+                _TMStransID = value
+            End If
+        End Set
+    End Property
+
+    Public Property TMSid() As Integer
+        Get
+            Return _TMSid
+        End Get
+        Set(ByVal value As Integer)
+            Dim ColumnName As String = CN_TMSid
+            If _TMSid <> value Then
+                DataStateChanged(GMBObase.EntityStateEnum.Modified)
+                _TMSid = value
+            End If
+        End Set
+    End Property
+
+    Public Property TMStrans() As String
+        Get
+            Return _TMStrans
+        End Get
+        Set(ByVal value As String)
+            Dim ColumnName As String = CN_TMStrans
+            If _TMStrans <> value Then
+                ValidationInstance.ValidationClear(ColumnName)
+                ValidationInstance.ValidationMaxLength(ColumnName, value, 200)
+                DataStateChanged(GMBObase.EntityStateEnum.Modified)
+                _TMStrans = value
+            End If
+        End Set
+    End Property
+
+    Public Property TMStransTime() As Date
+        Get
+            Return _TMStransTime
+        End Get
+        Set(ByVal value As Date)
+            Dim ColumnName As String = CN_TMStransTime
+            If _TMStransTime <> value Then
+                DataStateChanged(GMBObase.EntityStateEnum.Modified)
+                _TMStransTime = value
+            End If
+        End Set
+    End Property
+
+
+    <Browsable(False)> _
+    Public Property Exist() As Boolean
+        Get
+            Return _Exist
+        End Get
+        Private Set(ByVal value As Boolean)
+            _Exist = value
+        End Set
+    End Property
+
+#End Region
+
+#Region "Factory Methods"
+
+    Private Sub New()
+        ' require use of factory methods
+    End Sub
+
+    Public Shared Function Create(ByVal TMStransID As Integer) As TMSlog
+        Dim drTMSlog As SqlDataReader = Nothing
+        If TMStransID <> 0 Then
+            Try
+                drTMSlog = _
+                    DAC.ExecuteReader( _
+                                        DAC.Dbtype.SMAX, _
+                                        My.Resources.SP_TMSlogRetrieveByID, _
+                                        DAC.Parameter(CN_TMStransID, TMStransID) _
+                    )
+            Catch ex As Exception
+                Dim arg As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+                ErrorHandler.ProcessException(My.Application, arg, _
+                "TMSlog_Create error: " & My.Resources.SP_TMSlogRetrieveByID)
+            End Try
+        End If
+        Dim BO As New TMSlog
+        If Not drTMSlog Is Nothing AndAlso drTMSlog.HasRows Then
+            drTMSlog.Read()
+            BO.CreateGetInRec(BO, drTMSlog)
+        Else
+            BO.TMStransID = TMStransID
+            BO.Exist = False
+            BO.DataStateChanged(GMBObase.EntityStateEnum.Added)
+        End If
+        If Not drTMSlog Is Nothing Then
+            drTMSlog.Close()
+        End If
+        Return BO
+    End Function
+
+    Public Shared Function Create(ByVal dr As SqlDataReader) As TMSlog
+        Dim BO As New TMSlog
+        BO.CreateGetInRec(BO, dr)
+        Return BO
+    End Function
+
+
+    Protected Friend Sub CreateGetInRec(ByRef Rec As TMSlog, ByRef dr As SqlDataReader)
+        Rec.TMStransID = dr(CN_TMStransID)
+        Rec.TMSid = dr(CN_TMSid)
+        Rec.TMStrans = dr(CN_TMStrans).ToString()
+        Rec.TMStransTime = dr(CN_TMStransTime)
+        Rec.DataStateChanged(GMBObase.EntityStateEnum.Unchanged)
+        Rec.Exist = True
+    End Sub
+
+#End Region
+
+#Region "Methods"
+
+    Public Function Save() As Boolean
+        Dim OK As Boolean = False
+        Try
+            Dim Res As DataTable = DAC.ExecuteDataTable(DAC.Dbtype.SMAX, _
+            My.Resources.SP_TMSlogSave, _
+                        DAC.Parameter(CN_TMStransID, Me.TMStransID), _
+                        DAC.Parameter(CN_TMSid, Me.TMSid), _
+                        DAC.Parameter(CN_TMStrans, Me.TMStrans), _
+                        DAC.Parameter(CN_RowState, Me.EntityState.ToString()) _
+                         )
+            If (Me.EntityState = GMBObase.EntityStateEnum.Added) Then
+                Me.TMStransID = Res.Rows(0)(CN_TMStransID)
+            End If
+            Me.DataStateChanged(GMBObase.EntityStateEnum.Unchanged)
+            Me.Exist = True
+            OK = True
+        Catch ex As Exception
+            Dim arg As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, arg, _
+            "TMSlog_Create error: " & My.Resources.SP_TMSlogSave)
+            OK = False
+        End Try
+        Return OK
+    End Function
+
+#End Region
+
+End Class
+
+Public Class TMSlogLst
+    Inherits BindingList(Of TMSlog)
+
+#Region "Factory Methods"
+    Private Sub New()
+        ' require use of factory methods
+    End Sub
+
+    Public Shared Function Create() As TMSlogLst
+        Dim L As New TMSlogLst
+        Dim dr As SqlDataReader = Nothing
+        Try
+            dr = DAC.ExecuteReader(DAC.Dbtype.SMAX, My.Resources.SP_TMSlogRetrieveList)
+        Catch ex As Exception
+            Dim arg As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, arg, _
+            "TMSlogLst_Create error: " & My.Resources.SP_TMSlogRetrieveList)
+        End Try
+        If Not (dr Is Nothing) AndAlso dr.HasRows Then
+            Do
+                While dr.Read()
+                    L.Add(TMSlog.Create(dr))
+                End While
+            Loop While dr.NextResult()
+        End If
+        If Not (dr Is Nothing) Then dr.Close()
+        Return L
+    End Function
+#End Region
+
+#Region "Properties"
+
+    Public ReadOnly Property IsDirty() As Boolean
+        Get
+            Dim bIsDirty As Boolean = False
+            If Not (Me Is Nothing) Then
+                For Each BO As TMSlog In Me
+                    If BO.IsDirty Then
+                        bIsDirty = True
+                        Exit For
+                    End If
+                Next
+            End If
+            Return bIsDirty
+        End Get
+    End Property
+
+    Public ReadOnly Property IsValid() As Boolean
+        Get
+            Dim bIsvalid As Boolean = True
+            If Not (Me Is Nothing) Then
+                For Each BO As TMSlog In Me
+                    If Not BO.IsValid Then
+                        bIsvalid = False
+                        Exit For
+                    End If
+                Next
+            End If
+            Return bIsvalid
+        End Get
+    End Property
+
+#End Region
+
+End Class
+#End Region

@@ -120,14 +120,14 @@ Public Class Token
    item.TokenID = dr(CN_TokenID).ToString
    item.UserID = dr(CN_UserID).ToString
    ' Must follow the loads, because each setter above signals Modified.
-   item.DataStateChanged(EntityState.Unchanged)
+   item.DataStateChanged(EntityStateEnum.Unchanged)
    dr = Nothing
    item.Exist = True
   Else
    ' Only the key is kept. AddData, TokenID and UserID stay empty until set.
    item.UnqKey = UnqKey
    item.Exist = False
-   item.DataStateChanged(EntityState.Added)
+   item.DataStateChanged(EntityStateEnum.Added)
   End If
   Return item
  End Function
@@ -154,7 +154,7 @@ Public Class Token
    item.TokenID = dr(CN_TokenID).ToString
    item.UserID = dr(CN_UserID).ToString
    ' Must follow the loads, for the same reason as in the key lookup.
-   item.DataStateChanged(EntityState.Unchanged)
+   item.DataStateChanged(EntityStateEnum.Unchanged)
    dr = Nothing
    item.Exist = True
   Else
@@ -162,7 +162,7 @@ Public Class Token
    item.TokenID = tokenID
    item.AddData = addData
    item.Exist = False
-   item.DataStateChanged(EntityState.Added)
+   item.DataStateChanged(EntityStateEnum.Added)
   End If
   Return item
  End Function

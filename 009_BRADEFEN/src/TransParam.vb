@@ -109,7 +109,7 @@ Public Class TransParam
    isok.TypeID = CType(dr(CN_TypeID), Integer)
    isok.Descrp = dr(CN_Descrp).ToString
    ' Each setter above signals Modified, so Unchanged must come after all fields are loaded.
-   isok.DataStateChanged(EntityState.Unchanged)
+   isok.DataStateChanged(EntityStateEnum.Unchanged)
    dr = Nothing  'clean up check col step 1
    isok.Exist = True
   Else
@@ -117,7 +117,7 @@ Public Class TransParam
    isok.TypeID = TypeID
    isok.Exist = False
    ' Added is set last so it replaces the Modified state raised by the key setters.
-   isok.DataStateChanged(EntityState.Added)
+   isok.DataStateChanged(EntityStateEnum.Added)
   End If
   Return isok
  End Function

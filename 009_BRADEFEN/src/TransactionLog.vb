@@ -253,7 +253,7 @@ Public Class TransactionLog
       item.Type = dr(CN_Type).ToString
       item.User = dr(CN_UserName).ToString
       ' Must come after all loads, since each setter above signals Modified.
-      item.DataStateChanged(EntityState.Unchanged)
+      item.DataStateChanged(EntityStateEnum.Unchanged)
       dr = Nothing
       item.Exist = True
     Else
@@ -261,7 +261,7 @@ Public Class TransactionLog
       ' then treats it as new.
       item.LogID = LogID
       item.Exist = False
-      item.DataStateChanged(EntityState.Added)
+      item.DataStateChanged(EntityStateEnum.Added)
     End If
     Return item
   End Function

@@ -26,6 +26,19 @@ Public Class TypeList
         Parity
         ManAcc_Active
         Com_Ports
+        ' The names the settings programs use for the lists above.
+        Departments = Departments_Active
+        DeptTime = Dept_Active_PlusBlank
+        BadDeptName = Departments_Active
+        BadCallAcc = ManAcc_Active
+        GMdefType = TMS_Type
+        GMdefConnType = TMS_Connection_Type
+        serBAUD = BaudRate
+        serDATA = DataBits
+        serSTOP = StopBits
+        serPARITY = Parity
+        serHAND = HandShake
+        serCOM = Com_Ports
     End Enum
 
     ''' <summary>

@@ -111,6 +111,20 @@ Public Class Validation
 
     End Function
 
+    Public Function ValidationMaxLength(ByVal propertyName As String, ByVal value As String, ByVal maxLength As Integer) As Boolean
+
+        Dim msg As String = String.Empty
+        ' Null or empty text always passes.
+        If Not String.IsNullOrEmpty(value) AndAlso value.Length > maxLength Then
+            msg = String.Format(My.Resources.ErrorMaxSize, propertyName, maxLength)
+            AddValidationError(propertyName, msg)
+            Return False
+        End If
+
+        Return True
+
+    End Function
+
     Public Function ValidationMaxValue(ByVal propertyName As String, ByVal value As Integer, ByVal maxValue As Integer) As Boolean
         Dim msg As String = String.Empty
         If (value > maxValue) Then

@@ -346,6 +346,12 @@ Public Class RatePerDayAccom
     Private _Exist As Boolean = False
 
     ''' <summary>
+    ''' Loads the row a list reader sits on, through the key-based Create. The reader is not moved.
+    ''' </summary>
+    Public Shared Function Create(ByVal dr As SqlClient.SqlDataReader) As RatePerDayAccom
+        Return Create(dr(CN_ResNo).ToString, CInt(dr(CN_GuestNo)), CInt(dr(CN_PostDate)))
+    End Function
+    ''' <summary>
     ''' Looks up one row by ResNo, GuestNo and PostDate. If the query throws, the error goes to
     ''' ProcessException and rc stays Nothing. The caller then gets the same new Added entity as
     ''' when no row is found.

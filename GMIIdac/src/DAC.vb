@@ -6,9 +6,9 @@
 Public Module DAC
 
     ''' <summary>
-    ''' The database a call goes to. The master kinds (SQL, GMIIA, SMAX, GMIIstatic, MSSQL,
-    ''' GMIIMon) use the GM2master connection; GM2 and UseDACglobal, like a call with no Dbtype,
-    ''' use the current hotel database.
+    ''' The database a call goes to. The master kinds (GM2, SQL, GMIIA, SMAX, GMIIstatic, MSSQL,
+    ''' GMIIMon) use the GM2master connection; UseDACglobal, like a call with no Dbtype, uses the
+    ''' current hotel database.
     ''' </summary>
     Public Enum Dbtype
         GM2
@@ -23,7 +23,7 @@ Public Module DAC
 
     Private Function ConnString(ByVal db As Dbtype) As String
         Select Case db
-            Case Dbtype.SQL, Dbtype.GMIIA, Dbtype.SMAX, Dbtype.GMIIstatic, Dbtype.MSSQL, Dbtype.GMIIMon
+            Case Dbtype.GM2, Dbtype.SQL, Dbtype.GMIIA, Dbtype.SMAX, Dbtype.GMIIstatic, Dbtype.MSSQL, Dbtype.GMIIMon
                 Return Sing.Instance.sConnG2M.ToString
             Case Else
                 Return Sing.Instance.sConnGM2.ToString
@@ -33,14 +33,14 @@ Public Module DAC
     Public Function ExecuteDataTable(ByVal storedProcedureName As String, ByVal ParamArray arrParam() As SqlParameter _
                                             ) As DataTable
 
-        Return ExecuteDataTable(Dbtype.GM2, storedProcedureName, arrParam)
+        Return ExecuteDataTable(Dbtype.UseDACglobal, storedProcedureName, arrParam)
 
     End Function
 
     Public Function ExecuteDataTable(ByVal storedProcedureName As String _
                                             ) As DataTable
 
-        Return ExecuteDataTable(Dbtype.GM2, storedProcedureName, Nothing)
+        Return ExecuteDataTable(Dbtype.UseDACglobal, storedProcedureName, Nothing)
 
     End Function
 
@@ -104,7 +104,7 @@ Public Module DAC
 
     Public Function ExecuteReader(ByVal storedProcedureName As String, ByVal ParamArray arrParam() As SqlParameter) As SqlDataReader
 
-        Return ExecuteReader(Dbtype.GM2, storedProcedureName, arrParam)
+        Return ExecuteReader(Dbtype.UseDACglobal, storedProcedureName, arrParam)
 
     End Function
 
@@ -142,13 +142,13 @@ Public Module DAC
 
     Public Function ExecuteQuery(ByVal inputQuery As String) As DataTable
 
-        Return ExecuteQuery(Dbtype.GM2, inputQuery)
+        Return ExecuteQuery(Dbtype.UseDACglobal, inputQuery)
 
     End Function
 
     ''' <summary>
-    ''' The first argument may be left out (ExecuteQuery(, sql)); it then means the hotel
-    ''' database, as a call with no Dbtype.
+    ''' The first argument may be left out (ExecuteQuery(, sql)); it then means GM2, the master
+    ''' database (the callers that leave it out read mstoptions).
     ''' </summary>
     Public Function ExecuteQuery(Optional ByVal db As Dbtype = Dbtype.GM2, Optional ByVal inputQuery As String = "") As DataTable
 
@@ -185,7 +185,7 @@ Public Module DAC
 
     Public Function ExecuteNonquery(ByVal inputQuery As String) As Int32
 
-        Return ExecuteNonquery(Dbtype.GM2, inputQuery)
+        Return ExecuteNonquery(Dbtype.UseDACglobal, inputQuery)
 
     End Function
 
@@ -221,7 +221,7 @@ Public Module DAC
 
     Public Function ExecuteScaler(ByVal inputQuery As String) As String
 
-        Return ExecuteScaler(Dbtype.GM2, inputQuery)
+        Return ExecuteScaler(Dbtype.UseDACglobal, inputQuery)
 
     End Function
 

@@ -1707,5 +1707,131 @@ Namespace My.Resources
                 Return ResourceManager.GetString("TOemail", resourceCulture)
             End Get
         End Property
+
+        Friend ReadOnly Property SP_AccountInvoiceRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_AccountInvoiceRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionDirRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionDirRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionDirRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionDirRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionDirSave() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionDirSave", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMVersionLogRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_GMVersionLogRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMVersionLogSave() As String
+            Get
+                Return ResourceManager.GetString("SP_GMVersionLogSave", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionRetrieveByFN() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionRetrieveByFN", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GMversionSave() As String
+            Get
+                Return ResourceManager.GetString("SP_GMversionSave", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GuestLedgerPostingRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_GuestLedgerPostingRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_GuestRoomOccupationRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_GuestRoomOccupationRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_OldErrorLogRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_OldErrorLogRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_OldErrorLogRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_OldErrorLogRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_OldErrorLogSave() As String
+            Get
+                Return ResourceManager.GetString("SP_OldErrorLogSave", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_PaymentRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_PaymentRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_RatePerDayAccomRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_RatePerDayAccomRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_RoomTypeRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_RoomTypeRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_TMSlogRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_TMSlogRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_TMSlogRetrieveList() As String
+            Get
+                Return ResourceManager.GetString("SP_TMSlogRetrieveList", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SP_TMSlogSave() As String
+            Get
+                Return ResourceManager.GetString("SP_TMSlogSave", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
