@@ -431,5 +431,10 @@ Public Class Availability
     Public Enum ActType
         NormalRoom = 2
         GhostRoom = 8
+        ' The names the interfaces use: eRes Available/NoGhostAvail, In1 Quantity/Ghost.
+        Available = NormalRoom
+        NoGhostAvail = GhostRoom
+        Quantity = NormalRoom
+        Ghost = GhostRoom
     End Enum
 End Class

@@ -5,8 +5,10 @@ Public Class GMEBObase
   Implements IDataErrorInfo
 
 #Region " Common CNs and Localizations"
-  Protected DefaultDate As Date
-  Protected DefaultLowDate As Date
+  ' DefaultDate: an unset date (31 Dec 2099 00:00:01, as BRADEFEN and the interfaces read it).
+  ' DefaultLowDate: "no date yet", the year 1899 the procedures and callers test for.
+  Protected DefaultDate As Date = New Date(2099, 12, 31, 0, 0, 1)
+  Protected DefaultLowDate As Date = New Date(1899, 12, 31, 0, 0, 1)
 
   Protected Const CN_LastUpdateUser As String = "LastUpdateUser"
   Protected Const CN_RowState As String = "RowState"
@@ -82,6 +84,13 @@ Public Class GMEBObase
     If Me.EntityState = EntityStateEnum.Unchanged OrElse dataState = EntityStateEnum.Unchanged Then
       Me.EntityState = dataState
     End If
+  End Sub
+
+  ''' <summary>
+  ''' Names the column a setter changes. The row state itself is kept by DataStateChanged; no
+  ''' per-column list is kept here.
+  ''' </summary>
+  Protected Sub RecordStateChange(ByVal columnName As String)
   End Sub
 
 #Region " Utility functions"

@@ -60,6 +60,9 @@ Public Class SeqNo
         ' The control is reloaded when nothing is cached yet or when DBid differs from _DBid.
         If m_Instance.LocalControl Is Nothing OrElse m_Instance._DBid <> DBid Then
             ' it is the 1st time is called
+            ' Both controls belong to the DBid in _DBid, so a new DBid drops the other one too.
+            If m_Instance._DBid <> DBid Then m_Instance.RemoteControl = Nothing
+            m_Instance._DBid = DBid
             m_Instance.LocalControl = Control.Create(DBid, "L")
             m_Instance.LocalControl.Save()
         End If
@@ -70,6 +73,9 @@ Public Class SeqNo
     Public Shared Function GetCurrentRemoteSeqNo(ByVal DBid As Integer) As Integer
         If m_Instance.RemoteControl Is Nothing OrElse m_Instance._DBid <> DBid Then
             ' it is the 1st time is called
+            ' Both controls belong to the DBid in _DBid, so a new DBid drops the other one too.
+            If m_Instance._DBid <> DBid Then m_Instance.LocalControl = Nothing
+            m_Instance._DBid = DBid
             m_Instance.RemoteControl = Control.Create(DBid, "R")
             m_Instance.RemoteControl.Save()
         End If

@@ -76,6 +76,33 @@ Public Class eResComms
         In1_XMLAPI = 63
         In1_RoomsRQ = 64
         In1_ViewRoomsRS = 65
+        ' The names the interfaces dispatch on. A received message keeps the value of its root
+        ' element, so each of these equals the message it stands for.
+        NewRes = OTA_HotelResNotifRQ
+        UpdateRes = OTA_HotelResModifyNotifRQ
+        CancelRes = OTA_CancelRQ
+        GuestCreate = OTA_ProfileCreateRQ
+        RatePlanNotify = OTA_HotelRatePlanNotifRQ
+        BookingsRequestedIn1RS = In1_FetchBookingsRS
+        ViewDailyRoomStatusIn1RS = In1_ViewRoomsRS
+        ' Names of their own: each is written as an element name (replies, In1 requests) or kept
+        ' as the logged type of what is sent.
+        Enquiry = 101
+        Availability = 102
+        Response = 103
+        ResResponse = 104
+        CancelResponse = 106
+        ProfileResponse = 108
+        RatePlanResponse = 110
+        AvailabilityUpload = 151
+        RequestIn1 = 152
+        NoBookingsIn1RS = 154
+        HotelAvailNotifRQ = 155
+        OTA_HotelAvailNotifRQ = 157
+        GetProperty = 159
+        GetBookingStatusSummary = 161
+        GetBooking = 163
+        NoOta = 199
     End Enum
 
     Enum OTAmessType
@@ -95,6 +122,12 @@ Public Class eResComms
         VIEW_PACKAGES = 6
         VIEW_RESERVATION = 7
         VIEW_ROOMS = 8
+        ' The call types GMin1BO writes into its requests' CallType element.
+        Availability = 9
+        Properties = 10
+        Summary = 11
+        Bookings = 12
+        NotifyReportRQ = 13
     End Enum
 
     Enum Language
@@ -416,8 +449,7 @@ ExitFn:
         eResLogR.InText = "Receive"
         If SelbeDex.Sing.Instance.DebugMode Then
             eResLogS = Log.Create(0)
-            ' In debug mode this overwrites XMLfullCode, so the "9" check below then tests
-            ' XMLcode.
+            ' In1 messages have no envelope: the logged full code is the message itself.
             sxml.XMLfullCode = sxml.XMLcode
             eResLogS.sxml = sxml
             eResLogS.InText = "Send"
@@ -454,7 +486,7 @@ ExitFn:
             RequestStream.Write(sendBytes, 0, sendBytes.Length)
             RequestStream.Close()
 
-            If sxml.XMLfullCode.StartsWith("9") Then
+            If sxml.XMLcode.StartsWith("9") Then
                 SendPostIn1 = True
                 Exit Function
             Else
@@ -766,13 +798,15 @@ ExitFn:
 
             Select Case Me._MessType
                 Case MessType.OTA_HotelResNotifRQ, MessType.OTA_HotelResModifyNotifRQ
-                    Dim HotelResIDList As Xml.XmlNodeList = myXml.GetElementsByTagName(Pre & "HotelReservationID")  'BookingID
+                    ' The ids are in the message itself (the payload), under any prefix.
+                    Dim payXml As New XmlDocument : payXml.LoadXml(Me._Payload)
+                    Dim HotelResIDList As Xml.XmlNodeList = payXml.GetElementsByTagName("HotelReservationID", "*")  'BookingID
                     Dim found As Boolean = False
                     Dim val As String = String.Empty
                     ' ResNumber keeps the value from the last node that carries the type-14
                     ' marker. Nodes without it leave ResNumber unchanged.
-                    If mylist.Count <> 0 Then
-                        For Each nodes As Xml.XmlNode In mylist
+                    If HotelResIDList.Count <> 0 Then
+                        For Each nodes As Xml.XmlNode In HotelResIDList
                             found = False
                             val = ""
                             For Each attribs As Xml.XmlAttribute In nodes.Attributes
@@ -788,13 +822,14 @@ ExitFn:
                             End If
                         Next
                     End If
-                ' Cancel messages use Type and ID in place of ResID_Type and ResID_Value.
+                ' Cancel messages carry the id as UniqueID Type and ID in place of ResID_Type and ResID_Value.
                 Case MessType.OTA_CancelRQ
-                    Dim HotelResIDList As Xml.XmlNodeList = myXml.GetElementsByTagName(Pre & "HotelReservationID")  'BookingID
+                    Dim payXml As New XmlDocument : payXml.LoadXml(Me._Payload)
+                    Dim HotelResIDList As Xml.XmlNodeList = payXml.GetElementsByTagName("UniqueID", "*")  'BookingID
                     Dim found As Boolean = False
                     Dim val As String = String.Empty
-                    If mylist.Count <> 0 Then
-                        For Each nodes As Xml.XmlNode In mylist
+                    If HotelResIDList.Count <> 0 Then
+                        For Each nodes As Xml.XmlNode In HotelResIDList
                             found = False
                             val = ""
                             For Each attribs As Xml.XmlAttribute In nodes.Attributes

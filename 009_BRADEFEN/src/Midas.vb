@@ -629,7 +629,6 @@ Public Class Midas
         TCP_IP = 0
         Serial
         File
-        TCP = TCP_IP ' the name GMtmsInterface uses
     End Enum
 
     Public Enum BaudRate
@@ -683,7 +682,6 @@ Public Class Midas
         MAN3000
         MStel
         TNG
-        MES = Midas ' the name GMtmsInterface uses
     End Enum
 #End Region
 

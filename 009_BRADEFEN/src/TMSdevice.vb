@@ -352,13 +352,12 @@ Public Class TMSDeviceMidasTCP
     Private WUMobj As WakeUpM
 
     ''' <summary>
-    ''' Returns an empty String, not Nothing.
+    ''' The record carries the same CR/RS body as on the serial link, so the serial parser reads it.
     ''' </summary>
     Public Overrides Function ProcessInQ(ByVal inMsg As String) As Object
         ' Overrides of Abstract function in base class
         'This message is passed from the service which closes the connection and sends an ACK
-        Dim Ute As String = String.Empty
-        Return Ute
+        Return New TMSDeviceMidasSER().ProcessInQ(inMsg)
     End Function
 
     Public Overrides Function ProcessOutQ(ByVal inqMsg As Object) As String
@@ -368,6 +367,18 @@ Public Class TMSDeviceMidasTCP
         ' Midas  process outbound info by pushing messages to the Midas
         Dim outMsg As String
         outMsg = String.Empty
+        ' Check-in/out as GuestData, wake-up as WakeUpM: the fields in their order, comma separated.
+        If TypeOf inqMsg Is TMScheckIn OrElse TypeOf inqMsg Is TMScheckOut Then
+            GDobj.MsgType = "0" : GDobj.MsgDate = Now.ToString("yyyyMMdd") : GDobj.MsgTime = Now.ToString("HHmmss") : GDobj.Room = inqMsg.TelExt
+            GDobj.Action = If(TypeOf inqMsg Is TMScheckIn AndAlso UCase(inqMsg.Direction) <> "O", cCheckinAction, cCheckoutAction)
+            GDobj.VIP = cVIPstatus : GDobj.Language = cLanguageValue : GDobj.LangCode = cLangCodeValue : GDobj.Pin = ""
+            GDobj.ResNo = If(GDobj.Action = cCheckinAction, inqMsg.ResNumber, "")
+            GDobj.GuestName = If(GDobj.Action = cCheckinAction, Left(inqMsg.GuestName, 25), "ZZZ")
+            outMsg = String.Join(",", GDobj.MsgType, GDobj.MsgDate, GDobj.MsgTime, GDobj.Room, GDobj.Action, GDobj.VIP, GDobj.ResNo, GDobj.Language, GDobj.LangCode, GDobj.GuestName, GDobj.Pin)
+        ElseIf TypeOf inqMsg Is TMSwakeUp Then
+            WUMobj.MSgType = "4" : WUMobj.MsgDate = Now.ToString("yyyyMMdd") : WUMobj.WakeUpTime = inqMsg.WakeUpTime & "00" : WUMobj.Room = inqMsg.TelExt : WUMobj.LangCode = cLangCodeValue : WUMobj.Status = "0"
+            outMsg = String.Join(",", WUMobj.MSgType, WUMobj.MsgDate, WUMobj.WakeUpTime, WUMobj.Room, WUMobj.LangCode, WUMobj.Status)
+        End If
         Return outMsg
     End Function
 

@@ -115,6 +115,7 @@ Partial Class DBsetup
         Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Flag, Me.DefaultDB})
+        Me.DataGridView1.DataSource = Me.SecurityListBindingSource
         Me.DataGridView1.Location = New System.Drawing.Point(12, 168)
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.Size = New System.Drawing.Size(581, 200)

@@ -4,7 +4,7 @@ Public Class DBsetup
     Dim default1 As String = "<PASSWORD_PART1>"
     Dim bldr As New SqlClient.SqlConnectionStringBuilder
     Dim default2 As String = "<PASSWORD_PART2>"
-    Dim CN_TCPIP As String = "DBMSSOCN"    ' TCP/IP Sockets Network Library
+    Dim CN_TCPIP As String = "DBMSSOCN"    ' TCP/IP Sockets Network Library: not set, as Mono's SqlClient (TCP/IP only) rejects the keyword
     Dim CN_NamedPipes As String = "DBNMPNTW"
     Dim CN_Provider As String = "System.Data.SqlClient"
 
@@ -53,7 +53,6 @@ Public Class DBsetup
         bldr.UserID = Me.tbDBUserName.Text
         bldr.Password = Me.tbDBpassword.Text
         bldr.Pooling = True
-        bldr.NetworkLibrary = CN_TCPIP
 
         Dim conn As New SqlClient.SqlConnection(bldr.ConnectionString)
         Cursor.Current = Cursors.WaitCursor
@@ -71,6 +70,8 @@ Public Class DBsetup
                 Me.btnDBadd.Visible = True
             End If
             Try
+                ' DBsetup is no GMIIbase, so nothing else fills the list here: read it from the master.
+                If GMGlobal.Instance.SecList Is Nothing Then GMGlobal.Instance.SecList = SecurityList.Create
                 Me.SecurityListBindingSource.DataSource = GMGlobal.Instance.SecList
             Catch ex As Exception
 
@@ -104,6 +105,8 @@ Public Class DBsetup
             pSec.DBname = Me.cbDatabases.SelectedItem.ToString
             pSec.SQLserver = Me.tbSQLserver.Text
             pSec.Password = Me.tbDBpassword.Text
+            ' As LoadDatabase does: an unset date is outside SQL Server's datetime and the save failed.
+            pSec.TimeToRun = Now
             pSec.Save()
             secList.Add(pSec)
             secList.GetCompanyNames()
@@ -162,7 +165,6 @@ Public Class DBsetup
                 bldr.UserID = "sa"
                 bldr.Password = sl.Password
                 bldr.Pooling = True
-                bldr.NetworkLibrary = CN_TCPIP
 
 
                 ' The default database always takes DBase1. If several rows are marked default,
@@ -185,7 +187,6 @@ Public Class DBsetup
                 bldr.UserID = "sa"
                 bldr.Password = sl.Password
                 bldr.Pooling = True
-                bldr.NetworkLibrary = CN_TCPIP
 
 
                 q += 1
@@ -225,7 +226,6 @@ Public Class DBsetup
         bldr.UserID = Me.tbDBUserName.Text
         bldr.Password = Me.tbDBpassword.Text
         bldr.Pooling = True
-        bldr.NetworkLibrary = CN_TCPIP
 
 
         DBconfig.Instance.WriteEncryptedConnectionStringSection("GM2master", bldr.ConnectionString.ToString, CN_Provider)

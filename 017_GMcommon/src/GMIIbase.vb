@@ -58,7 +58,7 @@ Partial Public Class GMIIbase
     Private Sub ProcessEnter(ByVal sender As Object, _
                     ByVal e As EventArgs)
 
-        Dim ctrlEnter As Control = DirectCast(sender, Control)
+        Dim ctrlEnter As Windows.Forms.Control = DirectCast(sender, Windows.Forms.Control)
         ctrlEnter.BackColor = Color.BurlyWood
         If TypeOf sender Is TextBox Then
             CType(sender, TextBox).SelectAll()
@@ -71,8 +71,8 @@ Partial Public Class GMIIbase
     Private Sub ProcessLeave(ByVal sender As Object, _
                     ByVal e As EventArgs)
 
-        Dim ctrlLeave As Control = _
-           DirectCast(sender, Control)
+        Dim ctrlLeave As Windows.Forms.Control = _
+           DirectCast(sender, Windows.Forms.Control)
         ' Restores the system Window colour, not any colour set in the designer.
         ctrlLeave.BackColor = Color.FromKnownColor(KnownColor.Window)
 
@@ -81,9 +81,9 @@ Partial Public Class GMIIbase
     ''' Walks nested containers recursively. Combo boxes are highlighted but not selected, since
     ''' ProcessEnter selects text only in text boxes.
     ''' </summary>
-    Private Sub AddEventHandlers(ByVal ctrlContainer As Control)
+    Private Sub AddEventHandlers(ByVal ctrlContainer As Windows.Forms.Control)
 
-        For Each c As Control In ctrlContainer.Controls
+        For Each c As Windows.Forms.Control In ctrlContainer.Controls
 
             If TypeOf c Is TextBox OrElse _
                TypeOf c Is ComboBox OrElse _
@@ -102,7 +102,7 @@ Partial Public Class GMIIbase
         Next
 
     End Sub
-    Protected Sub LoadDatabase()
+    Protected Sub LoadDatabase(Optional ByVal notUsed As String = "")
         Cursor.Current = Cursors.WaitCursor
         bldr.DataSource = GetSetting("GHM", "DBase1", "Server", "")
         bldr.InitialCatalog = "GM2master"

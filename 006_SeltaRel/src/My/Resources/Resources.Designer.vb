@@ -137,6 +137,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property SP_CresAvailSummRetrieveByID() As String
+            Get
+                Return ResourceManager.GetString("SP_CresAvailSummRetrieveByID", resourceCulture)
+            End Get
+        End Property
+
         Friend ReadOnly Property SP_DelAvailability() As String
             Get
                 Return ResourceManager.GetString("SP_DelAvailability", resourceCulture)
