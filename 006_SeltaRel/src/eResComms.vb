@@ -334,9 +334,11 @@ Public Class eResComms
             RequestStream.Write(sendBytes, 0, sendBytes.Length)
             RequestStream.Close()
 
-            ' A request starting with "9" is posted without reading any reply, and the call
-            ' returns True. The receive log is not saved on this path.
+            ' A request starting with "9" is posted without reading any reply (the reply is only
+            ' closed, which frees the connection), and the call returns True. The receive log is
+            ' not saved on this path.
             If sxml.XMLfullCode.StartsWith("9") Then
+                request.GetResponse().Close()
                 SendPost = True
                 Exit Function
             Else
@@ -346,6 +348,8 @@ Public Class eResComms
                     Dim ResponseStream As Stream = Response.GetResponseStream()
                     Dim reader As New StreamReader(ResponseStream)
                     Dim ll As String = reader.ReadToEnd()
+                    ' Closing the reply frees its connection; only two are open to a host at a time.
+                    reader.Close()
                     If ll = "" Then
                         Rtn = False
                         _Error = "Error detected by responder"
@@ -487,6 +491,7 @@ ExitFn:
             RequestStream.Close()
 
             If sxml.XMLcode.StartsWith("9") Then
+                request.GetResponse().Close()
                 SendPostIn1 = True
                 Exit Function
             Else
@@ -496,6 +501,8 @@ ExitFn:
                     Dim ResponseStream As Stream = Response.GetResponseStream()
                     Dim reader As New StreamReader(ResponseStream)
                     Dim ll As String = reader.ReadToEnd()
+                    ' Closing the reply frees its connection; only two are open to a host at a time.
+                    reader.Close()
                     If ll = "" Then
                         Rtn = False
                         _Error = "Error detected by responder"

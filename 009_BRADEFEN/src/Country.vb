@@ -167,8 +167,8 @@ Public Class Country
         If strSPRetrieveByID <> "" Then
             Try
                 Dim params(0) As SqlParameter
-                ' Both procedures receive the code under the Code2 parameter name.
-                params(0) = DAC.Parameter(CN_Code2, inCode2)
+                ' Each procedure receives the code under its own parameter name (Code2 or Code3).
+                params(0) = DAC.Parameter(If(Len(inCode2) = 3, CN_Code3, CN_Code2), inCode2)
 
                 DT = DAC.ExecuteDataTable(strSPRetrieveByID, params)
             Catch ex As Exception

@@ -151,7 +151,7 @@ Partial Class GMposDB
         'POSallowManCheckBox
         '
         Me.POSallowManCheckBox.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.POSallowManCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.POSsettingsBindingSource, "POSallowMan", True))
+        Me.POSallowManCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.POSsettingsBindingSource, "POSallowMan", True))
         Me.POSallowManCheckBox.Location = New System.Drawing.Point(269, 13)
         Me.POSallowManCheckBox.Name = "POSallowManCheckBox"
         Me.POSallowManCheckBox.Size = New System.Drawing.Size(213, 24)
@@ -162,7 +162,7 @@ Partial Class GMposDB
         'POSallowNonGuestRoomsCheckBox
         '
         Me.POSallowNonGuestRoomsCheckBox.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.POSallowNonGuestRoomsCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.POSsettingsBindingSource, "POSallowNonGuestRooms", True))
+        Me.POSallowNonGuestRoomsCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.POSsettingsBindingSource, "POSallowNonGuestRooms", True))
         Me.POSallowNonGuestRoomsCheckBox.Location = New System.Drawing.Point(269, 32)
         Me.POSallowNonGuestRoomsCheckBox.Name = "POSallowNonGuestRoomsCheckBox"
         Me.POSallowNonGuestRoomsCheckBox.Size = New System.Drawing.Size(213, 24)
@@ -355,7 +355,7 @@ Partial Class GMposDB
         'AutorunCheckBox
         '
         Me.AutorunCheckBox.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.AutorunCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("CheckState", Me.POSsettingsBindingSource, "Autorun", True))
+        Me.AutorunCheckBox.DataBindings.Add(New System.Windows.Forms.Binding("Checked", Me.POSsettingsBindingSource, "Autorun", True))
         Me.AutorunCheckBox.Location = New System.Drawing.Point(269, 56)
         Me.AutorunCheckBox.Name = "AutorunCheckBox"
         Me.AutorunCheckBox.Size = New System.Drawing.Size(213, 26)

@@ -450,7 +450,7 @@ Partial Public Class SPverCheck
         sb.AppendLine("CREATE PROCEDURE dbo.OptionsRetrieveByProcessAuxS2L1L2_sp")
         sb.AppendLine("		(")
         sb.AppendLine("		@ProcessName 	varchar(50),")
-        sb.AppendLine("		@Auxs2       	varchar(254),")
+        sb.AppendLine("		@Auxs1       	varchar(254),")
         sb.AppendLine("		@AuxL1       	int,")
         sb.AppendLine("		@AuxL2       	int")
         sb.AppendLine("		)")
@@ -467,11 +467,11 @@ Partial Public Class SPverCheck
         sb.AppendLine("	FROM 	Options")
         sb.AppendLine("	WHERE")
         sb.AppendLine("		ProcessName	 = @ProcessName AND")
-        sb.AppendLine("		AuxS2	 = @Auxs2 AND")
+        sb.AppendLine("		AuxS1	 = @Auxs1 AND")
         sb.AppendLine("		AuxL1	 = @AuxL1 AND")
         sb.AppendLine("		AuxL2	 = @AuxL2")
         sb.AppendLine("	ORDER BY UnqID")
-        ver.Rows.Add(New Object() {"OptionsRetrieveByProcessAuxS2L1L2_sp", "202612151", sb.ToString})
+        ver.Rows.Add(New Object() {"OptionsRetrieveByProcessAuxS2L1L2_sp", "202612152", sb.ToString})
 
         sb.Length = 0
         sb.AppendLine("CREATE PROCEDURE dbo.OptionsSave_sp")

@@ -171,7 +171,7 @@ Public Class BririRoResWin
                         SendAvailUpdates = cRec.SendFullUpdates
                         If SendAvailUpdates < 0 Then SendAvailUpdates = 1
                         bSet = False
-                        ThisHotel(cRec.CompanyName)
+                        SeltaRel._Settings.ThisHotel(cRec.CompanyName)
                     End If
                     If cRec.LastResCheck.Year <> 1899 AndAlso cRec.LastResCheck > mostrecentdateCRS Then
                         mostrecentdateCRS = cRec.LastResCheck
@@ -292,7 +292,7 @@ Public Class BririRoResWin
         bldr.UserID = cfRec.UserID.ToString
         bldr.Password = cfRec.SQLpass.ToString
 
-        DBconn(bldr.ConnectionString.ToString)
+        DBconnGM2(bldr.ConnectionString.ToString)
         Dim DT As Date
         Dim Opt As Options = Options.Create("BusDate")
         Dim i As Integer
@@ -869,6 +869,742 @@ Public Class BririRoResWin
     '  <UniqueID Type="14" ID="7604911HRR4535" />
     '   <ResGlobalInfo HotelReservationIDs="">
     '  <ns:UniqueID Type="14" ID="10958741HRR7347" />
+
+    '-- a new reservation from eRes (OTA_HotelResNotifRQ): built like the modify below, saved as new
+    '-- GM reservation(s) with AltType "eRes" and the eRes number as AltKey; the reply carries the GM number.
+    Private Function ProcessNewRes(Optional ByVal CFrec As Config = Nothing, _
+            Optional ByVal mess As eResComms = Nothing, _
+            Optional ByRef sxml As SendXML = Nothing) As Boolean
+
+        Dim s As String = String.Empty
+        Dim m As RO.OTA_HotelResNotifRQ
+
+        Dim failed As Boolean = True
+        Dim encoding As String = ""
+
+        Dim xdoc As XmlDocument = New XmlDocument()
+        xdoc.XmlResolver = Nothing
+
+        s = mess.Payload.ToString
+        xdoc.LoadXml(s)
+        failed = ValidateXML(s, progDir & "\OTA2004B\FS_OTA_HotelResNotifRQ_Relevant.xsd")
+        If s.IndexOf("xmlns:ns=") > 0 Then
+            encoding = "ns:"
+        End If
+
+        sxml = SendXML.Create()
+        sxml.CFrec = CFrec
+
+        m = New RO.OTA_HotelResNotifRQ
+        Dim xser As XmlSerializer = New XmlSerializer(m.GetType)
+
+        If failed Then
+            sxml.XMLfullCode = "9002:" & FailMess.ToString
+            Return False
+        Else
+            Try
+                m = CType(xser.Deserialize(New StringReader(s)), RO.OTA_HotelResNotifRQ)
+            Catch ex As Exception
+            End Try
+
+            Try
+                Dim i As Integer = 0
+                Dim ix0 As Integer = 0
+                Dim ix As Integer
+                Dim RejectReason As String = String.Empty
+                Dim MarketCode As String = String.Empty
+                Dim GROLST1 As GROlist = GROlist.Create("")
+                Dim NewResLst As ResList = ResList.Create(Reservation.Create(""))
+                Dim ErrorList As ErrorLst = ErrorLst.Create
+                Dim ResponseList As ResResponse = ResResponse.Create("")
+                Dim Remember As String = String.Empty
+                Dim CurrID As Integer = 0
+
+                ' need to find if RatePerDay is set up
+                Dim PPd1 As Options = Options.Create("RatePerDay")
+                Dim PPDay As Boolean = False
+                If PPd1.AuxS1 = "Yes" Then
+                    PPDay = True
+                End If
+
+                Dim d As Date = Now()
+                If Not m Is Nothing Then
+                    sxml.EchoToken = m.EchoToken.ToString
+                    sxml.MessType = eResComms.MessType.ResResponse
+
+                    '-- an eRes reservation already in GM is not created twice
+                    For Each hrmnt As RO.HotelReservationType In m.HotelReservations.HotelReservation
+                        For Each hrids As RO.HotelReservationIDsTypeHotelReservationID In hrmnt.ResGlobalInfo.HotelReservationIDs
+                            If hrids.ResID_Type = "14" Then
+                                sxml.ResNumber = hrids.ResID_Value
+                                ResponseList.eResNo = hrids.ResID_Value
+                                If ResList.Create("eRes", hrids.ResID_Value).Count > 0 Then
+                                    ErrorList.Add(ErrorMessage.Create(127))
+                                End If
+                            End If
+                        Next
+                    Next
+
+                    If ErrorList.Count = 0 Then
+                        Dim hmRS As RO.RoomStaysTypeRoomStay
+
+                        For Each hrmnt As RO.HotelReservationType In m.HotelReservations.HotelReservation
+                            For Each hmRS In hrmnt.RoomStays
+                                If Not hmRS.SourceOfBusiness Is Nothing Then
+                                    RejectReason = hmRS.SourceOfBusiness
+                                End If
+                                If Not hmRS.MarketCode Is Nothing Then
+                                    MarketCode = hmRS.MarketCode
+                                End If
+                                If Not hmRS.Comments Is Nothing Then
+                                    For Each hmRScomment As RO.CommentTypeComment In hmRS.Comments
+                                        Dim name As RO.FormattedTextTextType = TryCast(hmRScomment.Items(0), RO.FormattedTextTextType)
+                                        If TypeOf name Is RO.FormattedTextTextType Then
+                                            NewResLst.Item(0).SpecialInstructions &= name.Value.ToString & vbCrLf
+                                        End If
+                                    Next
+                                End If
+
+                                If Not hmRS.RatePlans Is Nothing Then
+                                    For Each hmRSRatePlan As RO.RatePlanType In hmRS.RatePlans
+                                        NewResLst.Item(0).SpecialInstructions &= "Comm Payable: " & hmRSRatePlan.Commission.CommissionPayableAmount.Amount.ToString & vbTab
+                                    Next
+                                End If
+
+                                If Not hmRS.DepositPayments Is Nothing Then
+                                    For Each hmRSDeposits As RO.RequiredPaymentsTypeRequiredPayment In hmRS.DepositPayments
+                                        NewResLst.Item(0).SpecialInstructions &= "Dep Rec: " & hmRSDeposits.AmountPercent.Amount.ToString
+                                        NewResLst.Item(0).SpecialInstructions = NewResLst.Item(0).SpecialInstructions & " (" & SeltaRel.OTAcode.Create("PMT", hmRSDeposits.PaymentCode).CodeName.ToString & ")" & vbTab
+                                    Next
+                                    NewResLst.Item(0).SpecialInstructions = NewResLst.Item(0).SpecialInstructions & vbCrLf
+                                End If
+
+                                Dim ptmr As ResResponse.ResIDs = ResResponse.ResIDs.Create("", CInt(hmRS.IndexNumber))
+                                ResponseList.ResLst.Add(ptmr)
+                                ix0 = ix0 + 1
+                                Dim ghostlist As GROlist = GROlist.Create("")
+
+                                Dim hmRST As RO.RoomTypeType
+                                i = 0
+                                ' multiple units are kept - each a separate record
+
+                                For Each hmRST In hmRS.RoomTypes
+                                    For ix = 1 To CInt(hmRST.NumberOfUnits)
+                                        Dim gro As GuestRoomOccupation = GuestRoomOccupation.Create("", 0)
+                                        gro.IndexNumber = CInt(hmRS.IndexNumber)
+                                        gro.ArrivalDate = ToDate(hmRS.TimeSpan.Start)
+                                        gro.NumberOfDays = CShort(ToDuration(hmRS.TimeSpan.Duration))
+                                        gro.DepartureDate = gro.ArrivalDate.AddDays(gro.NumberOfDays)
+                                        gro.UserCreate = sxml.CFrec.GMuser
+                                        gro.Order = ix0 ' sort order to put back together
+                                        Dim rtypes As RoomTypes = RoomTypes.Create(sxml.CFrec.DBid, hmRST.RoomTypeCode, 0)
+                                        If rtypes.Exist Then
+                                            gro.RoomType = rtypes.GMRoomType
+                                        Else
+                                            ErrorList.Add(ErrorMessage.Create(116))
+                                            gro.RoomType = ""
+                                        End If
+                                        ghostlist.Add(gro)
+                                    Next
+                                Next
+
+                                Dim hmRSR As RO.RoomRateType
+                                Dim stmethind As Integer
+                                Dim sttime As Integer
+                                Dim stoffset As Integer
+                                Dim r1 As Decimal
+                                Dim r3 As Decimal
+                                Dim r2 As Decimal
+                                Dim r4 As Decimal
+                                Dim r5 As Decimal
+                                Dim r6 As Decimal
+                                Dim r7 As Decimal
+                                Dim earray As Integer
+                                Dim eDate As Date
+                                For Each hmRSR In hmRS.RoomRates
+                                    sttime = 0
+                                    stoffset = 0
+                                    If PPDay Then
+                                        For Each gro2 As GuestRoomOccupation In ghostlist
+                                            Dim sttmdate As Date = gro2.ArrivalDate
+                                            For stmethind = 1 To gro2.NumberOfDays
+                                                Dim stime As Integer = CInt(sttmdate.ToString("yyyyMMdd"))
+                                                Dim RPA As RatePerDayAccom = RatePerDayAccom.Create("0", 0, stime)
+                                                gro2.RPDlist.Add(RPA)
+                                                sttmdate = sttmdate.AddDays(1)
+                                            Next
+                                            gro2.RatePP = "N"
+                                        Next
+                                    End If
+                                    ' need to adjust for Additional people on 16+
+                                    r1 = 0
+                                    r3 = 0
+                                    r2 = 0
+                                    r5 = 0
+                                    r7 = 0
+                                    r4 = 0
+                                    r6 = 0
+                                    d = hmRSR.Rates(0).EffectiveDate
+                                    eDate = d
+                                    For Each hmRSRAmt As RO.RateTypeRate In hmRSR.Rates
+                                        If hmRSRAmt.EffectiveDate.ToString("yyyyMMdd") = d.ToString("yyyyMMdd") And hmRSRAmt.AgeQualifyingCode = "10" Then
+                                            sttime = sttime + 1
+                                        End If
+                                        If eDate.ToString("yyyyMMdd") <> hmRSRAmt.EffectiveDate.ToString("yyyyMMdd") Then
+                                            r1 = 0
+                                            r3 = 0
+                                            r2 = 0
+                                            r5 = 0
+                                            r7 = 0
+                                            CurrID = 0
+                                            eDate = hmRSRAmt.EffectiveDate
+                                        End If
+                                        earray = sttime - 1
+                                        Select Case hmRSRAmt.AgeQualifyingCode
+                                            Case "10"
+                                                If hmRSRAmt.Base.AmountAfterTax <> 0 Then
+                                                    r1 = hmRSRAmt.Base.AmountAfterTax
+                                                    ghostlist.Item(earray).NumberOfGuests = CShort(hmRSRAmt.UnitMultiplier)
+                                                    If CDec(hmRSRAmt.UnitMultiplier) = 1 Then
+                                                        r2 = r1
+                                                    End If
+                                                    If CDec(hmRSRAmt.UnitMultiplier) > 1 Then
+                                                        r3 = r1 / CDec(hmRSRAmt.UnitMultiplier)
+                                                        ghostlist.Item(earray).RatePP = ("Y")
+                                                    End If
+                                                End If
+                                            Case "9" ' extra adult
+                                                If hmRSRAmt.Base.AmountAfterTax <> 0 Then
+                                                    r4 = hmRSRAmt.Base.AmountAfterTax
+                                                    r5 = r4 / CDec(hmRSRAmt.UnitMultiplier)
+                                                End If
+                                                ghostlist.Item(earray).NOG2 = CShort(hmRSRAmt.UnitMultiplier)
+                                            Case "8" ' extra child
+                                                If hmRSRAmt.Base.AmountAfterTax <> 0 Then
+                                                    r6 = hmRSRAmt.Base.AmountAfterTax
+                                                    r7 = r6 / CDec(hmRSRAmt.UnitMultiplier)
+                                                    ghostlist.Item(earray).NOG4 = CShort(hmRSRAmt.UnitMultiplier)
+                                                End If
+                                                ghostlist.Item(earray).NOG4 = CShort(hmRSRAmt.UnitMultiplier)
+                                            Case Else
+                                                ErrorList.Add(ErrorMessage.Create(61))
+                                        End Select
+
+                                        Dim cur As CurrencyRates = CurrencyRates.Create(hmRSRAmt.Base.CurrencyCode)
+                                        If cur.Exist And cur.Active = "Y" Then
+                                            CurrID = cur.CurrID
+                                        Else
+                                            ErrorList.Add(ErrorMessage.Create(61))
+                                        End If
+
+                                        ghostlist.Item(earray).QuotedRoomRate = r1 + r4 + r6 ' ahould be same as repeated over all
+                                        If r2 = 0 Then
+                                            ghostlist.Item(earray).Rate1 = r3 * 2
+                                        Else
+                                            ghostlist.Item(earray).Rate1 = r2
+                                        End If
+
+                                        ghostlist.Item(earray).Rate3 = r3
+                                        ghostlist.Item(earray).CurrID = CurrID
+                                        ghostlist.Item(earray).RoomRateDesc = sxml.CFrec.RoomRateDesc.ToString
+                                        ghostlist.Item(earray).RoomRateType = sxml.CFrec.RoomRateType.ToString
+                                        stmethind = ToDuration(hmRSRAmt.Duration)
+
+                                        If PPDay Then
+                                            Dim TSip As TimeSpan
+                                            TSip = eDate.Subtract(d)
+                                            stoffset = TSip.Days
+                                            For rs = stoffset To stoffset + stmethind - 1
+                                                ghostlist.Item(earray).RPDlist.Item(rs).Rate = r1 + r4 + r6
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RatePP = r3
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RateAdult = r2
+                                                ghostlist.Item(earray).RPDlist.Item(rs).CurrID = CurrID
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RateC1 = r5
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RateC2 = r7
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RoomRateDesc = sxml.CFrec.RoomRateDesc.ToString
+                                                ghostlist.Item(earray).RPDlist.Item(rs).RoomRateType = sxml.CFrec.RoomRateType.ToString
+                                            Next
+                                        End If
+
+                                    Next
+                                Next
+
+                                Dim hmRSOG As RO.GuestCountTypeGuestCount
+                                For Each hmRSOG In hmRS.GuestCounts.GuestCount
+
+                                    For Each gro2 As GuestRoomOccupation In ghostlist
+                                        If gro2.NumberOfGuests = 0 Then
+                                            gro2.NumberOfGuests = CShort(hmRSOG.Count)
+                                        End If
+                                    Next
+
+                                Next
+
+                                For Each gro2 As GuestRoomOccupation In ghostlist
+                                    GROLST1.Add(gro2)
+                                Next
+                            Next
+
+                            Dim SeqOK1 As RO.YesNoType = RO.YesNoType.No
+                            ix0 = 0
+                            Dim ResG As RO.ResGuestsTypeResGuest
+                            For Each ResG In hrmnt.ResGuests
+                                i = 0
+                                If Not ResG.Profiles Is Nothing Then
+                                    Dim hmrProfile As RO.ProfilesTypeProfileInfo
+
+                                    For Each hmrProfile In ResG.Profiles ' CUst and Debit
+
+                                        ix0 = ix0 + 1
+                                        SeqOK1 = hmrProfile.Profile.ShareAllMarketInd
+                                        SeqOK1 = hmrProfile.Profile.ShareAllSynchInd
+                                        Dim ghostlist As GuestRoomOccupation = Nothing
+                                        ghostlist = GROLST1.Item(ix0 - 1) ' first one is No.1
+
+                                        If Not hmrProfile.Profile.Customer.PersonName Is Nothing Then
+                                            If Not hmrProfile.Profile.Customer.PersonName.Surname Is Nothing Then
+                                                ghostlist.Guest.Surname = hmrProfile.Profile.Customer.PersonName.Surname.ToUpper
+                                            End If
+                                            If Not hmrProfile.Profile.Customer.PersonName.GivenName Is Nothing Then
+                                                ghostlist.Guest.Initials = hmrProfile.Profile.Customer.PersonName.GivenName(0).ToUpper
+                                            End If
+                                            If Not hmrProfile.Profile.Customer.PersonName.NamePrefix Is Nothing Then
+                                                ghostlist.Guest.Title = hmrProfile.Profile.Customer.PersonName.NamePrefix(0)
+                                            End If
+                                        End If
+
+                                        If Not hmrProfile.Profile.Customer.Email Is Nothing Then
+                                            Dim mb As RO.EmailType = hmrProfile.Profile.Customer.Email(0)
+                                            ghostlist.Guest.MoreGuest.Email = mb.Value
+                                        End If
+
+                                        i = 0
+                                        If Not hmrProfile.Profile.Customer.Address Is Nothing Then
+                                            Dim Ad1 As RO.AddressType
+                                            For Each Ad1 In hmrProfile.Profile.Customer.Address
+                                                i = i + 1
+                                                Select Case i
+                                                    Case 1
+                                                        Dim AddIx As Integer = 0
+                                                        If Not Ad1.AddressLine Is Nothing Then
+                                                            Dim strline As String
+                                                            For Each strline In Ad1.AddressLine
+                                                                AddIx = AddIx + 1
+                                                                Select Case AddIx
+                                                                    Case 1
+                                                                        ghostlist.Guest.GuestHomeAddress1 = Ad1.AddressLine(0).ToString
+                                                                    Case 2
+                                                                        ghostlist.Guest.GuestHomeAddress2 = Ad1.AddressLine(1).ToString
+                                                                End Select
+                                                            Next
+                                                        End If
+                                                        If Not Ad1.CityName Is Nothing Then
+                                                            ghostlist.Guest.GuestHomeAddress3 = Ad1.CityName
+                                                        End If
+                                                        If Not Ad1.StateProv Is Nothing AndAlso Not Ad1.StateProv.StateCode Is Nothing Then
+                                                            ghostlist.Guest.GuestHomeAddress4 = Country.GetProv(Ad1.StateProv.StateCode).Name
+                                                        End If
+                                                        If Not Ad1.CountryName Is Nothing AndAlso Not Ad1.CountryName.Code Is Nothing Then
+                                                            ghostlist.Guest.GuestHomeCountry = Country.Create2(Ad1.CountryName.Code).Name
+                                                        End If
+                                                        If Not Ad1.PostalCode Is Nothing Then
+                                                            ghostlist.Guest.GuestHomePostCode = Ad1.PostalCode
+                                                        End If
+                                                    Case 2
+                                                        Dim AddIx As Integer = 0
+                                                        If Not Ad1.AddressLine Is Nothing Then
+                                                            Dim strline As String
+                                                            For Each strline In Ad1.AddressLine
+                                                                AddIx = AddIx + 1
+                                                                Select Case AddIx
+                                                                    Case 1
+                                                                        ghostlist.Guest.BillingAddressLine1 = Ad1.AddressLine(0).ToString
+                                                                    Case 2
+                                                                        ghostlist.Guest.BillingAddressLine2 = Ad1.AddressLine(1).ToString
+                                                                End Select
+                                                            Next
+                                                        End If
+                                                        If Not Ad1.CityName Is Nothing Then
+                                                            ghostlist.Guest.BillingAddressLine3 = Ad1.CityName
+                                                        End If
+                                                        If Not Ad1.StateProv Is Nothing AndAlso Not Ad1.StateProv.StateCode Is Nothing Then
+                                                            ghostlist.Guest.BillingAddressLine4 = Country.GetProv(Ad1.StateProv.StateCode).Name
+                                                        End If
+                                                        If Not Ad1.CountryName Is Nothing AndAlso Not Ad1.CountryName.Code Is Nothing Then
+                                                            ghostlist.Guest.BillingPostalCountry = Country.Create2(Ad1.CountryName.Code).Name
+                                                        End If
+                                                        If Not Ad1.PostalCode Is Nothing Then
+                                                            ghostlist.Guest.BillingPostalCode = Ad1.PostalCode
+                                                        End If
+                                                    Case Else
+                                                        Dim AddIx As Integer = 0
+                                                        If Not Ad1.AddressLine Is Nothing Then
+                                                            Dim strline As String
+                                                            For Each strline In Ad1.AddressLine
+                                                                AddIx = AddIx + 1
+                                                                Select Case AddIx
+                                                                    Case 1
+                                                                        ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Ad1.AddressLine(0).ToString & vbCrLf
+                                                                    Case 2
+                                                                        ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Ad1.AddressLine(1).ToString & vbCrLf
+                                                                End Select
+                                                            Next
+                                                        End If
+                                                        If Not Ad1.CityName Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Ad1.CityName & vbCrLf
+                                                        End If
+                                                        If Not Ad1.StateProv Is Nothing AndAlso Not Ad1.StateProv.StateCode Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Country.GetProv(Ad1.StateProv.StateCode).Name & vbCrLf
+                                                        End If
+                                                        If Not Ad1.CountryName Is Nothing AndAlso Not Ad1.CountryName.Code Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Country.Create2(Ad1.CountryName.Code).Name & vbCrLf
+                                                        End If
+                                                        If Not Ad1.PostalCode Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & Ad1.PostalCode & vbCrLf
+                                                        End If
+                                                End Select
+                                            Next
+                                        End If
+                                        Dim CountLoyal As Integer = 0
+                                        If Not hmrProfile.Profile.Customer.CustLoyalty Is Nothing Then
+                                            CountLoyal = 0
+                                            For Each CLo As RO.CustLoyaltyType In hmrProfile.Profile.Customer.CustLoyalty
+                                                CountLoyal = CountLoyal + 1
+                                                Select Case CountLoyal
+                                                    Case 1
+                                                        If Not CLo.MembershipID Is Nothing Then
+                                                            ghostlist.Guest.AddInfo = ghostlist.Guest.AddInfo & "MemID:" & CLo.MembershipID
+                                                        End If
+                                                        If Not CLo.ProgramID Is Nothing Then
+                                                            ghostlist.Guest.AddInfo = ghostlist.Guest.AddInfo & "(" & CLo.ProgramID & ")"
+                                                        End If
+                                                    Case Else
+                                                        If Not CLo.MembershipID Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & "MemID:" & CLo.MembershipID & vbCrLf
+                                                        End If
+                                                        If Not CLo.ProgramID Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.FurtherInfo = ghostlist.Guest.MoreGuest.FurtherInfo & "Program ID :" & CLo.ProgramID & vbCrLf
+                                                        End If
+                                                End Select
+                                            Next
+                                        End If
+
+                                        If Not hmrProfile.Profile.Customer.Document Is Nothing Then
+                                            For Each Docs As RO.DocumentType In hmrProfile.Profile.Customer.Document
+                                                Select Case Docs.DocType
+                                                    Case "1" ' lease or rent agreement
+                                                    Case "2", "5" ' id and passport number (Identity Document or Id type)
+                                                        ghostlist.Guest.MoreGuest.IDnumber = Docs.DocID
+                                                        If Not Docs.DocIssueCountry Is Nothing Then
+                                                            ghostlist.Guest.MoreGuest.Nationality = Docs.DocIssueCountry
+                                                        End If
+                                                    Case "10" ' license number(Invoice number)
+                                                        ghostlist.Guest.MoreGuest.VehReg = Docs.DocID ' number
+                                                End Select
+                                            Next
+                                        End If
+
+                                        If Not hmrProfile.Profile.Customer.Telephone Is Nothing Then
+                                            For Each tel As RO.TelephoneInfoType In hmrProfile.Profile.Customer.Telephone
+                                                Select Case tel.PhoneTechType
+                                                    Case "1"
+                                                        ghostlist.Guest.MoreGuest.TelWork = tel.PhoneNumber
+                                                    Case "3"
+                                                        ghostlist.Guest.MoreGuest.TelFax = tel.PhoneNumber
+                                                    Case "5"
+                                                        ghostlist.Guest.MoreGuest.TelCell = tel.PhoneNumber
+                                                End Select
+                                            Next
+                                        End If
+                                    Next
+                                End If
+                                ' Res Guests Data
+                            Next ' Res Guest
+
+                            i = 0
+                            For Each ghostlist As GuestRoomOccupation In GROLST1
+                                i = i + 1
+                                If i > 1 Then
+                                    '-- all other parts of slist come from slist1
+                                    GROLST1.Item(0).Guest.CopyToSpecial(ghostlist.Guest)
+                                End If
+                            Next
+
+                            If Not AssignRooms.Create(GROLST1) Then
+                                ErrorList.Add(ErrorMessage.Create(104))
+                            End If
+
+                            For Each ghostlist As GuestRoomOccupation In GROLST1
+                                If ghostlist.Order > 0 Then
+                                    For Each lm As Reservation In NewResLst
+                                        If lm.GROlist.Count = 0 Then
+                                            lm.GROlist.Add(ghostlist)
+                                            lm.ArrivalDate = ghostlist.ArrivalDate
+                                            lm.DepartureDate = ghostlist.DepartureDate
+                                            lm.NumberOfDays = ghostlist.NumberOfDays
+                                            lm.NumberofRooms += CShort(1)
+                                            lm.NumberOfGuests += ghostlist.NumberOfGuests
+                                            ghostlist.Order = 0
+                                        Else
+                                            If lm.ArrivalDate = ghostlist.ArrivalDate And lm.NumberOfDays = ghostlist.NumberOfDays Then
+                                                lm.GROlist.Add(ghostlist)
+                                                lm.NumberofRooms += CShort(1)
+                                                lm.NumberOfGuests += ghostlist.NumberOfGuests
+                                                ghostlist.Order = 0
+                                            End If
+                                        End If
+                                    Next ' check reservations
+                                End If
+                                If ghostlist.Order > 0 Then
+                                    '-- not found - new reservation
+                                    Dim lm As Reservation = Reservation.Create("")
+                                    lm.ArrivalDate = ghostlist.ArrivalDate
+                                    lm.DepartureDate = ghostlist.DepartureDate
+                                    lm.NumberOfDays = ghostlist.NumberOfDays
+                                    lm.NumberofRooms += CShort(1)
+                                    lm.NumberOfGuests += ghostlist.NumberOfGuests
+                                    ghostlist.Order = 0
+                                    lm.GROlist.Add(ghostlist)
+                                    NewResLst.Add(lm)
+                                End If
+                            Next
+
+                            For Each lm As Reservation In NewResLst
+                                lm.CreateDate = Options.Create("BusDate").AuxDate1
+                                lm.UserCreate = sxml.CFrec.GMuser
+                                lm.CurrentUserName = sxml.CFrec.GMuser
+
+                                ' look for General Details information for the main part of the reservation..
+                                If Not hrmnt.ResGlobalInfo.Guarantee Is Nothing AndAlso hrmnt.ResGlobalInfo.Guarantee.GuaranteeType1Specified Then
+                                    lm.SpecialInstructions &= "CRS G/tee: " & CType(hrmnt.ResGlobalInfo.Guarantee.GuaranteeType1, RO.GuaranteeTypeGuaranteeType).ToString
+                                    If Not hrmnt.ResGlobalInfo.Guarantee.GuaranteesAccepted Is Nothing Then
+                                        Dim GuarantAcc As RO.GuaranteeTypeGuaranteeAccepted
+                                        Dim mvar3 As RO.PaymentFormType
+                                        Dim mvar1 As RO.VoucherType
+                                        Dim mvar2 As RO.PaymentCardType
+                                        Dim mvar4 As RO.DirectBillType
+                                        '-- not much intersted in anything but voucher, PaymentCardType, DirectBill
+
+                                        GuarantAcc = hrmnt.ResGlobalInfo.Guarantee.GuaranteesAccepted(0)
+                                        mvar3 = GuarantAcc
+                                        mvar1 = TryCast(mvar3.Item, RO.VoucherType)
+                                        If TypeOf mvar1 Is RO.VoucherType Then
+                                            lm.SpecialInstructions &= " VoucherNo: " & mvar1.SeriesCode
+                                        End If
+                                        mvar2 = TryCast(mvar3.Item, RO.PaymentCardType)
+                                        If TypeOf mvar2 Is RO.PaymentCardType Then
+                                            lm.PaymentType = "Credit Card"
+                                            lm.PayType = "3"
+                                            lm.CreditCardNumber = mvar2.CardNumber
+                                            lm.CreditExpiryDate = mvar2.ExpireDate
+                                        End If
+                                        mvar4 = TryCast(mvar3.Item, RO.DirectBillType)
+                                        If TypeOf mvar4 Is RO.DirectBillType Then
+                                            lm.SpecialInstructions &= " Direct Bill_ID:" & mvar4.DirectBill_ID
+                                        End If
+                                    End If
+                                End If
+
+                                If Not hrmnt.ResGlobalInfo.DepositPayments Is Nothing Then
+                                    For Each hmrRGIDeposits As RO.RequiredPaymentsTypeRequiredPayment In hrmnt.ResGlobalInfo.DepositPayments
+                                        If hmrRGIDeposits.AmountPercent.AmountSpecified Then
+                                            Dim PTr As Decimal = New Decimal(0)
+                                            Try
+                                                PTr = hmrRGIDeposits.AmountPercent.Amount
+                                                lm.PaymentType = "Cash"
+                                                lm.PayType = "1"
+                                                lm.DepAmt = lm.DepAmt + PTr
+                                                lm.Payby = ToDate(hmrRGIDeposits.Deadline.AbsoluteDeadline.ToString)
+                                                lm.DepCurrID = CurrID
+                                            Catch ExPT As Exception
+                                            End Try
+                                        End If
+                                    Next
+                                End If
+
+                                Dim CRSresid As RO.HotelReservationIDsTypeHotelReservationID
+                                For Each CRSresid In hrmnt.ResGlobalInfo.HotelReservationIDs
+                                    If CRSresid.ResID_Type = "14" Then
+                                        lm.AltType = "eRes"
+                                        lm.AltKey = CRSresid.ResID_Value
+                                        lm.ContactNumber &= "CRS resno : " & CRSresid.ResID_Value & vbCrLf
+                                        '-- Traveller Agent code entry - used
+                                        lm.ContactNumber &= "MarketCode : " & MarketCode & vbCrLf
+                                        ResponseList.eResNo = CRSresid.ResID_Value
+                                    Else
+                                        lm.ContactNumber &= "Other Conf #: (" & CRSresid.ResID_Type & ") " & CRSresid.ResID_Value & vbCrLf
+                                    End If
+                                Next
+
+                                Dim cCust As RO.ProfilesTypeProfileInfo
+                                For Each cCust In If(hrmnt.ResGlobalInfo.Profiles, New RO.ProfilesTypeProfileInfo() {})
+                                    SeqOK1 = cCust.Profile.ShareAllMarketInd
+                                    SeqOK1 = cCust.Profile.ShareAllSynchInd
+                                    If Not cCust.UniqueID Is Nothing Then
+
+                                        Dim X As XmlNodeList = xdoc.GetElementsByTagName(encoding & "UniqueID")
+                                        Dim i1 As String = String.Empty
+                                        Dim i2 As String = String.Empty
+                                        If X.Count <> 0 Then
+                                            Dim xn As XmlNode
+                                            Dim xa As XmlAttribute
+                                            For Each xn In X
+                                                For Each xa In xn.Attributes
+                                                    If xa.Name = "Type" Then
+                                                        i1 = xa.Value
+                                                    End If
+                                                    If xa.Name = "ID" Then
+                                                        i2 = xa.Value
+                                                    End If
+                                                Next
+                                            Next
+                                        End If
+
+                                        Select Case i1
+                                            Case "5" 'TA ID number 
+                                                lm.ContactNumber &= "TA/" & i2
+                                            Case "4" 'Passport or ID number - corporate ID 
+                                                lm.ContactNumber &= "Corp/" & i2
+                                            Case "7" 'Whole Sale ID Number 
+                                                lm.ContactNumber &= "Whole/" & i2
+                                            Case "11" 'Tour operator ID number 
+                                                lm.ContactNumber &= "TO/" & i2
+                                            Case ""
+                                            Case Else
+                                                lm.ContactNumber &= i1 & "/" & i2
+                                        End Select
+                                    End If
+
+                                    If Not cCust.Profile.Customer Is Nothing Then
+                                        If Not cCust.Profile.Customer.ContactPerson Is Nothing Then
+                                            For Each CCPList As RO.ContactPersonType In cCust.Profile.Customer.ContactPerson
+                                                If i = 0 Then i = 1
+                                                If Not CCPList.PersonName.Surname Is Nothing Then
+                                                    lm.ContactName = CCPList.PersonName.Surname.ToString
+                                                End If
+                                            Next
+                                        End If
+                                    End If
+
+                                    If Not cCust.Profile.CompanyInfo Is Nothing Then
+                                        If Not cCust.Profile.CompanyInfo.CompanyName Is Nothing AndAlso Not cCust.Profile.CompanyInfo.CompanyName Is Nothing Then
+                                            lm.ContactNumber &= " " & Replace(cCust.Profile.CompanyInfo.CompanyName(0).Value, vbCr, "").Replace(vbLf, "") & vbCrLf
+                                        End If
+                                        If Not cCust.Profile.CompanyInfo.TelephoneInfo Is Nothing Then
+                                            For Each CCPtel As RO.TelephoneInfoType In cCust.Profile.CompanyInfo.TelephoneInfo
+                                                lm.ContactNumber &= "Tel: " & CCPtel.PhoneNumber & vbCrLf
+                                            Next
+                                        End If
+                                        If Not cCust.Profile.CompanyInfo.ContactPerson Is Nothing Then
+                                            For Each CCPcp As RO.ContactPersonType In cCust.Profile.CompanyInfo.ContactPerson
+                                                lm.ContactName = ""
+                                                If Not CCPcp.PersonName.GivenName Is Nothing Then
+                                                    lm.ContactName = CCPcp.PersonName.GivenName(0)
+                                                End If
+                                                If Not CCPcp.PersonName.Surname Is Nothing Then
+                                                    lm.ContactName &= CCPcp.PersonName.Surname.ToString
+                                                End If
+                                            Next
+                                        End If
+                                    End If
+                                Next
+
+                                '-- Comments between CRS and eRes are different - so we swap them
+                                If Not hrmnt.ResGlobalInfo.Comments Is Nothing Then
+                                    For Each Comt As RO.CommentTypeComment In hrmnt.ResGlobalInfo.Comments
+                                        If Comt.GuestViewableSpecified Then
+                                            If Comt.GuestViewable Then
+                                                Dim name As RO.FormattedTextTextType = TryCast(Comt.Items(0), RO.FormattedTextTextType)
+                                                If TypeOf name Is RO.FormattedTextTextType Then
+                                                    lm.SpecialInstructions &= " " & name.Value.ToString & " "
+                                                End If
+                                            Else
+                                                Dim name As RO.FormattedTextTextType = TryCast(Comt.Items(0), RO.FormattedTextTextType)
+                                                If TypeOf name Is RO.FormattedTextTextType Then
+                                                    Remember &= " " & name.Value.ToString & " "
+                                                End If
+                                            End If
+
+                                        Else
+                                            Dim name As RO.FormattedTextTextType = TryCast(Comt.Items(0), RO.FormattedTextTextType)
+                                            If TypeOf name Is RO.FormattedTextTextType Then
+                                                lm.SpecialInstructions &= " " & name.Value.ToString & " "
+                                            End If
+                                        End If
+                                    Next
+                                End If
+
+                                lm.ReservationType = sxml.CFrec.ResType
+
+                                ' do sub categorical information
+                                If RejectReason = "" Or sxml.CFrec.ResSubType = "1" Then
+                                    RejectReason = "Default"
+                                End If
+
+                                Dim Rs As ReservationSubTypes
+                                Rs = ReservationSubTypes.Create(lm.ReservationType, RejectReason)
+
+                                If Rs.RSTid = 0 Then
+                                    Rs.Save()
+                                End If
+
+                                lm.RSTid = Rs.RSTid
+
+                                For Each gr As GuestRoomOccupation In lm.GROlist
+                                    gr.UserCreate = sxml.CFrec.GMuser
+                                Next
+
+                            Next
+                        Next
+
+
+                    End If
+
+                    sxml.SequenceNumber = SeqNo.SetNextLocalSeqNo(CFrec.DBid).ToString
+
+                    If ErrorList.Count > 0 Then
+                        sxml.XMLcode = XMLhelper.BuildError(sxml, ErrorList)
+                        XMLhelper.CreateEnvelope(sxml, "Y")
+                    Else
+                        If Remember <> "" Then
+                            NewResLst.Item(0).GROlist.Item(0).Guest.AddInfo = Remember
+                        End If
+
+                        For Each lr As Reservation In NewResLst
+                            lr.Save()
+                            For Each gd As GuestRoomOccupation In lr.GROlist
+                                For Each conx As ResResponse.ResIDs In ResponseList.ResLst
+                                    If gd.IndexNumber = conx.Indexno Then
+                                        conx.GMresNo = gd.ResNumber
+                                        Exit For
+                                    End If
+                                Next
+                            Next
+                            Dim Return1 As eResLog
+                            Return1 = eResLog.Create(0)
+                            Return1.eResNo = lr.AltKey
+                            Return1.ResNo = lr.ResNumber
+                            Return1.UpdateTime = Now()
+                            Return1.RecType = "New reservation from eRes"
+                            Return1.Save()
+                        Next
+
+                        sxml.XMLcode = XMLhelper.ResResponse(sxml, ResponseList)
+                        XMLhelper.CreateEnvelope(sxml, "Y")
+                    End If
+                    Return False
+                End If
+            Catch ex As Exception
+                ErrHandler(My.Application, _
+                    New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                     "ProcessNewRes XML: " & vbCrLf & s)
+            End Try
+
+        End If
+
+        Return True
+
+    End Function
 
     Private Function ProcessUpdRes(Optional ByVal CFrec As Config = Nothing, _
             Optional ByVal mess As eResComms = Nothing, _
@@ -2433,6 +3169,7 @@ Public Class BririRoResWin
         End If
         sm.EchoToken = sxml.EchoToken
         sm.XMLfullCode = "9002:XML Unsupported OTA Message Type: " & sxml.MessType.ToString
+        sxml = sm
         Return False
 
     End Function

@@ -18,6 +18,11 @@ Public Class GMtmsDB
 #Region "form events"
     Private Sub GMtmsDB_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblVer.Text = My.Application.Info.Version.ToString
+        ' These lists hold member names; Mono neither matches nor converts an enum against a name, so the binding does.
+        For Each cb As ComboBox In {DefConnComboBox, SerBAUDComboBox, SerDataComboBox, SerStopComboBox, SerParityComboBox, SerHandComboBox}
+            AddHandler cb.DataBindings("SelectedValue").Format, Sub(s As Object, ev As ConvertEventArgs) ev.Value = ev.Value.ToString
+            AddHandler cb.DataBindings("SelectedValue").Parse, Sub(s As Object, ev As ConvertEventArgs) ev.Value = [Enum].Parse(ev.DesiredType, ev.Value.ToString)
+        Next
 
         Try
             ' If this fails, the application ends before any TMS settings are loaded.

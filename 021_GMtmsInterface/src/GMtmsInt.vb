@@ -158,12 +158,12 @@ Public Class GMtmsInt
             TabControl1.TabPages.Remove(TabPage7)
 
             Select Case TMSset.defType
-                Case Midas.TMStype.MES
+                Case Midas.TMStype.Midas
                     Select Case TMSset.defConn
                         Case Midas.ConnType.SERIAL
                             TMSdev = New BRADEFEN.TMSDeviceMidasSER
                             TabControl1.TabPages.Add(TabPage6)
-                        Case Midas.ConnType.TCP
+                        Case Midas.ConnType.TCP_IP
                             TMSdev = New BRADEFEN.TMSDeviceMidasTCP
                             TabControl1.TabPages.Add(TabPage5)
                     End Select
@@ -246,12 +246,12 @@ Public Class GMtmsInt
     End Sub
 
     Private Sub Show_Queue(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowGMQueue.Click
-        If GMinQ.Count > 0 Then
-            DisMsg(2, "Number of requests outstanding = " & GMinQ.Count.ToString)
+        If GMoutQ.Count > 0 Then
+            DisMsg(2, "Number of requests outstanding = " & GMoutQ.Count.ToString)
             If thisDebug > 3 Then
                 Try
-                    SyncLock GMinQ
-                        For Each obj As Object In GMinQ
+                    SyncLock GMoutQ
+                        For Each obj As Object In GMoutQ
                             If obj IsNot Nothing Then
                                 If obj.GetType.IsInstanceOfType(Me.CIobj) Then
                                     Dim thisCI As TMScheckIn = obj
@@ -288,6 +288,7 @@ Public Class GMtmsInt
                 Try
                     SyncLock TMSinQ
                         For Each obj As Object In TMSinQ
+                            obj = TMSdev.ProcessInQ(obj)
                             If obj IsNot Nothing Then
                                 If obj.GetType.IsInstanceOfType(Me.CPobj) Then
                                     Dim thisCP As TMScallPosting = obj
@@ -336,6 +337,7 @@ Public Class GMtmsInt
     End Sub
 
     Private Sub tmrTMS_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrTMS.Tick
+        If serialPort.IsOpen AndAlso serialPort.BytesToRead > 0 Then processSerial() ' Mono raises no DataReceived
         ProcessTMSinQ()
         ProcessGMinQ()
         If Now > resync_time.AddHours(m_Resync_hours) Then
@@ -433,7 +435,7 @@ Public Class GMtmsInt
                         sendSerial(barray)
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(100)
-                    Case Midas.ConnType.TCP
+                    Case Midas.ConnType.TCP_IP
                         SendM(currTMS)
                     Case Else
 
@@ -969,7 +971,12 @@ Public Class GMtmsInt
                         Returned(0) = CByte(Hex(6)) ' Ack - unknown 2 chars
                 End Select
             Case ServerType.Midas
-
+                ' A record from the Midas TCP service goes to TMSinQ for the device's parser; the service gets an ACK.
+                SyncLock TMSinQ
+                    TMSinQ.Enqueue(System.Text.Encoding.ASCII.GetString(inBytes, 0, BytesLen))
+                End SyncLock
+                ReDim Returned(0)
+                Returned(0) = CByte(Hex(6)) ' Ack '
         End Select
         Return Returned
 
@@ -1091,7 +1098,20 @@ Public Class GMtmsInt
 
     Private Sub processSerial()
         Dim ByteConverter As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding
-
+        ' Bytes wait in inTXT until an ETX ends a record; each record goes to TMSinQ for the device's parser.
+        Dim oldLen As Integer = If(inTXT Is Nothing, 0, inTXT.Length)
+        Dim newLen As Integer = serialPort.BytesToRead
+        ReDim Preserve inTXT(oldLen + newLen - 1)
+        serialPort.Read(inTXT, oldLen, newLen)
+        Dim inStr As String = ByteConverter.GetString(inTXT)
+        If inStr.LastIndexOf(ETXStr) < 0 Then Exit Sub
+        For Each rec As String In Split(inStr.Substring(0, inStr.LastIndexOf(ETXStr)), ETXStr)
+            SyncLock TMSinQ
+                TMSinQ.Enqueue(rec)
+            End SyncLock
+            If TMSdev.SendACKonMsg Then sendSerial(ByteConverter.GetBytes(ACKStr))
+        Next
+        inTXT = ByteConverter.GetBytes(inStr.Substring(inStr.LastIndexOf(ETXStr) + 1))
     End Sub
     Private Sub sendSerial(ByVal buf() As Byte)
         Dim bufLen As Integer
@@ -1290,7 +1310,7 @@ Public Class GMtmsInt
         Dim tHold As String
         Dim iCntr As Integer
         For iCntr = 0 To bytesRec - 1
-            tHold = Right("00" & Convert.ToString(inBytes(iCntr), 16), 2)
+            tHold = Strings.Right("00" & Convert.ToString(inBytes(iCntr), 16), 2)
             Select Case tHold
                 Case "01" : tHold = "<soh>"
                 Case "02" : tHold = "<stx>"
