@@ -35,17 +35,6 @@ Module Program
         If args.Length > 0 AndAlso args(0) = "--check" Then Return CheckLogin()
         Catalog.Init()
         Dim addrs As New List(Of IPAddress) From {IPAddress.Loopback}
-        ' Mono resolves this machine's own name to its non-loopback interface addresses, not to
-        ' /etc/hosts: with GM_SQL_LISTEN_HOST_ADDRESSES=1 the listener also takes connections there
-        ' (from this machine only: they are this machine's own addresses).
-        If Env("GM_SQL_LISTEN_HOST_ADDRESSES", "0") = "1" Then
-            For Each ni In NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-                If ni.OperationalStatus <> NetworkInformation.OperationalStatus.Up OrElse ni.NetworkInterfaceType = NetworkInformation.NetworkInterfaceType.Loopback Then Continue For
-                For Each ua In ni.GetIPProperties().UnicastAddresses
-                    If ua.Address.AddressFamily = AddressFamily.InterNetwork AndAlso Not IPAddress.IsLoopback(ua.Address) Then addrs.Add(ua.Address)
-                Next
-            Next
-        End If
         Dim threads As New List(Of Thread)
         For Each a In addrs
             Dim listener As New TcpListener(a, Port)
