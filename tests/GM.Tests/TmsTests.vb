@@ -437,49 +437,6 @@ Public Class TmsTcpTests
     End Sub
 End Class
 
-''' <summary>J18 on a Midas exchange over a serial line: a pty pair from socat stands in for the cable.</summary>
-Public Class TmsSerialTests
-    ' Mono's SerialPort.Open sets the DTR/RTS lines (TIOCMGET/TIOCMSET), which a pty refuses
-    ' ("Inappropriate ioctl for device"), so a socat pty cannot stand in for the port under Mono.
-    <Fact(Skip:="Mono cannot open a pty as a serial port (TIOCMSET); run with a serial line that accepts modem-line ioctls")>
-    Public Sub J18_MidasSerialCallRecordIsPosted()
-        Dim dir = Path.Combine(TestEnv.RunDir, "tms", "serial")
-        Directory.CreateDirectory(dir)
-        Dim ours = Path.Combine(dir, "ttyTMS")
-        Dim exch = Path.Combine(dir, "ttyEXCH")
-        Dim socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & ours & " pty,raw,echo=0,link=" & exch) With {.UseShellExecute = False})
-        Dim p As Process = Nothing
-        Try
-            Assert.True(WaitFor(Function() File.Exists(ours) AndAlso File.Exists(exch), 10))
-            Dim port = FreePort()
-            Prepare()
-            Configure(Midas.TMStype.Midas, Midas.ConnType.Serial, "", ours, port)
-            p = StartInterface(port)
-            ' CR record: start 14:22, room 101, 03:25, number 02155501, cost 001250 (hundredths).
-            Dim body = "CR1422 " & "101".PadRight(5) & " 0325 " & "02155501" & New String(" "c, 11) & "001250"
-            Using exchange As New FileStream(exch, FileMode.Open, FileAccess.ReadWrite)
-                Dim rec = Text.Encoding.ASCII.GetBytes(Chr(1) & Chr(2) & body & Chr(3) & vbCrLf)
-                exchange.Write(rec, 0, rec.Length)
-                exchange.Flush()
-                ' The device acknowledges each record.
-                Dim ack(0) As Byte
-                Dim got = exchange.ReadAsync(ack, 0, 1)
-                Assert.True(got.Wait(60000), "ACK from the interface")
-                Assert.Equal(6, CInt(ack(0)))
-            End Using
-            Assert.True(WaitFor(Function() Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '02155501'").Rows.Count > 0, 90), "call posted")
-            Dim it = Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows(0)
-            ' The device reads 001250 as 12.50 and the interface divides by the cost divisor (100)
-            ' again: 0.125 + 100 % = 0.25, raised to the minimum 2.00, plus 15 % VAT = 2.30.
-            Assert.Equal(2.3D, CDec(it("Rate")))
-            Assert.Equal("T101", it("ResNumber").ToString)
-        Finally
-            If p IsNot Nothing Then p.Kill()
-            socat.Kill()
-        End Try
-    End Sub
-End Class
-
 ''' <summary>J16: the settings screen saves what it shows, copies the bad-call account and department, and shows it again.</summary>
 Public Class TmsSettingsTests
     ''' <summary>Presses a button and answers every message box it raises with OK; returns their captions.</summary>
