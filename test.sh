@@ -16,7 +16,7 @@ export MONO_IOMAP=all DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
 # network namespace, where the services start on its loopback.
 dotnet build GM.sln -nologo -v q
 dotnet build stubs/SqlServer/SqlServer.vbproj -c Release -nologo -v q
-for p in stubs/eRes/eRes.vbproj stubs/In1/In1.vbproj stubs/In1hotel/In1Hotel.vbproj stubs/eReshotel/eResHotel.vbproj stubs/media/src/MediaStandIn.vbproj; do
+for p in stubs/eRes/eRes.vbproj stubs/In1/In1.vbproj stubs/hotelsetup/HotelSetup.vbproj stubs/media/src/MediaStandIn.vbproj; do
   dotnet build "$p" -nologo -v q
 done
 scripts/gm-netns bash -c 'scripts/smtp-start && stubs/SqlServer/start && xvfb-run -a dotnet test GM.sln --no-build -nologo'

@@ -10,9 +10,6 @@ Imports BRADEFEN
 ''' </summary>
 Public Class GMcommonTests
 
-    Private Shared ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Private Shared ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
-
     ''' <summary>A GM program's start: the window every GM program builds on, loading its databases.</summary>
     Private Class ProgramStart
         Inherits GMcommon.GMIIbase
@@ -21,64 +18,16 @@ Public Class GMcommonTests
         End Sub
     End Class
 
-    Private Shared ReadOnly Property RepoDir As String
-        Get
-            Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-            While Not File.Exists(Path.Combine(d.FullName, "stubs", "SqlServer", "start"))
-                d = d.Parent
-            End While
-            Return d.FullName
-        End Get
-    End Property
-
-    ''' <summary>This machine's name, as the settings stand-in writes it for the programs.</summary>
-    Private Shared ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
     ''' <summary>The hotel database of these tests; J11 makes it anew.</summary>
     Private Const HotelDb As String = "GMcommonA"
 
     Private Shared ReadOnly SlotKeys As String() = {"Server", "UserID", "SQLpass", "Type", "DBname", "Short", "Company"}
 
-    Private Shared Function Connection(ByVal db As String) As String
-        Dim b As New SqlConnectionStringBuilder
-        b.DataSource = ServerName
-        b.InitialCatalog = db
-        b.UserID = SaUser
-        b.Password = SaPassword
-        Return b.ConnectionString
-    End Function
-
-    Private Shared Sub RunScript(ByVal script As String)
-        Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("bash", """" & Path.Combine(RepoDir, script) & """") With {.UseShellExecute = False})
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New Exception(script & " failed")
-        End Using
-    End Sub
-
     ''' <summary>Starts the SQL Server stand-in (idempotent) and makes the hotel database when missing.</summary>
     Private Shared Sub StartStandIn()
-        RunScript(Path.Combine("stubs", "SqlServer", "start"))
-        _Settings.DBconnG2M(Connection("GM2master"))
-        If Scalar("GM2master", "SELECT COUNT(*) FROM sys.databases WHERE name = @p0", HotelDb) = 0 Then MakeHotelDb()
-    End Sub
-
-    ''' <summary>A new hotel database: its tables (db/parts) and no stored procedures.</summary>
-    Private Shared Sub MakeHotelDb()
-        SqlConnection.ClearAllPools()
-        If Scalar("GM2master", "SELECT COUNT(*) FROM sys.databases WHERE name = @p0", HotelDb) > 0 Then
-            Execute("GM2master", "DROP DATABASE [" & HotelDb & "]")
-        End If
-        Execute("GM2master", "CREATE DATABASE [" & HotelDb & "]")
-        For Each script In Directory.GetFiles(Path.Combine(RepoDir, "db", "parts"), "hotel-*.sql").OrderBy(Function(f) f)
-            For Each batch In Text.RegularExpressions.Regex.Split(File.ReadAllText(script), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
-                If batch.Trim() <> "" Then Execute(HotelDb, batch)
-            Next
-        Next
+        TestDb.StartStandIn()
+        _Settings.DBconnG2M(TestDb.Connection("GM2master"))
+        TestDb.MakeHotelDatabaseIfMissing(HotelDb)
     End Sub
 
     ''' <summary>
@@ -93,7 +42,7 @@ Public Class GMcommonTests
                 old("DBase" & slot & "\" & k) = GetSetting("GHM", "DBase" & slot, k, Nothing)
             Next
         Next
-        Dim values = {ServerName, SaUser, SaPassword, "SQL Server", HotelDb, "GMH", "Guest Manager Hotel"}
+        Dim values = {TestDb.ServerName, TestDb.SaUser, TestDb.SaPassword, "SQL Server", HotelDb, "GMH", "Guest Manager Hotel"}
         For i = 0 To SlotKeys.Length - 1
             SaveSetting("GHM", "DBase1", SlotKeys(i), values(i))
         Next
@@ -118,28 +67,8 @@ Public Class GMcommonTests
     End Sub
 
     Private Shared Function Scalar(ByVal db As String, ByVal sql As String, ByVal ParamArray values() As Object) As Integer
-        Using c As New SqlConnection(Connection(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return CInt(cmd.ExecuteScalar())
-            End Using
-        End Using
+        Return CInt(TestDb.Scalar(db, sql, values))
     End Function
-
-    Private Shared Sub Execute(ByVal db As String, ByVal sql As String, ByVal ParamArray values() As Object)
-        Using c As New SqlConnection(Connection(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 
     ''' <summary>
     ''' The error-mail options of the master database (MstOptions SendErrEmail and SendErrEmail1), as
@@ -147,11 +76,11 @@ Public Class GMcommonTests
     ''' </summary>
     Private Shared Sub SetErrorMailOptions(ByVal mailOn As Integer, ByVal toAddress As String, ByVal fromAddress As String, ByVal port As Integer,
                                            ByVal user As String, ByVal password As String, ByVal server As String)
-        Execute("GM2master", "DELETE FROM MstOptions WHERE ProcessName = @p0 OR ProcessName = @p1", "SendErrEmail", "SendErrEmail1")
+        TestDb.Execute("GM2master", "DELETE FROM MstOptions WHERE ProcessName = @p0 OR ProcessName = @p1", "SendErrEmail", "SendErrEmail1")
         If toAddress Is Nothing Then Return
-        Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxS1, AuxS2, AuxL2) VALUES (@p0, @p1, @p2, @p3, @p4)",
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxS1, AuxS2, AuxL2) VALUES (@p0, @p1, @p2, @p3, @p4)",
                 "SendErrEmail", mailOn, toAddress, fromAddress, port)
-        Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxS2, AuxS3) VALUES (@p0, @p1, @p2, @p3)",
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxS2, AuxS3) VALUES (@p0, @p1, @p2, @p3)",
                 "SendErrEmail1", user, password, server)
     End Sub
 
@@ -173,7 +102,7 @@ Public Class GMcommonTests
     End Function
 
     Private Shared Sub DeleteSecurityRows(ByVal dbName As String)
-        _Settings.DBconnG2M(Connection("GM2master"))
+        _Settings.DBconnG2M(TestDb.Connection("GM2master"))
         For Each s As security In SecurityList.Create()
             If s.DBname = dbName Then s.Delete()
         Next
@@ -254,15 +183,15 @@ Public Class GMcommonTests
     End Function
 
     Private Shared Sub Login(ByVal f As Form, ByVal password As String)
-        Ctl(Of TextBox)(f, "tbSQLserver").Text = ServerName
-        Ctl(Of TextBox)(f, "tbDBUserName").Text = SaUser
+        Ctl(Of TextBox)(f, "tbSQLserver").Text = TestDb.ServerName
+        Ctl(Of TextBox)(f, "tbDBUserName").Text = TestDb.SaUser
         Ctl(Of TextBox)(f, "tbDBpassword").Text = password
     End Sub
 
     <Fact>
     Public Sub J11_FirstStartCreatesProceduresAndTheDatabaseList_SecondStartFindsThemCurrent()
         StartStandIn()
-        MakeHotelDb()
+        TestDb.MakeDatabase(HotelDb, TestDb.HotelScripts)
         DeleteSecurityRows(HotelDb)
         Assert.Equal(0, Scalar(HotelDb, "SELECT COUNT(*) FROM INFORMATION_SCHEMA.ROUTINES"))
         WithHotelSettings(
@@ -312,7 +241,7 @@ Public Class GMcommonTests
             Sub()
                 Using f As New GMcommon.DBsetup
                     f.Show()
-                    Login(f, SaPassword)
+                    Login(f, TestDb.SaPassword)
                     Click(f, "btnTest")
                     Assert.Equal("Connected", Ctl(Of Label)(f, "lblStatus").Text)
                     ' On a first setup Add DB is offered once the master connection has been saved.
@@ -337,7 +266,7 @@ Public Class GMcommonTests
                     row.DefaultDB = True
                     ' A row saved elsewhere meanwhile, and so not on this screen.
                     Dim gone = security.Create(0)
-                    gone.Active = "Y" : gone.DBname = "GMgone" : gone.SQLserver = ServerName : gone.Password = SaPassword
+                    gone.Active = "Y" : gone.DBname = "GMgone" : gone.SQLserver = TestDb.ServerName : gone.Password = TestDb.SaPassword
                     gone.TimeToRun = Now
                     Assert.True(gone.Save())
                     Assert.Equal(1, SecurityRows("GMgone"))
@@ -361,7 +290,7 @@ Public Class GMcommonTests
             Sub()
                 Using f As New GMcommon.DBsetup
                     f.Show()
-                    Login(f, SaPassword & "-wrong")
+                    Login(f, TestDb.SaPassword & "-wrong")
                     Click(f, "btnTest")
                     Dim status = Ctl(Of Label)(f, "lblStatus")
                     Assert.Equal("NOT Connected", status.Text)

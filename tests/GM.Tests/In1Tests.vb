@@ -6,44 +6,27 @@ Imports System.Xml
 ''' J2 and J3: GMin1sol's timer uploads availability changes to the In1 channel and turns the bookings
 ''' it fetches into reservations, against the SQL Server stand-in (stubs/SqlServer), the In1 stand-in
 ''' (stubs/In1, on its default port 8443) and the hotel and channel settings of the In1 hotel set-up
-''' stand-in (stubs/In1hotel), each started by its script as the README does. Each test opens the
+''' stand-in (stubs/hotelsetup, for In1), each started by its script as the README does. Each test opens the
 ''' program's window (its Load: the GM start and the channel checks), then fires the window's timer,
 ''' whose tick does the work. Bookings are queued in the In1 stand-in's inbox from the example booking
 ''' In1/Booking-IN1-1001.xml; what a test adds to the hotel database it removes again.
 ''' </summary>
 Public Class In1Tests
 
-    Private Shared ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Private Shared ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
     Private Shared ReadOnly HotelDb As String = If(Environment.GetEnvironmentVariable("GM_HOTEL_DB"), "GMhotel")
-    ''' <summary>The In1 channel's Config DBid as stubs/In1hotel/setup writes it.</summary>
+    ''' <summary>The In1 channel's Config DBid as stubs/hotelsetup/setup In1 writes it.</summary>
     Private Shared ReadOnly DBid As Integer = CInt(If(Environment.GetEnvironmentVariable("IN1_DBID"), "2"))
     ''' <summary>The error numbers of the rejections, with the OTA code texts the tests give them where BririRoRes has none.</summary>
     Private Shared ReadOnly Rejections As New Dictionary(Of Integer, String) From {
         {94, "Booking already imported"}, {104, "No room could be assigned"}, {116, "Unknown room type"}, {254, "Reservation date has passed"}}
 
     Private Shared prepared As Boolean = False
-    Private Shared repoRoot As String
 
     Private Shared ReadOnly Property In1Dir As String
         Get
             Return Path.Combine(RunDir, "in1")
         End Get
     End Property
-
-    Private Shared ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
-    Private Shared Sub RunScript(ByVal script As String)
-        Using p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(repoRoot, script) & """") With {.UseShellExecute = False})
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New Exception(script & " failed")
-        End Using
-    End Sub
 
     ''' <summary>
     ''' Starts the SQL Server and In1 stand-ins, writes the GHM\DBase1 slot and the In1 hotel and channel
@@ -53,18 +36,13 @@ Public Class In1Tests
     ''' </summary>
     Private Shared Sub Prepare()
         If prepared Then Return
-        Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-        While Not File.Exists(Path.Combine(d.FullName, "stubs", "In1hotel", "setup"))
-            d = d.Parent
-        End While
-        repoRoot = d.FullName
-        RunScript("stubs/SqlServer/start")
-        RunScript("stubs/In1/start")
-        RunScript("stubs/GHMsettings/set")
-        RunScript("stubs/In1hotel/setup")
+        TestDb.RunScript("stubs/SqlServer/start")
+        TestDb.RunScript("stubs/In1/start")
+        TestDb.RunScript("stubs/GHMsettings/set")
+        TestDb.RunScript("stubs/hotelsetup/setup", "In1")
         For Each r In Rejections
-            If CInt(Scalar("BririRoRes", "SELECT COUNT(*) FROM OTAcode WHERE CodeType = @p0 AND CodeValue = @p1", "ERR", r.Key.ToString)) = 0 Then
-                Exec("BririRoRes", "INSERT INTO OTAcode (CodeName, CodeType, CodeValue, Definition) VALUES (@p0, @p1, @p2, '')", r.Value, "ERR", r.Key.ToString)
+            If CInt(TestDb.Scalar("BririRoRes", "SELECT COUNT(*) FROM OTAcode WHERE CodeType = @p0 AND CodeValue = @p1", "ERR", r.Key.ToString)) = 0 Then
+                TestDb.Execute("BririRoRes", "INSERT INTO OTAcode (CodeName, CodeType, CodeValue, Definition) VALUES (@p0, @p1, @p2, '')", r.Value, "ERR", r.Key.ToString)
             End If
         Next
         If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("temp")) Then
@@ -75,56 +53,17 @@ Public Class In1Tests
     End Sub
 
 #Region "Database"
-    Private Shared Function Connect(ByVal db As String) As SqlConnection
-        Dim b As New SqlConnectionStringBuilder
-        b.DataSource = ServerName
-        b.InitialCatalog = db
-        b.UserID = SaUser
-        b.Password = SaPassword
-        Dim c As New SqlConnection(b.ConnectionString)
-        c.Open()
-        Return c
-    End Function
-
-    Private Shared Function Command(ByVal c As SqlConnection, ByVal sql As String, ByVal values() As Object) As SqlCommand
-        Dim cmd As New SqlCommand(sql, c)
-        For i As Integer = 0 To values.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, values(i))
-        Next
-        Return cmd
-    End Function
-
-    Private Shared Function Scalar(ByVal db As String, ByVal sql As String, ByVal ParamArray values() As Object) As Object
-        Using c = Connect(db), cmd = Command(c, sql, values)
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Sub Exec(ByVal db As String, ByVal sql As String, ByVal ParamArray values() As Object)
-        Using c = Connect(db), cmd = Command(c, sql, values)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Shared Function Rows(ByVal db As String, ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
-        Using c = Connect(db), cmd = Command(c, sql, values)
-            Dim t As New DataTable
-            t.Load(cmd.ExecuteReader())
-            Return t
-        End Using
-    End Function
-
     Private Shared Function BusDate() As Date
-        Return CDate(Scalar(HotelDb, "SELECT AuxDate1 FROM Options WHERE ProcessName = @p0", "BusDate")).Date
+        Return CDate(TestDb.Scalar(HotelDb, "SELECT AuxDate1 FROM Options WHERE ProcessName = @p0", "BusDate")).Date
     End Function
 
     ''' <summary>The RecType texts the interface logged in the hotel's eResLog for an In1 booking.</summary>
     Private Shared Function LogFor(ByVal bookingId As String) As List(Of String)
-        Return Rows(HotelDb, "SELECT RecType FROM eResLog WHERE eResNo = @p0 ORDER BY Unqid", bookingId).Rows.Cast(Of DataRow).Select(Function(r) r("RecType").ToString).ToList()
+        Return TestDb.Rows(HotelDb, "SELECT RecType FROM eResLog WHERE eResNo = @p0 ORDER BY Unqid", bookingId).Rows.Cast(Of DataRow).Select(Function(r) r("RecType").ToString).ToList()
     End Function
 
     Private Shared Function ReservationsFor(ByVal bookingId As String) As DataTable
-        Return Rows(HotelDb, "SELECT * FROM Reservation WHERE AltType = @p0 AND AltKey = @p1", "In1", bookingId)
+        Return TestDb.Rows(HotelDb, "SELECT * FROM Reservation WHERE AltType = @p0 AND AltKey = @p1", "In1", bookingId)
     End Function
 
     ''' <summary>Removes what an import of these bookings left in the hotel database.</summary>
@@ -132,16 +71,16 @@ Public Class In1Tests
         For Each id In bookingIds
             For Each res As DataRow In ReservationsFor(id).Rows
                 Dim resNo = res("ResNumber").ToString
-                For Each g As DataRow In Rows(HotelDb, "SELECT Addid FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo).Rows
-                    Exec(HotelDb, "DELETE FROM MoreGuest WHERE Addid = @p0", g("Addid"))
-                    Exec(HotelDb, "DELETE FROM Guest WHERE AddID = @p0", g("Addid"))
+                For Each g As DataRow In TestDb.Rows(HotelDb, "SELECT Addid FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo).Rows
+                    TestDb.Execute(HotelDb, "DELETE FROM MoreGuest WHERE Addid = @p0", g("Addid"))
+                    TestDb.Execute(HotelDb, "DELETE FROM Guest WHERE AddID = @p0", g("Addid"))
                 Next
-                Exec(HotelDb, "DELETE FROM RatePerDayAccom WHERE ResNo = @p0", resNo)
-                Exec(HotelDb, "DELETE FROM Payment WHERE ResNumber = @p0", resNo)
-                Exec(HotelDb, "DELETE FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo)
-                Exec(HotelDb, "DELETE FROM Reservation WHERE ResNumber = @p0", resNo)
+                TestDb.Execute(HotelDb, "DELETE FROM RatePerDayAccom WHERE ResNo = @p0", resNo)
+                TestDb.Execute(HotelDb, "DELETE FROM Payment WHERE ResNumber = @p0", resNo)
+                TestDb.Execute(HotelDb, "DELETE FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo)
+                TestDb.Execute(HotelDb, "DELETE FROM Reservation WHERE ResNumber = @p0", resNo)
             Next
-            Exec(HotelDb, "DELETE FROM eResLog WHERE eResNo = @p0", id)
+            TestDb.Execute(HotelDb, "DELETE FROM eResLog WHERE eResNo = @p0", id)
             Dim waiting = Path.Combine(In1Dir, "inbox", id & ".xml")
             If File.Exists(waiting) Then File.Delete(waiting)
         Next
@@ -234,12 +173,12 @@ Public Class In1Tests
                 Dim day0 = BusDate()
                 Try
                     For i As Integer = 1 To 6
-                        Exec(HotelDb, "INSERT INTO RoomStatus (RoomName, StatusID, StatusName, AllotUnqID, StartDate, EndDate) VALUES (@p0, @p1, @p2, 0, @p3, @p4)",
+                        TestDb.Execute(HotelDb, "INSERT INTO RoomStatus (RoomName, StatusID, StatusName, AllotUnqID, StartDate, EndDate) VALUES (@p0, @p1, @p2, 0, @p3, @p4)",
                              room, 9000 + i, "In1 test", day0.AddDays(300 + 10 * i), day0.AddDays(301 + 10 * i))
                     Next
                     Tick(f)
                     Dim sent = AvailabilityUploads().Except(before).ToList()
-                    Dim ranges = CInt(Scalar("BririRoRes", "SELECT COUNT(*) FROM AvailabilitySumm WHERE DBid = @p0", DBid))
+                    Dim ranges = CInt(TestDb.Scalar("BririRoRes", "SELECT COUNT(*) FROM AvailabilitySumm WHERE DBid = @p0", DBid))
                     Assert.True(ranges > 10, "more than one page of ranges: " & ranges)
                     Assert.Equal((ranges + 9) \ 10, sent.Count)
                     Dim inventories As Integer = 0
@@ -266,19 +205,19 @@ Public Class In1Tests
                     Dim dayBefore = dbl.Single(Function(x) x.Control.Attribute("End").Value = outDay.AddDays(-1).ToString("yyyy-MM-dd"))
                     Assert.Equal(dayBefore.Count - 1, outRange.Count)
                     Assert.NotEqual(snapshot, File.ReadAllBytes(SnapshotFile()))
-                    Assert.Contains("Availability successfuly sent.", Rows(HotelDb, "SELECT RecType FROM eResLog WHERE UpdateTime >= @p0", Now.AddMinutes(-2)).Rows.Cast(Of DataRow).Select(Function(r) r("RecType").ToString))
+                    Assert.Contains("Availability successfuly sent.", TestDb.Rows(HotelDb, "SELECT RecType FROM eResLog WHERE UpdateTime >= @p0", Now.AddMinutes(-2)).Rows.Cast(Of DataRow).Select(Function(r) r("RecType").ToString))
 
                     ' Nothing changed since: nothing is sent, and only the check time moves.
                     Dim uploads = AvailabilityUploads().Count
-                    Dim lastFull = CDate(Scalar("BririRoRes", "SELECT LastFullUpdate FROM [Config] WHERE DBid = @p0", DBid))
-                    Dim lastCheck = CDate(Scalar("BririRoRes", "SELECT LastAvailCheck FROM [Config] WHERE DBid = @p0", DBid))
+                    Dim lastFull = CDate(TestDb.Scalar("BririRoRes", "SELECT LastFullUpdate FROM [Config] WHERE DBid = @p0", DBid))
+                    Dim lastCheck = CDate(TestDb.Scalar("BririRoRes", "SELECT LastAvailCheck FROM [Config] WHERE DBid = @p0", DBid))
                     Threading.Thread.Sleep(1100)
                     Tick(f)
                     Assert.Equal(uploads, AvailabilityUploads().Count)
-                    Assert.Equal(lastFull, CDate(Scalar("BririRoRes", "SELECT LastFullUpdate FROM [Config] WHERE DBid = @p0", DBid)))
-                    Assert.True(CDate(Scalar("BririRoRes", "SELECT LastAvailCheck FROM [Config] WHERE DBid = @p0", DBid)) > lastCheck)
+                    Assert.Equal(lastFull, CDate(TestDb.Scalar("BririRoRes", "SELECT LastFullUpdate FROM [Config] WHERE DBid = @p0", DBid)))
+                    Assert.True(CDate(TestDb.Scalar("BririRoRes", "SELECT LastAvailCheck FROM [Config] WHERE DBid = @p0", DBid)) > lastCheck)
                 Finally
-                    Exec(HotelDb, "DELETE FROM RoomStatus WHERE RoomName = @p0 AND StatusName = @p1", room, "In1 test")
+                    TestDb.Execute(HotelDb, "DELETE FROM RoomStatus WHERE RoomName = @p0 AND StatusName = @p1", room, "In1 test")
                 End Try
             End Sub)
     End Sub
@@ -309,7 +248,7 @@ Public Class In1Tests
                     Assert.StartsWith("Bed and breakfast", r("SpecialInstructions").ToString)
                     Assert.Contains("Late arrival", r("SpecialInstructions").ToString)
 
-                    Dim gro = Rows(HotelDb, "SELECT * FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo)
+                    Dim gro = TestDb.Rows(HotelDb, "SELECT * FROM GuestRoomOccupation WHERE ResNumber = @p0", resNo)
                     Assert.Equal(1, gro.Rows.Count)
                     Assert.Equal("DBL", gro.Rows(0)("RoomType").ToString)
                     Assert.Contains(gro.Rows(0)("RoomName").ToString, {"101", "102", "103"})
@@ -317,25 +256,25 @@ Public Class In1Tests
                     Assert.Equal(60D, CDec(gro.Rows(0)("Rate1")))
                     Assert.Equal("In1", gro.Rows(0)("RoomRateDesc").ToString)
 
-                    Dim rates = Rows(HotelDb, "SELECT PostDate, Rate FROM RatePerDayAccom WHERE ResNo = @p0 ORDER BY PostDate", resNo)
+                    Dim rates = TestDb.Rows(HotelDb, "SELECT PostDate, Rate FROM RatePerDayAccom WHERE ResNo = @p0 ORDER BY PostDate", resNo)
                     Assert.Equal({CInt(arrival.ToString("yyyyMMdd")), CInt(arrival.AddDays(1).ToString("yyyyMMdd"))}, rates.Rows.Cast(Of DataRow).Select(Function(x) CInt(x("PostDate"))).ToArray())
                     Assert.All(rates.Rows.Cast(Of DataRow), Sub(x) Assert.Equal(120D, CDec(x("Rate"))))
 
-                    Dim guest = Rows(HotelDb, "SELECT g.Surname, g.Initials, g.GuestHomeAddress3, m.Email, m.TelCell FROM Guest g, MoreGuest m WHERE g.AddID = @p0 AND m.Addid = g.AddID", gro.Rows(0)("Addid"))
+                    Dim guest = TestDb.Rows(HotelDb, "SELECT g.Surname, g.Initials, g.GuestHomeAddress3, m.Email, m.TelCell FROM Guest g, MoreGuest m WHERE g.AddID = @p0 AND m.Addid = g.AddID", gro.Rows(0)("Addid"))
                     Assert.Equal("SMITH", guest.Rows(0)("Surname").ToString)
                     Assert.Equal("ANNA", guest.Rows(0)("Initials").ToString)
                     Assert.Equal("Cape Town", guest.Rows(0)("GuestHomeAddress3").ToString)
                     Assert.Equal("anna.smith@mail.example", guest.Rows(0)("Email").ToString)
                     Assert.Equal("082 555 0102", guest.Rows(0)("TelCell").ToString)
 
-                    Dim pay = Rows(HotelDb, "SELECT Amount, Comment, PayMemo, PaymentTypeName FROM Payment WHERE ResNumber = @p0", resNo)
+                    Dim pay = TestDb.Rows(HotelDb, "SELECT Amount, Comment, PayMemo, PaymentTypeName FROM Payment WHERE ResNumber = @p0", resNo)
                     Assert.Equal(1, pay.Rows.Count)
                     Assert.Equal(50D, CDec(pay.Rows(0)("Amount")))
                     Assert.Equal("Deposit Received", pay.Rows(0)("Comment").ToString)
                     Assert.Equal("Web deposit", pay.Rows(0)("PayMemo").ToString)
 
                     Assert.Equal({"New reservation from In1"}, LogFor(id).ToArray())
-                    Assert.Equal(resNo, Scalar(HotelDb, "SELECT ResNo FROM eResLog WHERE eResNo = @p0", id).ToString)
+                    Assert.Equal(resNo, TestDb.Scalar(HotelDb, "SELECT ResNo FROM eResLog WHERE eResNo = @p0", id).ToString)
                     Assert.True(File.Exists(Path.Combine(In1Dir, "done", id & ".xml")), "the booking was fetched")
                 Finally
                     RemoveBookings(id)
@@ -353,7 +292,7 @@ Public Class In1Tests
                     Tick(f)
                     Dim res = ReservationsFor(id)
                     Assert.Equal(1, res.Rows.Count)
-                    Assert.Equal("DBL", Scalar(HotelDb, "SELECT RoomType FROM GuestRoomOccupation WHERE ResNumber = @p0", res.Rows(0)("ResNumber")).ToString)
+                    Assert.Equal("DBL", TestDb.Scalar(HotelDb, "SELECT RoomType FROM GuestRoomOccupation WHERE ResNumber = @p0", res.Rows(0)("ResNumber")).ToString)
                 Finally
                     RemoveBookings(id)
                 End Try

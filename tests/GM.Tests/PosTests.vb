@@ -10,87 +10,18 @@ Imports System.Text
 ''' master's POS option rows (POSsetings, POSdb, POSrevenue).
 ''' </summary>
 Public NotInheritable Class PosHotel
-    Public Shared ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Public Shared ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
     Public Const HotelA As String = "GMposA"
     Public Const HotelB As String = "GMposB"
     Public Shared ReadOnly Departments As String() = {"POSbreakfast", "POSlunch", "POSdinner", "POSbar", "POStips"}
-
-    ''' <summary>This machine's name, with the stand-in's port when not 1433.</summary>
-    Public Shared ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
-    Public Shared ReadOnly Property RepoRoot As String
-        Get
-            Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-            While Not File.Exists(Path.Combine(d.FullName, "stubs", "SqlServer", "start"))
-                d = d.Parent
-            End While
-            Return d.FullName
-        End Get
-    End Property
-
-    Public Shared Function Conn(ByVal db As String) As String
-        Dim b As New SqlConnectionStringBuilder
-        b.DataSource = ServerName
-        b.InitialCatalog = db
-        b.UserID = SaUser
-        b.Password = SaPassword
-        Return b.ConnectionString
-    End Function
-
-    Public Shared Sub Exec(ByVal db As String, ByVal sql As String, ParamArray ByVal values() As Object)
-        Using c As New SqlConnection(Conn(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Public Shared Function Rows(ByVal db As String, ByVal sql As String, ParamArray ByVal values() As Object) As DataTable
-        Using c As New SqlConnection(Conn(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Dim dt As New DataTable
-                Using r = cmd.ExecuteReader()
-                    dt.Load(r)
-                End Using
-                Return dt
-            End Using
-        End Using
-    End Function
 
     Private Shared ready As Boolean = False
 
     ''' <summary>Starts the stand-in (idempotent) and makes both hotel databases, once per run.</summary>
     Public Shared Sub Prepare()
         If ready Then Return
-        Using p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(RepoRoot, "stubs", "SqlServer", "start") & """") With {.UseShellExecute = False})
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New Exception("stubs/SqlServer/start failed")
-        End Using
+        TestDb.StartStandIn()
         For Each db In {HotelA, HotelB}
-            If Rows("master", "SELECT DB_ID(@p0)", db).Rows(0)(0) Is DBNull.Value Then
-                Exec("master", "CREATE DATABASE [" & db & "]")
-                ' The hotel tables, batch by batch as sqlcmd runs them.
-                For Each part In {"hotel-AM.sql", "hotel-NZ.sql"}
-                    Dim text = File.ReadAllText(Path.Combine(RepoRoot, "db", "parts", part))
-                    For Each batch In RegularExpressions.Regex.Split(text, "^\s*GO\s*$", RegularExpressions.RegexOptions.Multiline)
-                        If batch.Trim() <> "" Then Exec(db, batch)
-                    Next
-                Next
-            End If
+            TestDb.MakeHotelDatabaseIfMissing(db)
         Next
         ready = True
     End Sub
@@ -98,20 +29,20 @@ Public NotInheritable Class PosHotel
     ''' <summary>GMposA: the POS departments, room P101 with SMITH and JONES checked in, and room P102 empty.</summary>
     Public Shared Sub SeedHotelA()
         For Each d In Departments
-            Exec(HotelA, "DELETE FROM Department WHERE DeptName = @p0", d)
-            Exec(HotelA, "INSERT INTO Department (DeptName, DebitCredit, GuestDeptYN, Inactive, InclExcl, VAT, DeptFranch, NonRevenue, GLcode, ConfYN, DeptGroup, BudgetYN) VALUES (@p0, 'D', 'Y', 'N', 'I', 14, 0, 'N', @p1, 'N', 'POS', 'N')", d, "GL-" & d)
+            TestDb.Execute(HotelA, "DELETE FROM Department WHERE DeptName = @p0", d)
+            TestDb.Execute(HotelA, "INSERT INTO Department (DeptName, DebitCredit, GuestDeptYN, Inactive, InclExcl, VAT, DeptFranch, NonRevenue, GLcode, ConfYN, DeptGroup, BudgetYN) VALUES (@p0, 'D', 'Y', 'N', 'I', 14, 0, 'N', @p1, 'N', 'POS', 'N')", d, "GL-" & d)
         Next
-        Exec(HotelA, "DELETE FROM GuestRoomOccupation WHERE RoomName IN ('P101', 'P102')")
-        Exec(HotelA, "DELETE FROM Room WHERE RoomName IN ('P101', 'P102')")
-        Exec(HotelA, "DELETE FROM Guest WHERE Surname IN ('SMITH', 'JONES')")
+        TestDb.Execute(HotelA, "DELETE FROM GuestRoomOccupation WHERE RoomName IN ('P101', 'P102')")
+        TestDb.Execute(HotelA, "DELETE FROM Room WHERE RoomName IN ('P101', 'P102')")
+        TestDb.Execute(HotelA, "DELETE FROM Guest WHERE Surname IN ('SMITH', 'JONES')")
         For Each r In {"P101", "P102"}
-            Exec(HotelA, "INSERT INTO Room (RoomName, NonGuestYN, Inactive) VALUES (@p0, 'N', 'N')", r)
+            TestDb.Execute(HotelA, "INSERT INTO Room (RoomName, NonGuestYN, Inactive) VALUES (@p0, 'N', 'N')", r)
         Next
         Dim guestNo = 1
         For Each g In {"SMITH", "JONES"}
-            Exec(HotelA, "INSERT INTO Guest (Surname, Title, Initials) VALUES (@p0, 'Mr', 'J')", g)
-            Dim addid = CInt(Rows(HotelA, "SELECT MAX(AddID) FROM Guest WHERE Surname = @p0", g).Rows(0)(0))
-            Exec(HotelA, "INSERT INTO GuestRoomOccupation (Guestno, ResNumber, ActiveYN, Addid, RoomName, RoomRateType, RoomRateDesc, RAunqid, ArrivalDate, DepartureDate) VALUES (@p0, 'R9001', 'Y', @p1, 'P101', 'BB', 'Bed and breakfast', 7, @p2, @p3)", guestNo, addid, Today, Today.AddDays(2))
+            TestDb.Execute(HotelA, "INSERT INTO Guest (Surname, Title, Initials) VALUES (@p0, 'Mr', 'J')", g)
+            Dim addid = CInt(TestDb.Rows(HotelA, "SELECT MAX(AddID) FROM Guest WHERE Surname = @p0", g).Rows(0)(0))
+            TestDb.Execute(HotelA, "INSERT INTO GuestRoomOccupation (Guestno, ResNumber, ActiveYN, Addid, RoomName, RoomRateType, RoomRateDesc, RAunqid, ArrivalDate, DepartureDate) VALUES (@p0, 'R9001', 'Y', @p1, 'P101', 'BB', 'Bed and breakfast', 7, @p2, @p3)", guestNo, addid, Today, Today.AddDays(2))
             guestNo += 1
         Next
     End Sub
@@ -121,14 +52,14 @@ Public NotInheritable Class PosHotel
     ''' per hotel (GMposA active) and the 12 POSrevenue slots of revenue centre BAR.
     ''' </summary>
     Public Shared Sub SeedSettings(ByVal socket As Integer, ByVal bActive As Boolean, ByVal slots As IEnumerable(Of (sales As Integer, slot As Integer, dept As String, startMin As Integer, endMin As Integer)))
-        Exec("GM2master", "DELETE FROM MstOptions WHERE ProcessName IN ('POSsetings', 'POSdb', 'POSrevenue')")
-        Exec("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxS1, AuxS2, AuxS3) VALUES ('POSsetings', @p0, 'No', 'No', 'POStips')", socket)
-        Exec("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxL2, AuxS1, AuxS2, AuxS3) VALUES ('POSdb', 1, 1, @p0, @p1, 'POS Hotel A')", HotelA, Conn(HotelA))
-        Exec("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxL2, AuxS1, AuxS2, AuxS3) VALUES ('POSdb', 2, @p0, @p1, @p2, 'POS Hotel B')", If(bActive, 1, 0), HotelB, Conn(HotelB))
+        TestDb.Execute("GM2master", "DELETE FROM MstOptions WHERE ProcessName IN ('POSsetings', 'POSdb', 'POSrevenue')")
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxS1, AuxS2, AuxS3) VALUES ('POSsetings', @p0, 'No', 'No', 'POStips')", socket)
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxL2, AuxS1, AuxS2, AuxS3) VALUES ('POSdb', 1, 1, @p0, @p1, 'POS Hotel A')", HotelA, TestDb.Connection(HotelA))
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxL1, AuxL2, AuxS1, AuxS2, AuxS3) VALUES ('POSdb', 2, @p0, @p1, @p2, 'POS Hotel B')", If(bActive, 1, 0), HotelB, TestDb.Connection(HotelB))
         If slots Is Nothing Then Return
         Dim day = New DateTime(2099, 12, 31)
         For Each s In slots
-            Exec("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxL1, AuxL2, AuxS2, AuxD1, AuxD2) VALUES ('POSrevenue', 'BAR', @p0, @p1, @p2, @p3, @p4)",
+            TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxL1, AuxL2, AuxS2, AuxD1, AuxD2) VALUES ('POSrevenue', 'BAR', @p0, @p1, @p2, @p3, @p4)",
                  s.sales, s.slot, s.dept, day.AddMinutes(s.startMin Mod 1440), day.AddMinutes(s.endMin Mod 1440))
         Next
     End Sub
@@ -138,7 +69,7 @@ Public NotInheritable Class PosHotel
         Dim keyDir = Path.Combine(registryRoot, "CurrentUser", "software", "vb and vba program settings", "ghm", "dbase" & slot)
         Directory.CreateDirectory(keyDir)
         Dim doc As New System.Xml.Linq.XElement("values")
-        For Each kv In {("Server", ServerName), ("UserID", SaUser), ("SQLpass", SaPassword), ("Type", "SQL Server"), ("DBname", db), ("Short", db), ("Company", company)}
+        For Each kv In {("Server", TestDb.ServerName), ("UserID", TestDb.SaUser), ("SQLpass", TestDb.SaPassword), ("Type", "SQL Server"), ("DBname", db), ("Short", db), ("Company", company)}
             doc.Add(New System.Xml.Linq.XElement("value", New System.Xml.Linq.XAttribute("name", kv.Item1), New System.Xml.Linq.XAttribute("type", "string"), kv.Item2))
         Next
         doc.Save(Path.Combine(keyDir, "values.xml"))
@@ -154,7 +85,7 @@ Public NotInheritable Class PosHotel
                 old(s & k) = GetSetting("GHM", "DBase" & s, k, Nothing)
             Next
         Next
-        Dim vals = Function(db As String, company As String) New String() {ServerName, SaUser, SaPassword, "SQL Server", db, db, company}
+        Dim vals = Function(db As String, company As String) New String() {TestDb.ServerName, TestDb.SaUser, TestDb.SaPassword, "SQL Server", db, db, company}
         For Each s In {(1, vals(HotelA, "POS Hotel A")), (2, vals(HotelB, "POS Hotel B"))}
             For i = 0 To SlotKeys.Length - 1
                 SaveSetting("GHM", "DBase" & s.Item1, SlotKeys(i), s.Item2(i))
@@ -206,13 +137,6 @@ Public NotInheritable Class PosHotel
         Return seen
     End Function
 
-    Public Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
 End Class
 
 ''' <summary>
@@ -231,7 +155,7 @@ Public Class PosInterfaceFixture
     Public Sub New()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
-        Port = PosHotel.FreePort()
+        Port = FreePort()
         Dim nowMin = Now.Hour * 60 + Now.Minute
         ' Food: three named slots, the second holds now. Bev: only its first slot is named.
         ' Spare1: its first slot is unnamed, so the centre's very first slot is used.
@@ -329,7 +253,7 @@ Public Class PosInterfaceTests
         Assert.Equal({"Success", "BAR", trans}, reply.Take(3).ToArray())
         Dim guid_ = reply(3)
 
-        Dim its = PosHotel.Rows(PosHotel.HotelA, "SELECT DeptName, Rate, ITtype, ResNumber, GuestNo, RoomName, RoomRateType, RAunqid FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans)
+        Dim its = TestDb.Rows(PosHotel.HotelA, "SELECT DeptName, Rate, ITtype, ResNumber, GuestNo, RoomName, RoomRateType, RAunqid FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans)
         Dim byDept = its.Rows.Cast(Of DataRow)().ToDictionary(Function(r) r("DeptName").ToString(), Function(r) CDec(r("Rate")))
         Assert.Equal(4, its.Rows.Count)
         Assert.Equal(15D, byDept("POSlunch"))      ' the Food slot that holds now
@@ -346,8 +270,8 @@ Public Class PosInterfaceTests
         Next
 
         Dim sel = "SELECT POSid, TransID, Guid, Tips, DeptTips, Sales1, DeptS1, Sales2, DeptS2, Sales3, DeptS3, Sales4, Room, ResNumber, GuestNo, RawMess FROM {0} WHERE TransID = @p0"
-        Dim pt = PosHotel.Rows(PosHotel.HotelA, String.Format(sel, "POStrans"), trans)
-        Dim mpt = PosHotel.Rows("GM2master", String.Format(sel, "MstPOStrans") & " AND DBname = @p1", trans, PosHotel.HotelA)
+        Dim pt = TestDb.Rows(PosHotel.HotelA, String.Format(sel, "POStrans"), trans)
+        Dim mpt = TestDb.Rows("GM2master", String.Format(sel, "MstPOStrans") & " AND DBname = @p1", trans, PosHotel.HotelA)
         For Each t In {pt, mpt}
             Assert.Equal(1, t.Rows.Count)
             Dim r = t.Rows(0)
@@ -374,7 +298,7 @@ Public Class PosInterfaceTests
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim reply = pos.Send("PP01~POST~P101~JONES~BAR~" & trans & "~800~0~0~0~800~0~0~0~0~0~0~0~0~500")
         Assert.StartsWith("Success~BAR~" & trans & "~", reply)
-        Dim its = PosHotel.Rows(PosHotel.HotelA, "SELECT DeptName, Rate, GuestNo FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans)
+        Dim its = TestDb.Rows(PosHotel.HotelA, "SELECT DeptName, Rate, GuestNo FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans)
         Assert.Equal(1, its.Rows.Count)
         Assert.Equal("POSbar", its.Rows(0)("DeptName").ToString())
         Assert.Equal(2, CInt(its.Rows(0)("GuestNo")))
@@ -384,8 +308,8 @@ Public Class PosInterfaceTests
     Public Sub J5_PostForAGuestNotInTheRoomIsRejectedAndWritesNothing()
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Assert.Equal("Fail~BAR~" & trans & "~INVALID ROOM 1", pos.Send("POS1~POST~P102~SMITH~BAR~" & trans & "~1500~1500~0~0~0~0~0~0~0~0~0~0~0~0"))
-        Assert.Equal(0, PosHotel.Rows(PosHotel.HotelA, "SELECT * FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans).Rows.Count)
-        Assert.Equal(0, PosHotel.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
+        Assert.Equal(0, TestDb.Rows(PosHotel.HotelA, "SELECT * FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans).Rows.Count)
+        Assert.Equal(0, TestDb.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
     End Sub
 
     <Fact>
@@ -396,7 +320,7 @@ Public Class PosInterfaceTests
         ' Too few fields: with six or more, POSid and TransNo are echoed.
         Assert.Equal("Fail~BAR~" & trans & "~INVALID FORMAT", pos.Send("POS1~POST~P101~SMITH~BAR~" & trans & "~1500"))
         Assert.Equal("Fail~POST~INVALID ROOM 1", pos.Send("POS1~POST~P101~SMITH"))
-        Assert.Equal(0, PosHotel.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
+        Assert.Equal(0, TestDb.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
     End Sub
 End Class
 
@@ -433,7 +357,7 @@ Public Class PosTestModeTests
     Public Sub J5_TestModeAnswersFromItsBuiltInNamesAndOnlyWritesTheTestFile()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
-        Dim port = PosHotel.FreePort()
+        Dim port = FreePort()
         PosHotel.SeedSettings(port, False, Nothing)
         Dim testFile = Path.Combine(Path.GetTempPath(), "GMposTEST.txt")
         PosHotel.WithHotelSlots(
@@ -458,7 +382,7 @@ Public Class PosTestModeTests
                     Assert.Contains("Trans ID    :[" & trans & "]", added)
                     Assert.Contains("Gratuity    :[2.5]", added)
                     Assert.Contains("Room        :[P101] *error [Room name is Invalid]", added)
-                    Assert.Equal(0, PosHotel.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
+                    Assert.Equal(0, TestDb.Rows(PosHotel.HotelA, "SELECT * FROM POStrans WHERE TransID = @p0", trans).Rows.Count)
 
                     Ctl(Of CheckBox)(f, "cbTest").Checked = False
                     Assert.False(results.Visible)
@@ -510,10 +434,10 @@ Public Class PosSettingsTests
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         For Each d In PosHotel.Departments
-            PosHotel.Exec(PosHotel.HotelB, "DELETE FROM Department WHERE DeptName = @p0", d)
+            TestDb.Execute(PosHotel.HotelB, "DELETE FROM Department WHERE DeptName = @p0", d)
         Next
         PosHotel.SeedSettings(2334, False, Nothing)
-        Dim port = PosHotel.FreePort()
+        Dim port = FreePort()
         PosHotel.WithHotelSlots(
             Sub()
                 Using f As New Global.GMposSettings.GMposDB
@@ -559,10 +483,10 @@ Public Class PosSettingsTests
                 End Using
 
                 ' The departments were copied into GMposB from GMposA.
-                Dim made = PosHotel.Rows(PosHotel.HotelB, "SELECT DeptName, GLcode, GuestDeptYN FROM Department WHERE DeptName IN ('POSbreakfast', 'POSlunch', 'POSdinner', 'POSbar', 'POStips') ORDER BY DeptName")
+                Dim made = TestDb.Rows(PosHotel.HotelB, "SELECT DeptName, GLcode, GuestDeptYN FROM Department WHERE DeptName IN ('POSbreakfast', 'POSlunch', 'POSdinner', 'POSbar', 'POStips') ORDER BY DeptName")
                 Assert.Equal({"POSbar", "POSbreakfast", "POSdinner", "POSlunch", "POStips"}, made.Rows.Cast(Of DataRow)().Select(Function(r) r("DeptName").ToString()).ToArray())
                 Assert.Equal("GL-POSbar", made.Rows(0)("GLcode").ToString())
-                Assert.Equal(12, PosHotel.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'BAR'").Rows.Count)
+                Assert.Equal(12, TestDb.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'BAR'").Rows.Count)
 
                 Using f As New Global.GMposSettings.GMposDB
                     PosHotel.Answering(AddressOf f.Show, DialogResult.OK)
@@ -589,7 +513,7 @@ Public Class PosSettingsTests
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         PosHotel.SeedSettings(2334, False, Enumerable.Range(0, 12).Select(Function(i) (i \ 3 + 1, i Mod 3 + 1, If(i = 0, "POSbar", ""), 0, 0)).ToList())
-        PosHotel.Exec("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxL1, AuxL2, AuxS2) VALUES ('POSrevenue', 'POOL', 1, 1, 'POSbar')")
+        TestDb.Execute("GM2master", "INSERT INTO MstOptions (ProcessName, AuxS1, AuxL1, AuxL2, AuxS2) VALUES ('POSrevenue', 'POOL', 1, 1, 'POSbar')")
         PosHotel.WithHotelSlots(
             Sub()
                 Using f As New Global.GMposSettings.GMposDB
@@ -603,8 +527,8 @@ Public Class PosSettingsTests
                 End Using
             End Sub)
         ' Removed at once, without Save; the other centre stays.
-        Assert.Equal(0, PosHotel.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'BAR'").Rows.Count)
-        Assert.Equal(1, PosHotel.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'POOL'").Rows.Count)
+        Assert.Equal(0, TestDb.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'BAR'").Rows.Count)
+        Assert.Equal(1, TestDb.Rows("GM2master", "SELECT * FROM MstOptions WHERE ProcessName = 'POSrevenue' AND AuxS1 = 'POOL'").Rows.Count)
     End Sub
 
     <Fact>

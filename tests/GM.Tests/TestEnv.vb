@@ -43,4 +43,13 @@ Public Module TestEnv
     Public Function Ctl(Of T As Control)(ByVal f As Form, ByVal name As String) As T
         Return CType(f.Controls.Find(name, True)(0), T)
     End Function
+
+    ''' <summary>A TCP port on loopback that is free now.</summary>
+    Public Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
 End Module

@@ -6,69 +6,20 @@ Imports BRADEFEN
 ''' The TMS (telephone exchange) jobs on the SQL Server stand-in (stubs/SqlServer/start): J16 the
 ''' settings screen (GMtelSettings, in this process), J17-J19 the interface (GMtmsInterface.exe, started
 ''' as the README starts it, with its own registry folder). Two hotel databases GMtmsA and GMtmsB are
-''' made from db/parts when missing; GMtmsA holds extensions 101 (guest checked in) and 102 (empty),
+''' made from db/GMhotel.sql when missing; GMtmsA holds extensions 101 (guest checked in) and 102 (empty),
 ''' the bad-call account BADTEL and the department Telephone. The settings are TMS interface id 1.
 ''' </summary>
 Public Module TmsEnv
-    Public ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Public ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
     Public Const HotelA As String = "GMtmsA"
     Public Const HotelB As String = "GMtmsB"
     Public Const BadAcc As String = "BADTEL"
     Public Const TelDept As String = "Telephone"
 
-    ''' <summary>This machine's name (it resolves to 127.0.0.1), with the stand-in's port when not 1433.</summary>
-    Public ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
+    ''' <summary>The stand-in's connection to a database, without pooling (as the settings written here give it to the programs).</summary>
     Public Function Conn(ByVal db As String) As String
-        Dim b As New SqlConnectionStringBuilder
-        b.DataSource = ServerName
-        b.InitialCatalog = db
-        b.UserID = SaUser
-        b.Password = SaPassword
+        Dim b As New SqlConnectionStringBuilder(TestDb.Connection(db))
         b.Pooling = False
         Return b.ConnectionString
-    End Function
-
-    Public ReadOnly Property Repo As String
-        Get
-            Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-            While Not File.Exists(Path.Combine(d.FullName, "stubs", "SqlServer", "start"))
-                d = d.Parent
-            End While
-            Return d.FullName
-        End Get
-    End Property
-
-    Public Sub Exec(ByVal db As String, ByVal sql As String, ParamArray ByVal args() As Object)
-        Using c As New SqlConnection(Conn(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To args.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, args(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Public Function Rows(ByVal db As String, ByVal sql As String, ParamArray ByVal args() As Object) As DataTable
-        Using c As New SqlConnection(Conn(db))
-            c.Open()
-            Using cmd As New SqlCommand(sql, c)
-                For i = 0 To args.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, args(i))
-                Next
-                Dim t As New DataTable
-                t.Load(cmd.ExecuteReader())
-                Return t
-            End Using
-        End Using
     End Function
 
     Public Function WaitFor(ByVal cond As Func(Of Boolean), ByVal seconds As Integer) As Boolean
@@ -88,19 +39,9 @@ Public Module TmsEnv
     ''' <summary>Starts the stand-in, makes the two hotel databases when missing and (re)writes the test rows.</summary>
     Public Sub Prepare()
         If Not prepared Then
-            Using p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "SqlServer", "start") & """") With {.UseShellExecute = False})
-                p.WaitForExit()
-                If p.ExitCode <> 0 Then Throw New Exception("stubs/SqlServer/start failed")
-            End Using
+            TestDb.StartStandIn()
             For Each db In {HotelA, HotelB}
-                If Rows("master", "SELECT DB_ID(@p0)", db).Rows(0)(0) Is DBNull.Value Then
-                    Exec("master", "CREATE DATABASE " & db)
-                    For Each part In {"hotel-AM.sql", "hotel-NZ.sql"}
-                        For Each batch In Text.RegularExpressions.Regex.Split(File.ReadAllText(Path.Combine(Repo, "db", "parts", part)), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
-                            If batch.Trim <> "" Then Exec(db, batch)
-                        Next
-                    Next
-                End If
+                TestDb.MakeHotelDatabaseIfMissing(db)
             Next
             ' Start the settings program once, as a user would: its start (LoadDatabase) registers the
             ' two databases and puts the stored procedures in place on the master and hotel databases.
@@ -111,27 +52,27 @@ Public Module TmsEnv
                            End Sub)
             prepared = True
         End If
-        Exec(HotelA, "DELETE FROM Extension WHERE TelExt IN ('101','102')")
-        Exec(HotelA, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('101', @p0, 'Room 101', '101', 'R')", TelDept)
-        Exec(HotelA, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('102', @p0, 'Room 102', '102', 'R')", TelDept)
-        Exec(HotelA, "DELETE FROM Guest WHERE Surname = 'Tmstester'")
-        Exec(HotelA, "INSERT INTO Guest (Title, Surname) VALUES ('Mr', 'Tmstester')")
-        Dim addid = CInt(Rows(HotelA, "SELECT AddID FROM Guest WHERE Surname = 'Tmstester'").Rows(0)(0))
-        Exec(HotelA, "DELETE FROM GuestRoomOccupation WHERE RoomName IN ('101','102')")
-        Exec(HotelA, "INSERT INTO GuestRoomOccupation (Guestno, ResNumber, ActiveYN, Addid, RoomName) VALUES (1, 'T101', 'Y', @p0, '101')", addid)
-        Exec(HotelA, "DELETE FROM Housekeeping WHERE RoomName = '101'")
-        Exec(HotelA, "INSERT INTO Housekeeping (RoomName, LastCleaned, LastOccupied, NonGuestYN, RoomNo, Status, UserName) VALUES ('101', GETDATE(), GETDATE(), 'N', 101, 'D', '')")
-        Exec(HotelA, "DELETE FROM Accounts WHERE AccountNumber = @p0", BadAcc)
-        Exec(HotelA, "INSERT INTO Accounts (AccountNumber, AccountHolder, ManAccount, Inactive, Balance, InternetDiscount, OpenBal) VALUES (@p0, 'TMS bad calls', 'Y', 'N', 0, 0, 0)", BadAcc)
-        Exec(HotelA, "DELETE FROM Department WHERE DeptName = @p0", TelDept)
-        Exec(HotelA, "INSERT INTO Department (DeptName, GuestDeptYN, Inactive, DeptFranch, VAT) VALUES (@p0, 'Y', 'N', 0, 15)", TelDept)
+        TestDb.Execute(HotelA, "DELETE FROM Extension WHERE TelExt IN ('101','102')")
+        TestDb.Execute(HotelA, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('101', @p0, 'Room 101', '101', 'R')", TelDept)
+        TestDb.Execute(HotelA, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('102', @p0, 'Room 102', '102', 'R')", TelDept)
+        TestDb.Execute(HotelA, "DELETE FROM Guest WHERE Surname = 'Tmstester'")
+        TestDb.Execute(HotelA, "INSERT INTO Guest (Title, Surname) VALUES ('Mr', 'Tmstester')")
+        Dim addid = CInt(TestDb.Rows(HotelA, "SELECT AddID FROM Guest WHERE Surname = 'Tmstester'").Rows(0)(0))
+        TestDb.Execute(HotelA, "DELETE FROM GuestRoomOccupation WHERE RoomName IN ('101','102')")
+        TestDb.Execute(HotelA, "INSERT INTO GuestRoomOccupation (Guestno, ResNumber, ActiveYN, Addid, RoomName) VALUES (1, 'T101', 'Y', @p0, '101')", addid)
+        TestDb.Execute(HotelA, "DELETE FROM Housekeeping WHERE RoomName = '101'")
+        TestDb.Execute(HotelA, "INSERT INTO Housekeeping (RoomName, LastCleaned, LastOccupied, NonGuestYN, RoomNo, Status, UserName) VALUES ('101', GETDATE(), GETDATE(), 'N', 101, 'D', '')")
+        TestDb.Execute(HotelA, "DELETE FROM Accounts WHERE AccountNumber = @p0", BadAcc)
+        TestDb.Execute(HotelA, "INSERT INTO Accounts (AccountNumber, AccountHolder, ManAccount, Inactive, Balance, InternetDiscount, OpenBal) VALUES (@p0, 'TMS bad calls', 'Y', 'N', 0, 0, 0)", BadAcc)
+        TestDb.Execute(HotelA, "DELETE FROM Department WHERE DeptName = @p0", TelDept)
+        TestDb.Execute(HotelA, "INSERT INTO Department (DeptName, GuestDeptYN, Inactive, DeptFranch, VAT) VALUES (@p0, 'Y', 'N', 0, 15)", TelDept)
         For Each t In {"IntermediateTransactions", "CallsProcessed", "TelCallsProcessed", "TelBadRecords", "TelCallData"}
-            Exec(HotelA, "DELETE FROM " & t & If(t = "IntermediateTransactions", " WHERE UserId = 'TMS'", ""))
+            TestDb.Execute(HotelA, "DELETE FROM " & t & If(t = "IntermediateTransactions", " WHERE UserId = 'TMS'", ""))
         Next
-        Exec(HotelB, "DELETE FROM Extension WHERE TelExt = '201'")
-        Exec(HotelB, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('201', @p0, 'Room 201', '201', 'R')", TelDept)
-        Exec(HotelB, "DELETE FROM Accounts WHERE AccountNumber = @p0", BadAcc)
-        Exec(HotelB, "DELETE FROM Department WHERE DeptName = @p0", TelDept)
+        TestDb.Execute(HotelB, "DELETE FROM Extension WHERE TelExt = '201'")
+        TestDb.Execute(HotelB, "INSERT INTO Extension (TelExt, DeptName, Description, OwnerName, TelType) VALUES ('201', @p0, 'Room 201', '201', 'R')", TelDept)
+        TestDb.Execute(HotelB, "DELETE FROM Accounts WHERE AccountNumber = @p0", BadAcc)
+        TestDb.Execute(HotelB, "DELETE FROM Department WHERE DeptName = @p0", TelDept)
     End Sub
 
     ''' <summary>
@@ -174,7 +115,7 @@ Public Module TmsEnv
     ''' <summary>A registry folder of its own for a started program: GHM\DBase1 = GMtmsA, DBase2 = GMtmsB (stubs/GHMsettings/set).</summary>
     Public Function ProgramHome() As String
         Dim home = Path.Combine(TestEnv.RunDir, "tms", "home")
-        Dim psi As New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "GHMsettings", "set") & """ " & HotelA) With {.UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("bash", """" & Path.Combine(TestDb.RepoDir, "stubs", "GHMsettings", "set") & """ " & HotelA) With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = home
         Using p = Process.Start(psi)
             p.WaitForExit()
@@ -196,9 +137,9 @@ Public Module TmsEnv
             Next
         Next
         For Each s In {("DBase1", HotelA), ("DBase2", HotelB)}
-            SaveSetting("GHM", s.Item1, "Server", ServerName)
-            SaveSetting("GHM", s.Item1, "UserID", SaUser)
-            SaveSetting("GHM", s.Item1, "SQLpass", SaPassword)
+            SaveSetting("GHM", s.Item1, "Server", TestDb.ServerName)
+            SaveSetting("GHM", s.Item1, "UserID", TestDb.SaUser)
+            SaveSetting("GHM", s.Item1, "SQLpass", TestDb.SaPassword)
             SaveSetting("GHM", s.Item1, "Type", "SQL Server")
             SaveSetting("GHM", s.Item1, "DBname", s.Item2)
             SaveSetting("GHM", s.Item1, "Short", s.Item2)
@@ -221,17 +162,9 @@ Public Module TmsEnv
         End Try
     End Sub
 
-    Public Function FreePort() As Integer
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return port
-    End Function
-
     ''' <summary>Starts GMtmsInterface.exe /TMS1 as the README does and waits until its GM port listens.</summary>
     Public Function StartInterface(ByVal gmPort As Integer) As Process
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Repo, "021_GMtmsInterface", "src", "bin", "Debug", "net48", "GMtmsInterface.exe") & """ /TMS1") With {.UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(TestDb.RepoDir, "021_GMtmsInterface", "src", "bin", "Debug", "net48", "GMtmsInterface.exe") & """ /TMS1") With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = ProgramHome()
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Dim p = Process.Start(psi)
@@ -331,46 +264,46 @@ Public Class TmsInterfaceTests
     Public Sub J18_CallLineIsChargedToTheGuestInTheRoom()
         tms.Drop(CallLine("0215550101", "101", "00:03:25", "12.50"))
         ' 12.50 + 100 % markup = 25.00, above the minimum of 2; 15 % VAT gives 28.75.
-        Assert.True(WaitFor(Function() Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows.Count > 0, 90), "posting for room 101")
-        Dim it = Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows(0)
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows.Count > 0, 90), "posting for room 101")
+        Dim it = TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows(0)
         Assert.Equal(28.75D, CDec(it("Rate")))
         Assert.Equal("T101", it("ResNumber").ToString)
         Assert.Equal("R", it("ITtype").ToString)
         Assert.Equal(TelDept, it("DeptName").ToString)
-        Dim tc = Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550101'").Rows(0)
+        Dim tc = TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550101'").Rows(0)
         Assert.Equal("G", tc("Status").ToString)
         Assert.Equal(3.75D, CDec(tc("AmountVAT")))
-        Assert.Equal(1, Rows(HotelA, "SELECT * FROM CallsProcessed WHERE CalledNumber = '0215550101' AND Status = 'G'").Rows.Count)
-        Dim cd = Rows(HotelA, "SELECT * FROM TelCallData WHERE NoCalled = '0215550101'").Rows(0)
+        Assert.Equal(1, TestDb.Rows(HotelA, "SELECT * FROM CallsProcessed WHERE CalledNumber = '0215550101' AND Status = 'G'").Rows.Count)
+        Dim cd = TestDb.Rows(HotelA, "SELECT * FROM TelCallData WHERE NoCalled = '0215550101'").Rows(0)
         Assert.Equal(12.5D, CDec(cd("Cost")))
         ' The raw line is logged in the master's TMSlog.
-        Assert.True(Rows("GM2master", "SELECT * FROM TMSlog WHERE TMStrans LIKE '%0215550101%'").Rows.Count > 0)
+        Assert.True(TestDb.Rows("GM2master", "SELECT * FROM TMSlog WHERE TMStrans LIKE '%0215550101%'").Rows.Count > 0)
     End Sub
 
     <Fact>
     Public Sub J18_ShortCallAndUnknownExtensionAreBadCalls()
         tms.Drop(CallLine("0215550102", "101", "00:00:03", "1.00"), CallLine("0215550103", "999", "00:01:00", "4.00"))
-        Assert.True(WaitFor(Function() Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled IN ('0215550102','0215550103')").Rows.Count = 2, 90), "two bad records")
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled IN ('0215550102','0215550103')").Rows.Count = 2, 90), "two bad records")
         ' Shorter than the 5 s minimum: a bad record of type 7 and nothing posted.
-        Assert.Equal(7, CInt(Rows(HotelA, "SELECT BadType FROM TelBadRecords WHERE NoCalled = '0215550102'").Rows(0)(0)))
-        Assert.Equal(0, Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550102'").Rows.Count)
+        Assert.Equal(7, CInt(TestDb.Rows(HotelA, "SELECT BadType FROM TelBadRecords WHERE NoCalled = '0215550102'").Rows(0)(0)))
+        Assert.Equal(0, TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550102'").Rows.Count)
         ' Unknown extension: type 5, and the charge (4.00 + 100 % = 8.00, plus 15 % = 9.20) goes to the bad-call account.
-        Assert.Equal(5, CInt(Rows(HotelA, "SELECT BadType FROM TelBadRecords WHERE NoCalled = '0215550103'").Rows(0)(0)))
-        Assert.True(WaitFor(Function() Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE AccountNumber = @p0 AND PostDesc = 'Ext_Not_Found'", BadAcc).Rows.Count = 1, 30))
-        Dim it = Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE AccountNumber = @p0 AND PostDesc = 'Ext_Not_Found'", BadAcc).Rows(0)
+        Assert.Equal(5, CInt(TestDb.Rows(HotelA, "SELECT BadType FROM TelBadRecords WHERE NoCalled = '0215550103'").Rows(0)(0)))
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE AccountNumber = @p0 AND PostDesc = 'Ext_Not_Found'", BadAcc).Rows.Count = 1, 30))
+        Dim it = TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE AccountNumber = @p0 AND PostDesc = 'Ext_Not_Found'", BadAcc).Rows(0)
         Assert.Equal(9.2D, CDec(it("Rate")))
         Assert.Equal("A", it("ITtype").ToString)
         Assert.Equal(TelDept, it("DeptName").ToString)
-        Assert.Equal("B", Rows(HotelA, "SELECT Status FROM CallsProcessed WHERE CalledNumber = '0215550103'").Rows(0)(0).ToString)
+        Assert.Equal("B", TestDb.Rows(HotelA, "SELECT Status FROM CallsProcessed WHERE CalledNumber = '0215550103'").Rows(0)(0).ToString)
     End Sub
 
     <Fact>
     Public Sub J18_CleanAndDirtyLinesSetHousekeeping()
         Dim stamp = Now.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
         tms.Drop("?O,clean,0000,x,x,x,101,x," & stamp)
-        Assert.True(WaitFor(Function() Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "C", 90), "room 101 clean")
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "C", 90), "room 101 clean")
         tms.Drop("?O,dirty,0000,x,x,x,101,x," & stamp)
-        Assert.True(WaitFor(Function() Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "D", 90), "room 101 dirty")
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "D", 90), "room 101 dirty")
     End Sub
 End Class
 
@@ -427,9 +360,9 @@ Public Class TmsTcpTests
                 Assert.Equal(1, c.GetStream().Read(ack, 0, 1))
                 Assert.Equal(6, CInt(ack(0)))
             End Using
-            Assert.True(WaitFor(Function() Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows.Count > 0, 90), "call posted")
+            Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows.Count > 0, 90), "call posted")
             ' 001250 is 12.50 to the device and 0.125 after the cost divisor: the room minimum 2.00 plus 15 % VAT.
-            Assert.Equal(2.3D, CDec(Rows(HotelA, "SELECT AmountBilled FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows(0)(0)))
+            Assert.Equal(2.3D, CDec(TestDb.Rows(HotelA, "SELECT AmountBilled FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows(0)(0)))
         Finally
             If p IsNot Nothing Then p.Kill()
             exchange.Stop()
@@ -505,12 +438,12 @@ Public Class TmsSettingsTests
                     ' GMtmsB lacks BADTEL and Telephone: Save asks to create them, then reports.
                     Assert.Equal(2, asked.Count)
                 End Using
-                Dim acc = Rows(HotelB, "SELECT * FROM Accounts WHERE AccountNumber = @p0", BadAcc)
+                Dim acc = TestDb.Rows(HotelB, "SELECT * FROM Accounts WHERE AccountNumber = @p0", BadAcc)
                 Assert.Equal(1, acc.Rows.Count)
                 Assert.Equal("TMS bad calls", acc.Rows(0)("AccountHolder").ToString)
                 Assert.Equal("Y", acc.Rows(0)("ManAccount").ToString)
                 Assert.Equal(0D, CDec(acc.Rows(0)("Balance")))
-                Assert.Equal(1, Rows(HotelB, "SELECT * FROM Department WHERE DeptName = @p0", TelDept).Rows.Count)
+                Assert.Equal(1, TestDb.Rows(HotelB, "SELECT * FROM Department WHERE DeptName = @p0", TelDept).Rows.Count)
 
                 Using f As New GMtelSettings.GMtmsDB
                     f.Show()

@@ -7,42 +7,21 @@ Imports System.Xml
 ''' J14, J15 and J22: BririRoRES's eRes interface against the eRes stand-in (stubs/eRes) and the SQL
 ''' Server stand-in (stubs/SqlServer), both started with their start scripts as the README does.
 ''' The program's own poll cycle (BririRoResWin.Run_Comms, which the timer runs) is driven directly,
-''' on a hotel database of the test's own (eResTestHotel, built from db/parts and the program's
+''' on a hotel database of the test's own (eResTestHotel, built from db/GMhotel.sql and the program's
 ''' procedures) and an eRes configuration of its own (DBid 71) in BririRoRes. Messages go into the
 ''' stand-in's inbox as files; replies and uploads are read back from its outbox.
 ''' </summary>
 Public Class eResTests
     Implements IDisposable
 
-    Private Shared ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Private Shared ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
     Private Const HotelDb As String = "eResTestHotel"
     Private Const TestDBid As Integer = 71
     Private Const OtaNs As String = "http://www.opentravel.org/OTA/2003/05"
 
-    Private Shared repoRoot As String
     Private Shared eresPort As String
     Private Shared win As BririRoRES.BririRoResWin
     Private Shared busDate As Date = Date.Today
     Private Shared seqNo As Integer = 100
-
-    ''' <summary>This machine's name (it resolves to 127.0.0.1), with the stand-in's port when not 1433.</summary>
-    Private Shared ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
-    Private Shared Function Conn(ByVal catalog As String) As String
-        Dim b As New SqlConnectionStringBuilder
-        b.DataSource = ServerName
-        b.InitialCatalog = catalog
-        b.UserID = SaUser
-        b.Password = SaPassword
-        b.Pooling = True
-        Return b.ConnectionString
-    End Function
 
     Private Shared ReadOnly Property EresDir As String
         Get
@@ -50,85 +29,20 @@ Public Class eResTests
         End Get
     End Property
 
-#Region "SQL helpers (values always as parameters)"
-    Private Shared Function Cmd(ByVal c As SqlConnection, ByVal sql As String, ByVal args() As Object) As SqlCommand
-        Dim k As New SqlCommand(sql, c)
-        For i As Integer = 0 To args.Length - 1
-            k.Parameters.AddWithValue("@p" & i, If(args(i), DBNull.Value))
-        Next
-        Return k
-    End Function
-
-    Private Shared Sub Exec(ByVal catalog As String, ByVal sql As String, ByVal ParamArray args() As Object)
-        Using c As New SqlConnection(Conn(catalog))
-            c.Open()
-            Cmd(c, sql, args).ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Shared Function Rows(ByVal catalog As String, ByVal sql As String, ByVal ParamArray args() As Object) As DataTable
-        Using c As New SqlConnection(Conn(catalog))
-            c.Open()
-            Dim dt As New DataTable
-            Using r = Cmd(c, sql, args).ExecuteReader()
-                dt.Load(r)
-            End Using
-            Return dt
-        End Using
-    End Function
-
-    ''' <summary>Runs a script of GO-separated batches, as SQL Server's tools do.</summary>
-    Private Shared Sub RunScript(ByVal catalog As String, ByVal file As String)
-        Dim batch As New Text.StringBuilder
-        Using c As New SqlConnection(Conn(catalog))
-            c.Open()
-            For Each line In IO.File.ReadAllLines(file).Concat({"GO"})
-                If line.Trim().Equals("GO", StringComparison.OrdinalIgnoreCase) Then
-                    If batch.ToString().Trim() <> "" Then
-                        Using k As New SqlCommand(batch.ToString(), c)
-                            k.ExecuteNonQuery()
-                        End Using
-                    End If
-                    batch.Clear()
-                Else
-                    batch.AppendLine(line)
-                End If
-            Next
-        End Using
-    End Sub
-#End Region
-
 #Region "Set-up"
-    Private Shared Sub RunStart(ByVal script As String)
-        Using p = System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("bash", """" & Path.Combine(repoRoot, script) & """") With {.UseShellExecute = False})
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New Exception(script & " failed")
-        End Using
-    End Sub
-
     ''' <summary>
-    ''' Once per run: the stand-ins; the test hotel database (tables from db/parts, the hotel
+    ''' Once per run: the stand-ins; the test hotel database (tables from db/GMhotel.sql, the hotel
     ''' procedures through BRADEFEN's start check, the rooms and codes the interface reads); the
     ''' program's window (not shown) with its folders; the eRes configuration and room type map.
     ''' </summary>
     Private Shared Sub StartOnce()
         If win IsNot Nothing Then Return
-        Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-        While Not File.Exists(Path.Combine(d.FullName, "stubs", "SqlServer", "start"))
-            d = d.Parent
-        End While
-        repoRoot = d.FullName
-        RunStart("stubs/SqlServer/start")
-        RunStart("stubs/eRes/start")
+        TestDb.RunScript("stubs/SqlServer/start")
+        TestDb.RunScript("stubs/eRes/start")
         eresPort = File.ReadAllText(Path.Combine(EresDir, "port")).Trim()
 
-        If Rows("master", "SELECT name FROM sys.databases WHERE name = @p0", HotelDb).Rows.Count = 0 Then
-            Exec("master", "CREATE DATABASE " & HotelDb)
-            For Each f In Directory.GetFiles(Path.Combine(repoRoot, "db", "parts"), "hotel-*.sql").OrderBy(Function(x) x)
-                RunScript(HotelDb, f)
-            Next
-        End If
-        BRADEFEN._Settings.DBconnGM2(Conn(HotelDb))
+        TestDb.MakeHotelDatabaseIfMissing(HotelDb)
+        BRADEFEN._Settings.DBconnGM2(TestDb.Connection(HotelDb))
         Dim vc As New BRADEFEN._VerCheck
         Assert.True(vc.SPErrors = "", "hotel procedures: " & vc.SPErrors)
         SeedHotel()
@@ -143,42 +57,42 @@ Public Class eResTests
         SeltaRel._Settings.debugMode(True)
         Call GetType(BririRoRES.BririRoResWin).GetMethod("LoadOTAcodes", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(win, Nothing)
 
-        Exec("BririRoRes", "DELETE FROM Config WHERE DBid = @p0", TestDBid)
-        Exec("BririRoRes", "INSERT INTO Config (DBid, AvailEngine, CancelReason, CheckComms, CompanyName, DBname, DBType, EnableComs, EngineType, GMuser, HotelCode, " &
+        TestDb.Execute("BririRoRes", "DELETE FROM Config WHERE DBid = @p0", TestDBid)
+        TestDb.Execute("BririRoRes", "INSERT INTO Config (DBid, AvailEngine, CancelReason, CheckComms, CompanyName, DBname, DBType, EnableComs, EngineType, GMuser, HotelCode, " &
              "LastAvailCheck, LastFullUpdate, LastRescheck, LastUpdate, ListGhost, LockDate, Locked, MakeAvailable, PayType, ResSubType, ResType, RoomRateDesc, RoomRateType, " &
              "SendFullUpdates, Server, ShortName, SQLpass, UserID, UserName, UserPassword) VALUES (@p0, @p1, 'eRes cancel', 1, 'eRes Test Hotel', @p2, 1, 'Y', 'eRes', 'eRes', 'TESTHOTEL', " &
              "@p3, @p4, @p3, @p3, 'N', @p3, 'N', 1, 'eRes deposit', '1', 'eRes', 'eRes', 'Rack', 1, @p5, 'ETH', @p6, @p7, 'gmres', 'gmrespw')",
-             TestDBid, "127.0.0.1:" & eresPort, HotelDb, New Date(1899, 12, 31, 0, 0, 1), Now, ServerName, SaPassword, SaUser)
-        Exec("BririRoRes", "DELETE FROM RoomTypes WHERE DBid = @p0", TestDBid)
+             TestDBid, "127.0.0.1:" & eresPort, HotelDb, New Date(1899, 12, 31, 0, 0, 1), Now, TestDb.ServerName, TestDb.SaPassword, TestDb.SaUser)
+        TestDb.Execute("BririRoRes", "DELETE FROM RoomTypes WHERE DBid = @p0", TestDBid)
         For Each rt In {"DBL", "STD"}
-            Exec("BririRoRes", "INSERT INTO RoomTypes (DBid, GMRoomType, Active, AvailPercentage, OTARoomType) VALUES (@p0, @p1, 'Y', 100, @p1)", TestDBid, rt)
+            TestDb.Execute("BririRoRes", "INSERT INTO RoomTypes (DBid, GMRoomType, Active, AvailPercentage, OTARoomType) VALUES (@p0, @p1, 'Y', 100, @p1)", TestDBid, rt)
         Next
     End Sub
 
     Private Shared Sub SeedHotel()
         For Each t In {"GuestRoomOccupation", "Reservation", "Guest", "MoreGuest", "RatePerDayAccom", "eResLog", "RatePlans", "RatePlan", "RoomStatus",
                        "Room", "RoomRate", "PaymentType", "ReservationType", "ReservationSubTypes", "CurrencyRates", "Options"}
-            Exec(HotelDb, "DELETE FROM " & t)
+            TestDb.Execute(HotelDb, "DELETE FROM " & t)
         Next
-        Exec(HotelDb, "INSERT INTO Options (ProcessName, AuxDate1) VALUES ('BusDate', @p0)", busDate)
-        Exec(HotelDb, "INSERT INTO Options (ProcessName, AuxS1) VALUES ('RatePerDay', 'Yes')")
-        Exec(HotelDb, "INSERT INTO Options (ProcessName, AuxL1) VALUES ('ResNumber', 0)")
-        Exec(HotelDb, "INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DBversion', '3.4.194', '3', 4, 194)")
-        Exec(HotelDb, "INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DB2version', '1.0.4', '1', 0, 4)")
+        TestDb.Execute(HotelDb, "INSERT INTO Options (ProcessName, AuxDate1) VALUES ('BusDate', @p0)", busDate)
+        TestDb.Execute(HotelDb, "INSERT INTO Options (ProcessName, AuxS1) VALUES ('RatePerDay', 'Yes')")
+        TestDb.Execute(HotelDb, "INSERT INTO Options (ProcessName, AuxL1) VALUES ('ResNumber', 0)")
+        TestDb.Execute(HotelDb, "INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DBversion', '3.4.194', '3', 4, 194)")
+        TestDb.Execute(HotelDb, "INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DB2version', '1.0.4', '1', 0, 4)")
         Dim rank As Integer = 0
         For Each r In {"DBL1", "DBL2", "DBL3", "DBL4", "DBL5", "DBL6", "STD1", "STD2", "STD3"}
             rank += 1
-            Exec(HotelDb, "INSERT INTO Room (RoomName, AllowMove, BabyYN, BathYN, ConfigurationName, ConfYN, CreateDate, Ghost, Inactive, KitchenetteYN, LocationName, MiniBarYN, NonGuestYN, OptimiseRank, ParaplegicYN, [Rank], RoomNo, ShowerYN, Sleepers, SmokingYN, TelephoneYN, TimeShare, TVYN, TypeName, ViewName, VingNo) " &
+            TestDb.Execute(HotelDb, "INSERT INTO Room (RoomName, AllowMove, BabyYN, BathYN, ConfigurationName, ConfYN, CreateDate, Ghost, Inactive, KitchenetteYN, LocationName, MiniBarYN, NonGuestYN, OptimiseRank, ParaplegicYN, [Rank], RoomNo, ShowerYN, Sleepers, SmokingYN, TelephoneYN, TimeShare, TVYN, TypeName, ViewName, VingNo) " &
                  "VALUES (@p0, 'Y', 'N', 'Y', '', 'N', @p1, 'N', 'N', 'N', '', 'N', 'N', 0, 'N', @p2, @p2, 'Y', 2, 'N', 'Y', 'N', 'Y', @p3, '', 0)", r, Now, rank, r.Substring(0, 3))
         Next
-        Exec(HotelDb, "INSERT INTO RoomRate (RoomRateDesc, RoomRateType, AutoPostGuestYN, Complimentary, ConfType, ConfYN, CurrID, DepartmentContrIndYN, Dept, Flex, Inactive, MonthDay, Period, Points, Rate, Rate2, Rate3, Rate4, WebFlag, WeekDay) " &
+        TestDb.Execute(HotelDb, "INSERT INTO RoomRate (RoomRateDesc, RoomRateType, AutoPostGuestYN, Complimentary, ConfType, ConfYN, CurrID, DepartmentContrIndYN, Dept, Flex, Inactive, MonthDay, Period, Points, Rate, Rate2, Rate3, Rate4, WebFlag, WeekDay) " &
              "VALUES ('eRes', 'Rack', 'N', 'N', 0, 'N', 35, 'N', '', 'N', 'N', '', '', 0, 500, 0, 0, 0, 'N', 0)")
         For Each pt In {"eRes deposit", "Cash"}
-            Exec(HotelDb, "INSERT INTO PaymentType (PaymentTypeName, Bankable, GLcode, MemoYN, PaymentEnabledYN, PaymentLike, PayType) VALUES (@p0, 'Y', '', 'Y', 'Y', 'Cash', '1')", pt)
+            TestDb.Execute(HotelDb, "INSERT INTO PaymentType (PaymentTypeName, Bankable, GLcode, MemoYN, PaymentEnabledYN, PaymentLike, PayType) VALUES (@p0, 'Y', '', 'Y', 'Y', 'Cash', '1')", pt)
         Next
-        Exec(HotelDb, "INSERT INTO ReservationType (ReservationType) VALUES ('eRes')")
-        Exec(HotelDb, "INSERT INTO ReservationSubTypes (RSTid, Active, ReservationSubType, ReservationType) VALUES (1, 'Y', 'Default', 'eRes')")
-        Exec(HotelDb, "INSERT INTO CurrencyRates (CurrID, Active, AltCurrVal, CurrCode, CurrName, CurrVal) VALUES (35, 'Y', 1, 'ZAR', 'Rand', 1)")
+        TestDb.Execute(HotelDb, "INSERT INTO ReservationType (ReservationType) VALUES ('eRes')")
+        TestDb.Execute(HotelDb, "INSERT INTO ReservationSubTypes (RSTid, Active, ReservationSubType, ReservationType) VALUES (1, 'Y', 'Default', 'eRes')")
+        TestDb.Execute(HotelDb, "INSERT INTO CurrencyRates (CurrID, Active, AltCurrVal, CurrCode, CurrName, CurrVal) VALUES (35, 'Y', 1, 'ZAR', 'Rand', 1)")
     End Sub
 
     ''' <summary>
@@ -186,17 +100,17 @@ Public Class eResTests
     ''' database through GMIIbase.LoadeResDatabase), since other tests share those settings.
     ''' </summary>
     Private Shared Sub Prepare()
-        BRADEFEN._Settings.DBconnG2M(Conn("GM2master"))
+        BRADEFEN._Settings.DBconnG2M(TestDb.Connection("GM2master"))
         WithTimeout("LoadeResDatabase", Sub() CallBase("LoadeResDatabase"))
         If win Is Nothing Then Return
         ' The poll cycle works through every enabled eRes configuration: while a test runs only the
         ' test's own is on; Dispose puts the others back.
-        For Each r As DataRow In Rows("BririRoRes", "SELECT DBid FROM Config WHERE EngineType = 'eRes' AND EnableComs = 'Y' AND DBid <> @p0", TestDBid).Rows
+        For Each r As DataRow In TestDb.Rows("BririRoRes", "SELECT DBid FROM Config WHERE EngineType = 'eRes' AND EnableComs = 'Y' AND DBid <> @p0", TestDBid).Rows
             othersOn.Add(CInt(r(0)))
-            Exec("BririRoRes", "UPDATE Config SET EnableComs = 'N' WHERE DBid = @p0", r(0))
+            TestDb.Execute("BririRoRes", "UPDATE Config SET EnableComs = 'N' WHERE DBid = @p0", r(0))
         Next
         ' Availability goes up only in the tests that make it due.
-        Exec("BririRoRes", "UPDATE Config SET EnableComs = 'Y', LastFullUpdate = @p1 WHERE DBid = @p0", TestDBid, Now)
+        TestDb.Execute("BririRoRes", "UPDATE Config SET EnableComs = 'Y', LastFullUpdate = @p1 WHERE DBid = @p0", TestDBid, Now)
     End Sub
 
     Private Shared ReadOnly othersOn As New List(Of Integer)
@@ -204,9 +118,9 @@ Public Class eResTests
     ''' <summary>After each test the test's configuration is off again and the others are back on.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If win Is Nothing Then Return
-        Exec("BririRoRes", "UPDATE Config SET EnableComs = 'N' WHERE DBid = @p0", TestDBid)
+        TestDb.Execute("BririRoRes", "UPDATE Config SET EnableComs = 'N' WHERE DBid = @p0", TestDBid)
         For Each id In othersOn
-            Exec("BririRoRes", "UPDATE Config SET EnableComs = 'Y' WHERE DBid = @p0", id)
+            TestDb.Execute("BririRoRes", "UPDATE Config SET EnableComs = 'Y' WHERE DBid = @p0", id)
         Next
         othersOn.Clear()
     End Sub
@@ -323,7 +237,7 @@ Public Class eResTests
     End Function
 
     Private Shared Function Reservations(ByVal eresNo As String) As DataTable
-        Return Rows(HotelDb, "SELECT * FROM Reservation WHERE AltType = 'eRes' AND AltKey = @p0", eresNo)
+        Return TestDb.Rows(HotelDb, "SELECT * FROM Reservation WHERE AltType = 'eRes' AND AltKey = @p0", eresNo)
     End Function
 #End Region
 
@@ -342,17 +256,17 @@ Public Class eResTests
         Assert.Equal(2, CInt(res.Rows(0)("NumberOfDays")))
         Assert.Equal("eRes", res.Rows(0)("ReservationType").ToString())
         Assert.Contains("Late arrival", res.Rows(0)("SpecialInstructions").ToString())
-        Dim gro = Rows(HotelDb, "SELECT g.RoomType, g.RoomName, g.NumberOfGuests, g.Rate1, u.Surname, u.Initials FROM GuestRoomOccupation g JOIN Guest u ON u.AddID = g.Addid WHERE g.ResNumber = @p0", resNo)
+        Dim gro = TestDb.Rows(HotelDb, "SELECT g.RoomType, g.RoomName, g.NumberOfGuests, g.Rate1, u.Surname, u.Initials FROM GuestRoomOccupation g JOIN Guest u ON u.AddID = g.Addid WHERE g.ResNumber = @p0", resNo)
         Assert.Equal(1, gro.Rows.Count)
         Assert.Equal("DBL", gro.Rows(0)("RoomType").ToString())
         Assert.StartsWith("DBL", gro.Rows(0)("RoomName").ToString())
         Assert.Equal("SMITH", gro.Rows(0)("Surname").ToString())
         Assert.Equal(2, CInt(gro.Rows(0)("NumberOfGuests")))
         ' Per-day rates (option RatePerDay = Yes): one row a night at the quoted rate.
-        Dim rpd = Rows(HotelDb, "SELECT PostDate, Rate FROM RatePerDayAccom WHERE ResNo = @p0 ORDER BY PostDate", resNo)
+        Dim rpd = TestDb.Rows(HotelDb, "SELECT PostDate, Rate FROM RatePerDayAccom WHERE ResNo = @p0 ORDER BY PostDate", resNo)
         Assert.Equal({CInt(busDate.AddDays(3).ToString("yyyyMMdd")), CInt(busDate.AddDays(4).ToString("yyyyMMdd"))}, rpd.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("PostDate"))).ToArray())
         Assert.All(rpd.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(1200D, CDec(r("Rate"))))
-        Assert.Equal(1, Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND ResNo = @p1 AND RecType = 'New reservation from eRes'", eresNo, resNo).Rows.Count)
+        Assert.Equal(1, TestDb.Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND ResNo = @p1 AND RecType = 'New reservation from eRes'", eresNo, resNo).Rows.Count)
 
         ' The reply: the channel's number as UniqueID Type 14 and the new GM number as HotelReservationID.
         Dim m = Ns(reply)
@@ -406,8 +320,8 @@ Public Class eResTests
         Assert.Equal(1, res.Rows.Count)
         Assert.Equal(resNo, res.Rows(0)("ResNumber").ToString())
         Assert.Contains("Needs a cot", res.Rows(0)("SpecialInstructions").ToString())
-        Assert.Equal("AFTER", Rows(HotelDb, "SELECT u.Surname FROM GuestRoomOccupation g JOIN Guest u ON u.AddID = g.Addid WHERE g.ResNumber = @p0", resNo).Rows(0)(0).ToString())
-        Assert.Equal(1, Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND RecType = 'Modified by eRes'", eresNo).Rows.Count)
+        Assert.Equal("AFTER", TestDb.Rows(HotelDb, "SELECT u.Surname FROM GuestRoomOccupation g JOIN Guest u ON u.AddID = g.Addid WHERE g.ResNumber = @p0", resNo).Rows(0)(0).ToString())
+        Assert.Equal(1, TestDb.Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND RecType = 'Modified by eRes'", eresNo).Rows.Count)
     End Sub
 
     <Fact>
@@ -421,7 +335,7 @@ Public Class eResTests
         Queue(ModifyMessage(ReservationBody(eresNo, busDate.AddDays(14), 3, "Mover", "moved")))
         Dim reply = Load(PollCycle().Single(Function(f) f.EndsWith("-ResResponse.xml")))
 
-        Dim all = Rows(HotelDb, "SELECT ResNumber, ArrivalDate, NumberOfDays, YEAR(CancellationDate) AS CanYear FROM Reservation WHERE AltKey = @p0", eresNo)
+        Dim all = TestDb.Rows(HotelDb, "SELECT ResNumber, ArrivalDate, NumberOfDays, YEAR(CancellationDate) AS CanYear FROM Reservation WHERE AltKey = @p0", eresNo)
         Assert.Equal(2, all.Rows.Count)
         Dim old = all.Rows.Cast(Of DataRow).Single(Function(r) r("ResNumber").ToString() = oldNo)
         Assert.NotEqual(2099, CInt(old("CanYear")))
@@ -457,12 +371,12 @@ Public Class eResTests
         Assert.Equal("Cancelled", reply.DocumentElement.GetAttribute("Status"))
         Assert.Equal(eresNo, reply.SelectSingleNode("/o:CancelResponse/o:UniqueID[@Type='14']/@ID", Ns(reply)).Value)
 
-        Dim res = Rows(HotelDb, "SELECT ReservationStatus, YEAR(CancellationDate) AS CanYear, SpecialInstructions FROM Reservation WHERE ResNumber = @p0", resNo)
+        Dim res = TestDb.Rows(HotelDb, "SELECT ReservationStatus, YEAR(CancellationDate) AS CanYear, SpecialInstructions FROM Reservation WHERE ResNumber = @p0", resNo)
         Assert.Equal("Cancelled", res.Rows(0)("ReservationStatus").ToString())
         Assert.NotEqual(2099, CInt(res.Rows(0)("CanYear")))
         Assert.StartsWith("Cancelled - eRes cancel", res.Rows(0)("SpecialInstructions").ToString())
-        Assert.Equal(0, Rows(HotelDb, "SELECT * FROM GuestRoomOccupation WHERE ResNumber = @p0 AND YEAR(CancellationDate) = 2099", resNo).Rows.Count)
-        Assert.Equal(1, Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND RecType = 'Reservation cancelled by eRes'", eresNo).Rows.Count)
+        Assert.Equal(0, TestDb.Rows(HotelDb, "SELECT * FROM GuestRoomOccupation WHERE ResNumber = @p0 AND YEAR(CancellationDate) = 2099", resNo).Rows.Count)
+        Assert.Equal(1, TestDb.Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND RecType = 'Reservation cancelled by eRes'", eresNo).Rows.Count)
     End Sub
 
     <Fact>
@@ -492,7 +406,7 @@ Public Class eResTests
         Dim reply = Load(PollCycle().Single(Function(f) f.EndsWith("-ProfileResponse.xml")))
         Assert.Equal(code, reply.SelectSingleNode("/o:ProfileResponse/o:UniqueID[@Type='3']/@ID", Ns(reply)).Value)
 
-        Dim p = Rows("BririRoRes", "SELECT * FROM Profile WHERE Type = '3' AND Code = @p0", code)
+        Dim p = TestDb.Rows("BririRoRes", "SELECT * FROM Profile WHERE Type = '3' AND Code = @p0", code)
         Assert.Equal(1, p.Rows.Count)
         Assert.Equal("Sunny Travel", p.Rows(0)("Name").ToString())
         Assert.Equal("PO Box 12", p.Rows(0)("PostalAdd1").ToString())
@@ -521,18 +435,18 @@ Public Class eResTests
         Dim reply = Load(PollCycle().Single(Function(f) f.EndsWith("-RatePlanResponse.xml")))
         Assert.NotNull(reply.SelectSingleNode("/o:RatePlanResponse/o:Success", Ns(reply)))
 
-        Dim plans = Rows(HotelDb, "SELECT * FROM RatePlans WHERE RatePlanCode = @p0", code)
+        Dim plans = TestDb.Rows(HotelDb, "SELECT * FROM RatePlans WHERE RatePlanCode = @p0", code)
         Assert.Equal(1, plans.Rows.Count)
         Assert.Equal("ZAR", plans.Rows(0)("Currency").ToString())
         Assert.Equal(busDate.Date, CDate(plans.Rows(0)("StartDate")).Date)
-        Dim rate = Rows(HotelDb, "SELECT * FROM RatePlan WHERE RatePlansID = @p0", plans.Rows(0)("Unqid"))
+        Dim rate = TestDb.Rows(HotelDb, "SELECT * FROM RatePlan WHERE RatePlansID = @p0", plans.Rows(0)("Unqid"))
         Assert.Equal(1, rate.Rows.Count)
         Assert.Equal(1026D, CDec(rate.Rows(0)("AmtAfterTax")))
         Assert.Equal(900D, CDec(rate.Rows(0)("AmtBeforeTax")))
         Assert.Equal(126D, CDec(rate.Rows(0)("TaxAmt")))
         Assert.Equal(2, CInt(rate.Rows(0)("NoGuests")))
         Assert.Equal("DBL", rate.Rows(0)("RoomType").ToString())
-        Assert.NotEmpty(Rows(HotelDb, "SELECT * FROM eResLog WHERE RecType = 'New rate plans received'").Rows)
+        Assert.NotEmpty(TestDb.Rows(HotelDb, "SELECT * FROM eResLog WHERE RecType = 'New rate plans received'").Rows)
     End Sub
 
     <Fact>
@@ -577,34 +491,34 @@ Public Class eResTests
         Prepare()
         Dim cache = Path.Combine(RunDir, "eres-test-temp", "AvailLst_eRes.sti" & TestDBid)
         If File.Exists(cache) Then File.Delete(cache)
-        Exec(HotelDb, "DELETE FROM RoomStatus")
-        Dim dueNow = Sub() Exec("BririRoRes", "UPDATE Config SET LastFullUpdate = @p0 WHERE DBid = @p1", Now.AddMinutes(-30), TestDBid)
+        TestDb.Execute(HotelDb, "DELETE FROM RoomStatus")
+        Dim dueNow = Sub() TestDb.Execute("BririRoRes", "UPDATE Config SET LastFullUpdate = @p0 WHERE DBid = @p1", Now.AddMinutes(-30), TestDBid)
         ' The period is the business date up to MakeAvailable (1) month on, less its last day.
         Dim last = busDate.AddDays((busDate.AddMonths(1) - busDate).Days - 1)
 
         dueNow()
         Dim first = StdInventories(PollCycle())
         Assert.Equal({Ymd(busDate) & ".." & Ymd(last) & " avail 3 sold 0"}, first.ToArray())
-        Assert.True(CDate(Rows("BririRoRes", "SELECT LastFullUpdate FROM Config WHERE DBid = @p0", TestDBid).Rows(0)(0)) > Now.AddMinutes(-5))
+        Assert.True(CDate(TestDb.Rows("BririRoRes", "SELECT LastFullUpdate FROM Config WHERE DBid = @p0", TestDBid).Rows(0)(0)) > Now.AddMinutes(-5))
 
         ' Nothing changed: the list matches the last one sent, so nothing is uploaded.
         dueNow()
         Assert.Empty(PollCycle().Where(Function(f) f.EndsWith("-OTA_HotelInvCountNotifRQ.xml")))
 
         ' STD1 out of order for two nights: those days go up with one room less.
-        Exec(HotelDb, "INSERT INTO RoomStatus (RoomName, StatusID, StatusName, StartDate, EndDate) VALUES ('STD1', 1, 'Maintenance', @p0, @p1)", busDate.AddDays(5), busDate.AddDays(7))
+        TestDb.Execute(HotelDb, "INSERT INTO RoomStatus (RoomName, StatusID, StatusName, StartDate, EndDate) VALUES ('STD1', 1, 'Maintenance', @p0, @p1)", busDate.AddDays(5), busDate.AddDays(7))
         dueNow()
         Assert.Equal({Ymd(busDate) & ".." & Ymd(busDate.AddDays(4)) & " avail 3 sold 0",
                       Ymd(busDate.AddDays(5)) & ".." & Ymd(busDate.AddDays(6)) & " avail 2 sold 0",
                       Ymd(busDate.AddDays(7)) & ".." & Ymd(last) & " avail 3 sold 0"}, StdInventories(PollCycle()).ToArray())
-        Exec(HotelDb, "DELETE FROM RoomStatus")
+        TestDb.Execute(HotelDb, "DELETE FROM RoomStatus")
     End Sub
 
     <Fact>
     Public Sub J15_NotDueYetUploadsNothing()
         StartOnce()
         Prepare()
-        Exec("BririRoRes", "UPDATE Config SET LastFullUpdate = @p0 WHERE DBid = @p1", Now, TestDBid)
+        TestDb.Execute("BririRoRes", "UPDATE Config SET LastFullUpdate = @p0 WHERE DBid = @p1", Now, TestDBid)
         Assert.Empty(PollCycle())
     End Sub
 #End Region
@@ -614,21 +528,21 @@ Public Class eResTests
     Public Sub J22_LoadeResDatabaseCreatesTheSchemaAndProcedures()
         StartOnce()
         Prepare()
-        Dim procs = Rows("BririRoRes", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
+        Dim procs = TestDb.Rows("BririRoRes", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
         ' A new eRes database: no version table and none of the procedures.
-        Exec("BririRoRes", "DROP TABLE erOptions")
+        TestDb.Execute("BririRoRes", "DROP TABLE erOptions")
         For Each p In procs
-            Exec("BririRoRes", "DROP PROCEDURE " & p)
+            TestDb.Execute("BririRoRes", "DROP PROCEDURE " & p)
         Next
-        Assert.Empty(Rows("BririRoRes", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'").Rows)
+        Assert.Empty(TestDb.Rows("BririRoRes", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'").Rows)
 
         Prepare()
 
-        Dim ver = Rows("BririRoRes", "SELECT AuxS1, AuxS2, AuxL1, AuxL2 FROM erOptions WHERE ProcessName = 'DBversion'")
+        Dim ver = TestDb.Rows("BririRoRes", "SELECT AuxS1, AuxS2, AuxL1, AuxL2 FROM erOptions WHERE ProcessName = 'DBversion'")
         Assert.Equal(1, ver.Rows.Count)
         Assert.Equal("1.0.3", ver.Rows(0)("AuxS1").ToString())
         Assert.Equal(3, CInt(ver.Rows(0)("AuxL2")))
-        Dim made = Rows("BririRoRes", "SELECT ROUTINE_NAME, ROUTINE_DEFINITION FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'")
+        Dim made = TestDb.Rows("BririRoRes", "SELECT ROUTINE_NAME, ROUTINE_DEFINITION FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'")
         Assert.Equal(31, made.Rows.Count)
         Assert.All(made.Rows.Cast(Of DataRow), Sub(r) Assert.StartsWith("/**Version=", r("ROUTINE_DEFINITION").ToString().TrimStart()))
         ' The procedures the interface calls by its resource names work on the new database.
@@ -639,10 +553,10 @@ Public Class eResTests
     Public Sub J22_AnOutdatedProcedureIsReplaced()
         StartOnce()
         Prepare()
-        Exec("BririRoRes", "DROP PROCEDURE ConfigRetrieveByID_sp")
-        Exec("BririRoRes", "EXEC dbo.sp_executesql @statement = N'/**Version=200001011**Name=ConfigRetrieveByID_sp**/ CREATE PROCEDURE dbo.ConfigRetrieveByID_sp (@DBid int) AS SELECT DBid FROM [Config] WHERE DBid = -1'")
+        TestDb.Execute("BririRoRes", "DROP PROCEDURE ConfigRetrieveByID_sp")
+        TestDb.Execute("BririRoRes", "EXEC dbo.sp_executesql @statement = N'/**Version=200001011**Name=ConfigRetrieveByID_sp**/ CREATE PROCEDURE dbo.ConfigRetrieveByID_sp (@DBid int) AS SELECT DBid FROM [Config] WHERE DBid = -1'")
         Prepare()
-        Dim def = Rows("BririRoRes", "SELECT ROUTINE_DEFINITION FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME = 'ConfigRetrieveByID_sp'").Rows(0)(0).ToString()
+        Dim def = TestDb.Rows("BririRoRes", "SELECT ROUTINE_DEFINITION FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME = 'ConfigRetrieveByID_sp'").Rows(0)(0).ToString()
         Assert.Contains("Version=200907311", def)
         Assert.True(SeltaRel.Config.Create(TestDBid).Exist)
     End Sub

@@ -8,25 +8,9 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class eResWatchTests
 
-    Private Shared ReadOnly SaUser As String = If(Environment.GetEnvironmentVariable("GM_SA_USER"), "sa")
-    Private Shared ReadOnly SaPassword As String = If(Environment.GetEnvironmentVariable("GM_SA_PASSWORD"), "SaPass123")
-
-    ''' <summary>This machine's name (it resolves to 127.0.0.1), with the stand-in's port when not 1433.</summary>
-    Private Shared ReadOnly Property ServerName As String
-        Get
-            Dim port = Environment.GetEnvironmentVariable("GM_SQL_PORT")
-            Return Environment.MachineName & If(String.IsNullOrEmpty(port) OrElse port = "1433", "", "," & port)
-        End Get
-    End Property
-
     Private Shared ReadOnly Property StandInConnection As String
         Get
-            Dim b As New SqlConnectionStringBuilder
-            b.DataSource = ServerName
-            b.InitialCatalog = "BririRoRes"
-            b.UserID = SaUser
-            b.Password = SaPassword
-            Return b.ConnectionString
+            Return TestDb.Connection("BririRoRes")
         End Get
     End Property
 
@@ -39,15 +23,7 @@ Public Class eResWatchTests
     ''' </summary>
     Private Shared Sub StartStandIn()
         If started Then Return
-        Dim d = New DirectoryInfo(AppContext.BaseDirectory)
-        While Not File.Exists(Path.Combine(d.FullName, "stubs", "SqlServer", "start"))
-            d = d.Parent
-        End While
-        Dim psi As New System.Diagnostics.ProcessStartInfo("bash", """" & Path.Combine(d.FullName, "stubs", "SqlServer", "start") & """") With {.UseShellExecute = False}
-        Using p = System.Diagnostics.Process.Start(psi)
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New Exception("stubs/SqlServer/start failed")
-        End Using
+        TestDb.StartStandIn()
         SelbeDex.Sing.Instance.sConn = StandInConnection
         Dim chk As New QuateTec.SPverCheck
         chk.CheckStoredProcs()
@@ -81,10 +57,10 @@ Public Class eResWatchTests
 
     ''' <summary>Fills the Database form for SQL authentication and presses Test.</summary>
     Private Shared Sub FillAndTest(ByVal f As Global.eResWatch.Database, ByVal password As String)
-        Ctl(Of TextBox)(f, "ServerNameTextBox").Text = ServerName
+        Ctl(Of TextBox)(f, "ServerNameTextBox").Text = TestDb.ServerName
         Ctl(Of TextBox)(f, "DBNameTextBox").Text = "BririRoRes"
         Ctl(Of CheckBox)(f, "ISCheckBox").Checked = False
-        Ctl(Of TextBox)(f, "UserIDTextBox").Text = SaUser
+        Ctl(Of TextBox)(f, "UserIDTextBox").Text = TestDb.SaUser
         Ctl(Of TextBox)(f, "PasswordTextBox").Text = password
         Ctl(Of Button)(f, "TestButton").PerformClick()
     End Sub
@@ -96,20 +72,20 @@ Public Class eResWatchTests
             Sub()
                 Using f As New Global.eResWatch.Database
                     f.Show()
-                    FillAndTest(f, SaPassword)
+                    FillAndTest(f, TestDb.SaPassword)
                     Assert.Equal("SUCCESS", Ctl(Of Label)(f, "lblTest").Text)
                     Ctl(Of Button)(f, "SaveButton").PerformClick()
                     Assert.True(f.IsDisposed OrElse Not f.Visible, "Save closes the form")
                 End Using
                 Dim saved As New SqlConnectionStringBuilder(GetSetting("eResWatch", "DB", "Connection", ""))
-                Assert.Equal(ServerName.ToUpper, saved.DataSource)
+                Assert.Equal(TestDb.ServerName.ToUpper, saved.DataSource)
                 Assert.Equal("BririRoRes", saved.InitialCatalog)
-                Assert.Equal(SaUser, saved.UserID)
-                Assert.Equal(SaPassword, saved.Password)
+                Assert.Equal(TestDb.SaUser, saved.UserID)
+                Assert.Equal(TestDb.SaPassword, saved.Password)
                 Assert.False(saved.IntegratedSecurity)
                 ' The same string is also written next to the program (here: the test host).
                 Assert.Equal(saved.ConnectionString, New SqlConnectionStringBuilder(File.ReadAllText(Path.Combine(Application.StartupPath, "DTTR.DB"))).ConnectionString)
-                Assert.Equal("Server:" & ServerName.ToUpper & " (Connected)", MainWindowStatus())
+                Assert.Equal("Server:" & TestDb.ServerName.ToUpper & " (Connected)", MainWindowStatus())
             End Sub)
     End Sub
 
@@ -120,17 +96,17 @@ Public Class eResWatchTests
             Sub()
                 Using f As New Global.eResWatch.Database
                     f.Show()
-                    FillAndTest(f, SaPassword & "-wrong")
+                    FillAndTest(f, TestDb.SaPassword & "-wrong")
                     Dim lbl = Ctl(Of Label)(f, "lblTest")
                     Assert.Equal("FAILED", lbl.Text)
-                    Assert.Contains("Login failed for user '" & SaUser & "'", Part(Of ToolTip)(f, "ToolTip1").GetToolTip(lbl))
+                    Assert.Contains("Login failed for user '" & TestDb.SaUser & "'", Part(Of ToolTip)(f, "ToolTip1").GetToolTip(lbl))
                     ' Save keeps the last tested connection even though it failed.
                     Ctl(Of Button)(f, "SaveButton").PerformClick()
                 End Using
-                Assert.Equal(SaPassword & "-wrong", New SqlConnectionStringBuilder(GetSetting("eResWatch", "DB", "Connection", "")).Password)
+                Assert.Equal(TestDb.SaPassword & "-wrong", New SqlConnectionStringBuilder(GetSetting("eResWatch", "DB", "Connection", "")).Password)
                 Dim status = MainWindowStatus()
-                Assert.StartsWith("Server:" & ServerName.ToUpper & " (NOT Connected) [", status)
-                Assert.Contains("Login failed for user '" & SaUser & "'", status)
+                Assert.StartsWith("Server:" & TestDb.ServerName.ToUpper & " (NOT Connected) [", status)
+                Assert.Contains("Login failed for user '" & TestDb.SaUser & "'", status)
             End Sub)
     End Sub
 
