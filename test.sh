@@ -3,7 +3,7 @@
 # the Debian packages that are missing and starts the services the tests use (see README.md).
 set -euo pipefail
 cd "$(dirname "$0")"
-packages=(mono-complete xvfb xauth python3-aiosmtpd socat mariadb-server iproute2 openssl)
+packages=(mono-complete xvfb xauth python3-aiosmtpd socat mariadb-server iproute2 openssl xdg-utils)
 missing=()
 for p in "${packages[@]}"; do dpkg -s "$p" >/dev/null 2>&1 || missing+=("$p"); done
 if [ ${#missing[@]} -gt 0 ]; then

@@ -185,3 +185,18 @@ GO
 INSERT INTO dbo.erOptions (ProcessName, AuxL1, AuxL2, AuxS1, AuxS2, AuxD1, AuxD2, AuxD3, AuxD4)
 VALUES ('DBversion', 0, 3, '1.0.3', '1', '2009-12-31', '2009-12-31', '2009-12-31', '2009-12-31')
 GO
+
+-- The OTA codes the programs look up (OTAcode.Create): the ADT row whose presence marks the code
+-- tables as loaded (BririRoRES LoadOTAcodes), and the text of every error either channel raises
+-- (ErrorMessage.Create), named as in the OpenTravel error code list; OTA2004B/OTA_CodeTable.xml
+-- (019) lists the same ERR codes.
+INSERT INTO dbo.OTAcode (CodeName, CodeType, CodeValue) VALUES
+('Additional Detail Type', 'ADT', '0'),
+('Invalid currency code', 'ERR', '61'),
+('Booking reference invalid', 'ERR', '87'),
+('Duplicate booking', 'ERR', '94'),
+('Accommodation - no availability', 'ERR', '104'),
+('Category of room/unit invalid', 'ERR', '116'),
+('Reservation already exists', 'ERR', '127'),
+('Reservation date has passed', 'ERR', '254')
+GO

@@ -146,6 +146,7 @@ Public Class Midas
             mst.TMSport = mst._TMStcpip.AuxL2
             mst.GMPort = mst._TMStcpip.AuxL3
             mst.IPaddress = mst._TMStcpip.AuxS1
+            mst.CostDivisor = mst._TMStcpip.AuxL4
         End If
 
         ' The default group: connection type as an integer, minimum time, exchange type by name,
@@ -206,6 +207,7 @@ Public Class Midas
         _TMStcpip.AuxL2 = TMSport
         _TMStcpip.AuxL3 = GMPort
         _TMStcpip.AuxS1 = IPaddress
+        _TMStcpip.AuxL4 = CostDivisor
         _TMStcpip.Save()
 
         _TMSdefault.AuxL2 = defConn

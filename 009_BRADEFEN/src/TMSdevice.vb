@@ -233,9 +233,9 @@ Public Class TMSDeviceMidasSER
                     End If
                 End If
                 TM.Duration = mm.ToString("00") & ":" & ss.ToString("00") & ":" & dsec.ToString("00")
-                ' The cost is in hundredths: "001250" becomes 12.5, written with the current
-                ' culture's decimal separator. A non-numeric cost sets BadData, but the record is
-                ' still returned.
+                ' The cost is passed on as a number, "001250" becomes 1250, which the interface
+                ' divides by the Cost Divisor setting. A non-numeric cost sets BadData, but the
+                ' record is still returned.
                 TM.Cost = inMsg.Substring(37, 6).Trim
                 If Not IsNumeric(TM.Cost) Then
                     TM.BadData = True
@@ -243,7 +243,6 @@ Public Class TMSDeviceMidasSER
                     Dim tcst As Decimal = 0
                     Try
                         tcst = TM.Cost
-                        tcst = tcst / 100
                         TM.Cost = tcst.ToString
                     Catch ex As Exception
                     End Try
@@ -263,8 +262,8 @@ Public Class TMSDeviceMidasSER
         Dim rs As TMSRoomStatus
         rs = New TMSRoomStatus  'in case of error creating thies objects
         Try
-            ' Unlike CR, the room is not trimmed. The status code sits at positions 13 and 14.
-            rs.Room = inMsg.Substring(7, 5)
+            ' The status code sits at positions 13 and 14.
+            rs.Room = inMsg.Substring(7, 5).Trim
             If IsNumeric(inMsg.Substring(13, 2)) Then
                 Select Case CInt(inMsg.Substring(13, 2))
                     Case 1

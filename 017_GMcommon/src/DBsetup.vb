@@ -70,6 +70,9 @@ Public Class DBsetup
                 Me.btnDBadd.Visible = True
             End If
             Try
+                ' On this workstation's server the master schema and procedures are checked first, as
+                ' a GM program's start does there, so that a new master database can be filled.
+                If bldr.DataSource.Split("\"c)(0) = GMGlobal.Instance.WrksName.ToUpper Then GMIIbase.CheckGM2master()
                 ' DBsetup is no GMIIbase, so nothing else fills the list here: read it from the master.
                 If GMGlobal.Instance.SecList Is Nothing Then GMGlobal.Instance.SecList = SecurityList.Create
                 Me.SecurityListBindingSource.DataSource = GMGlobal.Instance.SecList

@@ -119,10 +119,7 @@ Partial Public Class GMIIbase
         BradeFen._Settings.DBconnG2M(bldr.ConnectionString.ToString)
         If varx.ToUpper = GMGlobal.Instance.WrksName.ToUpper Then
             Try
-                Dim gmII As New _SchemaCheckGM2master
-                If gmII.CheckSchema Then
-                    LoadStoredProcesGM2master()
-                End If
+                CheckGM2master()
             Catch ex As Exception
                 Throw New Exception(ex.Message)
             End Try
@@ -281,9 +278,19 @@ Partial Public Class GMIIbase
 
     End Sub
     ''' <summary>
+    ''' The master schema check, then its procedure check when the schema is current: run by
+    ''' LoadDatabase on the main server, and by DBsetup's Test against this workstation's server.
+    ''' </summary>
+    Friend Shared Sub CheckGM2master()
+        Dim gmII As New _SchemaCheckGM2master
+        If gmII.CheckSchema Then
+            LoadStoredProcesGM2master()
+        End If
+    End Sub
+    ''' <summary>
     ''' Logs recompiled GM2master procedures only; exceptions are discarded.
     ''' </summary>
-    Private Sub LoadStoredProcesGM2master()
+    Private Shared Sub LoadStoredProcesGM2master()
         Dim errorsFound As Boolean = False
         Try
             Dim vs As New _VerCheckGM2

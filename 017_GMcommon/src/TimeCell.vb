@@ -16,8 +16,11 @@ Public Class TimeCell
         MyBase.InitializeEditingControl(rowIndex,
                                  initialFormattedValue, dataGridViewCellStyle)
 
+        ' Mono's text-box cell puts its own text box in place of the picker; the typed time is
+        ' then parsed into the cell's DateTime value.
         Dim ctl As TimeEditingControl =
-              CType(DataGridView.EditingControl, TimeEditingControl)
+              TryCast(DataGridView.EditingControl, TimeEditingControl)
+        If ctl Is Nothing Then Return
 
         ' CDate throws InvalidCastException when the cell holds DBNull or a value that cannot
         ' convert to a date.

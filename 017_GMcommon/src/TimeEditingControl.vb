@@ -2,8 +2,8 @@ Imports System.Drawing
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Time picker the grid shows while a TimeCell is being edited; the grid works with it only through
-''' IDataGridViewEditingControl.
+''' Time picker the grid shows while a TimeCell is being edited (on Mono the grid's text box stands in
+''' for it); the grid works with it only through IDataGridViewEditingControl.
 ''' </summary>
 Class TimeEditingControl
 

@@ -237,6 +237,10 @@ Public Class GMcommonTests
         StartStandIn()
         DeleteSecurityRows(HotelDb)
         DeleteSecurityRows("GMgone")
+        ' A new master database: none of its procedures are in place yet.
+        For Each r As DataRow In TestDb.Rows("GM2master", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES").Rows
+            TestDb.Execute("GM2master", "DROP PROCEDURE " & r(0).ToString())
+        Next
         WithNoSavedConnections(
             Sub()
                 Using f As New GMcommon.DBsetup

@@ -16,9 +16,6 @@ Public Class In1Tests
     Private Shared ReadOnly HotelDb As String = If(Environment.GetEnvironmentVariable("GM_HOTEL_DB"), "GMhotel")
     ''' <summary>The In1 channel's Config DBid as stubs/hotelsetup/setup In1 writes it.</summary>
     Private Shared ReadOnly DBid As Integer = CInt(If(Environment.GetEnvironmentVariable("IN1_DBID"), "2"))
-    ''' <summary>The error numbers of the rejections, with the OTA code texts the tests give them where BririRoRes has none.</summary>
-    Private Shared ReadOnly Rejections As New Dictionary(Of Integer, String) From {
-        {94, "Booking already imported"}, {104, "No room could be assigned"}, {116, "Unknown room type"}, {254, "Reservation date has passed"}}
 
     Private Shared prepared As Boolean = False
 
@@ -30,9 +27,8 @@ Public Class In1Tests
 
     ''' <summary>
     ''' Starts the SQL Server and In1 stand-ins, writes the GHM\DBase1 slot and the In1 hotel and channel
-    ''' settings (all idempotent), and gives the four error numbers an OTA code text where BririRoRes has
-    ''' none, so each rejection can be told apart in the log. The program keeps its availability snapshot
-    ''' in %temp%; here that is a folder of the run.
+    ''' settings (all idempotent). The program keeps its availability snapshot in %temp%; here that is a
+    ''' folder of the run.
     ''' </summary>
     Private Shared Sub Prepare()
         If prepared Then Return
@@ -40,11 +36,6 @@ Public Class In1Tests
         TestDb.RunScript("stubs/In1/start")
         TestDb.RunScript("stubs/GHMsettings/set")
         TestDb.RunScript("stubs/hotelsetup/setup", "In1")
-        For Each r In Rejections
-            If CInt(TestDb.Scalar("BririRoRes", "SELECT COUNT(*) FROM OTAcode WHERE CodeType = @p0 AND CodeValue = @p1", "ERR", r.Key.ToString)) = 0 Then
-                TestDb.Execute("BririRoRes", "INSERT INTO OTAcode (CodeName, CodeType, CodeValue, Definition) VALUES (@p0, @p1, @p2, '')", r.Value, "ERR", r.Key.ToString)
-            End If
-        Next
         If String.IsNullOrEmpty(Environment.GetEnvironmentVariable("temp")) Then
             Directory.CreateDirectory(Path.Combine(In1Dir, "temp"))
             Environment.SetEnvironmentVariable("temp", Path.Combine(In1Dir, "temp"))
@@ -147,9 +138,9 @@ Public Class In1Tests
         Return Environment.GetEnvironmentVariable("temp") & "\" & "AvailLst.sti" & DBid.ToString
     End Function
 
-    ''' <summary>Asserts that the booking was rejected with this error number: logged, and no reservation.</summary>
-    Private Shared Sub AssertRejected(ByVal id As String, ByVal errNo As Integer)
-        Assert.Contains("* Error: " & Global.SeltaRel.ErrorMessage.Create(errNo).ErrMsg, LogFor(id))
+    ''' <summary>Asserts that the booking was rejected with the OTA text of its error: logged, and no reservation.</summary>
+    Private Shared Sub AssertRejected(ByVal id As String, ByVal errText As String)
+        Assert.Contains("* Error: " & errText, LogFor(id))
         Assert.DoesNotContain("New reservation from In1", LogFor(id))
         Assert.Equal(0, ReservationsFor(id).Rows.Count)
         Assert.True(File.Exists(Path.Combine(In1Dir, "done", id & ".xml")), "the booking was fetched")
@@ -312,7 +303,7 @@ Public Class In1Tests
                     File.Delete(Path.Combine(In1Dir, "done", id & ".xml"))
                     Queue(id, booking_)
                     Tick(f)
-                    Assert.Contains("* Error: " & Global.SeltaRel.ErrorMessage.Create(94).ErrMsg, LogFor(id))
+                    Assert.Contains("* Error: Duplicate booking", LogFor(id))
                     Assert.Equal(1, ReservationsFor(id).Rows.Count)
                     Assert.Equal(1, LogFor(id).Where(Function(t) t = "New reservation from In1").Count())
                 Finally
@@ -329,7 +320,7 @@ Public Class In1Tests
                 Try
                     Queue(id, Booking(id, BusDate().AddDays(-1).AddHours(12), BusDate().AddDays(165), 2, "DBL", "Double"))
                     Tick(f)
-                    AssertRejected(id, 254)
+                    AssertRejected(id, "Reservation date has passed")
                 Finally
                     RemoveBookings(id)
                 End Try
@@ -344,7 +335,7 @@ Public Class In1Tests
                 Try
                     Queue(id, Booking(id, Now, BusDate().AddDays(170), 2, "NOSUCHCODE", "Penthouse"))
                     Tick(f)
-                    AssertRejected(id, 116)
+                    AssertRejected(id, "Category of room/unit invalid")
                 Finally
                     RemoveBookings(id)
                 End Try
@@ -360,8 +351,8 @@ Public Class In1Tests
                     ' STE is a mapped room type with no rooms.
                     Queue(id, Booking(id, Now, BusDate().AddDays(175), 2, "STE", "Suite"))
                     Tick(f)
-                    AssertRejected(id, 104)
-                    Assert.DoesNotContain("* Error: " & Global.SeltaRel.ErrorMessage.Create(116).ErrMsg, LogFor(id))
+                    AssertRejected(id, "Accommodation - no availability")
+                    Assert.DoesNotContain("* Error: Category of room/unit invalid", LogFor(id))
                 Finally
                     RemoveBookings(id)
                 End Try

@@ -509,6 +509,28 @@ Public Class PosSettingsTests
     End Sub
 
     <Fact>
+    Public Sub J9_ATimeTypedIntoTheGridIsStoredAsThatTime()
+        PosHotel.Prepare()
+        PosHotel.SeedHotelA()
+        PosHotel.SeedSettings(2334, False, Enumerable.Range(0, 12).Select(Function(i) (i \ 3 + 1, i Mod 3 + 1, "", 0, 0)).ToList())
+        PosHotel.WithHotelSlots(
+            Sub()
+                Using f As New Global.GMposSettings.GMposDB
+                    PosHotel.Answering(AddressOf f.Show, DialogResult.OK)
+                    Application.DoEvents()
+                    SelectCentre(f, "BAR")
+                    ' The Begin Time cell of the first slot, edited as a click on it does, and typed into.
+                    Dim g = Grid(f, "RevDeptListDataGridView")
+                    g.CurrentCell = g.Rows(0).Cells(g.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.HeaderText = "Begin Time").Index)
+                    Assert.True(g.BeginEdit(True))
+                    g.EditingControl.Text = "06:00"
+                    Assert.True(g.EndEdit())
+                    Assert.Equal("06:00", SlotRows(f)(0).StartTime.ToString("HH:mm"))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J9_RemoveRevenueCentreDeletesItsTwelveRows()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()

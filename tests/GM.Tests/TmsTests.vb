@@ -77,8 +77,8 @@ Public Module TmsEnv
 
     ''' <summary>
     ''' Writes TMS interface 1's settings through BRADEFEN's Midas, the way GMtelSettings saves them:
-    ''' rates 100 % markup, minimum 2, VAT 15 % (rooms), minimum call time 5 s, bad calls to BADTEL /
-    ''' Telephone, and GMtmsA and GMtmsB as the active databases.
+    ''' rates 100 % markup, minimum 2, VAT 15 % (rooms), minimum call time 5 s, cost divisor 100, bad
+    ''' calls to BADTEL / Telephone, and GMtmsA and GMtmsB as the active databases.
     ''' </summary>
     Public Sub Configure(ByVal type As Midas.TMStype, ByVal connType As Midas.ConnType, ByVal commonFile As String, ByVal serCom As String, ByVal gmPort As Integer)
         _Settings.DBconnG2M(Conn("GM2master"))
@@ -94,6 +94,7 @@ Public Module TmsEnv
         m.RoomPerMarkup = 100
         m.RoomMinCharge = 2
         m.RoomVATRate = 15
+        m.CostDivisor = 100
         m.BadCallAcc = BadAcc
         m.BadDeptName = TelDept
         For Each db In {HotelA, HotelB}
@@ -351,18 +352,24 @@ Public Class TmsTcpTests
                                         Return received.Any(Function(r) r.Contains(",101,3,0,T101,English,01,Mr Tmstester,")) AndAlso received.Any(Function(r) r.Contains(",102,2,0,,English,01,ZZZ,"))
                                     End SyncLock
                                 End Function, 60), "GuestData for 101 and 102")
-            ' A CR record from the service (two header bytes, then SOH) is acknowledged and posted.
-            Dim body = "CR1422 " & "101".PadRight(5) & " 0325 " & "02155502" & New String(" "c, 11) & "001250"
-            Using c As New TcpClient("127.0.0.1", port)
-                Dim rec = Text.Encoding.ASCII.GetBytes(Chr(0) & Chr(45) & Chr(1) & Chr(2) & body & Chr(3))
-                c.GetStream().Write(rec, 0, rec.Length)
-                Dim ack(0) As Byte
-                Assert.Equal(1, c.GetStream().Read(ack, 0, 1))
-                Assert.Equal(6, CInt(ack(0)))
-            End Using
+            ' A record from the service (two header bytes, then SOH) is acknowledged.
+            Dim send = Sub(body As String)
+                           Using c As New TcpClient("127.0.0.1", port)
+                               Dim rec = Text.Encoding.ASCII.GetBytes(Chr(0) & Chr(45) & Chr(1) & Chr(2) & body & Chr(3))
+                               c.GetStream().Write(rec, 0, rec.Length)
+                               Dim ack(0) As Byte
+                               Assert.Equal(1, c.GetStream().Read(ack, 0, 1))
+                               Assert.Equal(6, CInt(ack(0)))
+                           End Using
+                       End Sub
+            send("CR1422 " & "101".PadRight(5) & " 0325 " & "02155502" & New String(" "c, 11) & "001250")
             Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows.Count > 0, 90), "call posted")
-            ' 001250 is 12.50 to the device and 0.125 after the cost divisor: the room minimum 2.00 plus 15 % VAT.
-            Assert.Equal(2.3D, CDec(TestDb.Rows(HotelA, "SELECT AmountBilled FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows(0)(0)))
+            ' 001250 over the cost divisor 100 is 12.50; plus 100 % markup 25.00, plus 15 % VAT 28.75.
+            Assert.Equal(28.75D, CDec(TestDb.Rows(HotelA, "SELECT AmountBilled FROM TelCallsProcessed WHERE CalledNumber = '02155502'").Rows(0)(0)))
+            ' A room status record 02 makes the clean room 101 dirty.
+            TestDb.Execute(HotelA, "UPDATE Housekeeping SET Status = 'C' WHERE RoomName = '101'")
+            send("RS1422 " & "101".PadRight(5) & " 02")
+            Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "D", 90), "room 101 dirty")
         Finally
             If p IsNot Nothing Then p.Kill()
             exchange.Stop()
@@ -423,6 +430,7 @@ Public Class TmsSettingsTests
                     Enter(f, "GMPortTextBox", "2399")
                     Enter(f, "TMSportTextBox", "2400")
                     Enter(f, "IPaddressTextBox", "127.0.0.1")
+                    Enter(f, "CostDivisorTextBox", "10")
                     Enter(f, "DefTypeComboBox", "TNG")
                     Enter(f, "DefConnComboBox", "File")
                     Enter(f, "DefCommonDirTextBox", common)
@@ -455,6 +463,7 @@ Public Class TmsSettingsTests
                     Assert.Equal("9", Ctl(Of TextBox)(f, "MinTimeTextBox").Text)
                     Assert.Equal("2399", Ctl(Of TextBox)(f, "GMPortTextBox").Text)
                     Assert.Equal("2400", Ctl(Of TextBox)(f, "TMSportTextBox").Text)
+                    Assert.Equal("10", Ctl(Of TextBox)(f, "CostDivisorTextBox").Text)
                     Assert.Equal("TNG", Ctl(Of ComboBox)(f, "DefTypeComboBox").Text)
                     Assert.Equal("File", Ctl(Of ComboBox)(f, "DefConnComboBox").Text)
                     Assert.Equal(common, Ctl(Of TextBox)(f, "DefCommonDirTextBox").Text)
