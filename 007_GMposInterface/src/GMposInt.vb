@@ -870,7 +870,8 @@ TryAgain:
 
     Private Sub btnViewResults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewResults.Click
         If IO.File.Exists(sfile) Then
-            System.Diagnostics.Process.Start(sfile)
+            ' Mono 6.8 cannot open a document by Process.Start(file) (mono/mono#17204), so hand it to xdg-open there
+            If Environment.OSVersion.Platform = PlatformID.Unix Then System.Diagnostics.Process.Start("xdg-open", sfile) Else System.Diagnostics.Process.Start(sfile)
         Else
             Mess = "There is no Test data"
             Buttons = MessageBoxButtons.OK
