@@ -269,11 +269,11 @@ Partial Public Class GMin1WIN
             Application.DoEvents()
             DebugMode = False
 
-            If (Now - timAvail).Minutes >= SendAvailUpdates Then
+            If (Now - timAvail).TotalMinutes >= SendAvailUpdates Then
                 Run_Avail()
                 timAvail = Now
             End If
-            If (Now - timComms).Minutes >= CheckCommsMins Then
+            If (Now - timComms).TotalMinutes >= CheckCommsMins Then
                 Run_Comms()
                 timComms = Now
             End If
@@ -777,7 +777,7 @@ Partial Public Class GMin1WIN
         Dim CallIn1 As Integer = 0
         Dim comms1 As New eResComms
         If Not comms1.SendPostIn1(sxml) Then
-            bOK = True
+            bOK = False
             Dim mBox As Boolean = False
             Try
                 Dim mess As String = "Received unknown response from In1:" & vbCrLf
@@ -902,7 +902,8 @@ Partial Public Class GMin1WIN
             ' on OTA_HotelResNotifRQ then decides whether anything is processed.
             NoResponse = DirectCast(xmls.Deserialize(New StringReader(xml)), in1_FB.In1_FetchBookingsRS)
         Catch ex As Exception
-
+            bSuccess = False
+            LogEvents.Write(LogEvents.Sources.eResLog, "GM-In1 bookings response could not be read:" & vbCrLf & ex.Message, EventLogEntryType.Error, LogEvents.eventID.IIsendAvailUpFail, 1)
         End Try
 
         Try
@@ -1101,10 +1102,13 @@ Partial Public Class GMin1WIN
                             End If
                             Dim allgo As Integer = rday - 1
                             aftDay = adRate.Total.AmountAfterTax
-                            ' A unit with NumberOfGuests of zero makes this Decimal division
-                            ' throw. The outer handler then catches it, and the rest of the
-                            ' response is not processed.
-                            aftChange = aftDay / GRO11(allgo).NumberOfGuests
+                            ' A unit with NumberOfGuests of zero takes the whole room rate as
+                            ' its adult rate.
+                            If GRO11(allgo).NumberOfGuests > 0 Then
+                                aftChange = aftDay / GRO11(allgo).NumberOfGuests
+                            Else
+                                aftChange = aftDay
+                            End If
                             GRO11(allgo).QuotedRoomRate = aftDay
                             GRO11(allgo).Rate1 = aftChange
                             GRO11(allgo).Rate3 = aftChange
@@ -1115,7 +1119,7 @@ Partial Public Class GMin1WIN
                             If RPDOriginal = True Then
                                 Dim hp As TimeSpan = prevday.Subtract(currentday)
                                 day = hp.Days
-                                For kl As Integer = day To day + DOR - 1
+                                For kl As Integer = day To DOR - 1
                                     GRO11(allgo).RPDlist(kl).Rate = aftDay + DrChange + ftChange
                                     GRO11(allgo).RPDlist(kl).RatePP = bftDay
                                     GRO11(allgo).RPDlist(kl).RateAdult = aftChange
@@ -1383,7 +1387,7 @@ out1:
 
                             End If
                         Next
-                        If saveOK Then
+                        If Not saveOK Then
                             bSuccess = False
 
                         End If
