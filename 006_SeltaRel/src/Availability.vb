@@ -418,6 +418,8 @@ Public Class Availability
             Me.Exist = True
             bRes = True
         Catch ex As SqlClient.SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            SelbeDex.ErrorHandler.ProcessException(My.Application, args, "Availability_Save error: " & My.Resources.SP_AvailabilitySave.ToString)
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             SelbeDex.ErrorHandler.ProcessException(My.Application, args, "Availability_Save error: " & My.Resources.SP_AvailabilitySave.ToString)
