@@ -667,6 +667,9 @@ Public Class Config
       Me.Exist = True
       _Return = True
     Catch ex As SqlClient.SqlException
+      Dim AEs = New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+      ErrorHandler.ProcessException(My.Application, AEs, "Config_Save error: " & My.Resources.SP_ConfigSave.ToString)
+      _Return = False
     Catch Ex As Exception
       Dim AEe = New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, Ex)
       ErrorHandler.ProcessException(My.Application, AEe, "Config_Save error: " & My.Resources.SP_ConfigSave.ToString)
@@ -713,7 +716,8 @@ Public Class ConfigList
         Next
       End If
     Catch ex As Exception
-
+      Dim AEe = New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+      ErrorHandler.ProcessException(My.Application, AEe, "ConfigList_Create error: " & _SQL)
     End Try
     Return _List
   End Function
