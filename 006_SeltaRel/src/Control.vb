@@ -167,7 +167,8 @@ Public Class Control
             Exist = True
             rtBool = True
         Catch ex As SqlClient.SqlException
-
+            ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Control_Save error: " & My.Resources.SP_ControlSave.ToString)
+            rtBool = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Control_Save error: " & My.Resources.SP_ControlSave.ToString)
             rtBool = False
