@@ -301,12 +301,15 @@ Public Class Log
       'Set the return value to show success
       res = True
     Catch ex As SqlClient.SqlException
+      Dim eh As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+      ErrorHandler.ProcessException(My.Application, eh, "Log_Save error: " & My.Resources.SP_LogSave.ToString)
+      res = False
     Catch ex As Exception
       Dim eh As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
       ErrorHandler.ProcessException(My.Application, eh, "Log_Save error: " & My.Resources.SP_LogSave.ToString)
       res = False
     End Try
-    ' A SqlException returns False without being passed to ErrorHandler.
+    ' A SqlException returns False after being passed to ErrorHandler.
     Return res
   End Function
 End Class
