@@ -119,6 +119,8 @@ Public Class OTAcode
         Catch ex As Exception
             Dim ue As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, ue, "OTAcode_Create error: " & My.Resources.SP_OTAcodeRetrieveByID.ToString())
+            ' A blank entity that is neither Added nor existing, so a later Save inserts nothing.
+            Return New OTAcode
         End Try
 
         Dim data As New OTAcode
@@ -155,6 +157,8 @@ Public Class OTAcode
         Catch ex As Exception
             Dim ue As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, ue, "OTAcode_Create error: " & My.Resources.SP_OTAcodeRetrieveByKey.ToString())
+            ' A blank entity that is neither Added nor existing, so a later Save inserts nothing.
+            Return New OTAcode
         End Try
 
         Dim data As New OTAcode
@@ -182,8 +186,8 @@ Public Class OTAcode
 
 #Region " Save "
     Public Function Save() As Boolean
-        ' Stays False on any exception; a SqlException returns False without going through
-        ' ErrorHandler.
+        ' Stays False on any exception; a SqlException also goes through ErrorHandler and
+        ' returns False.
         Dim result As Boolean = False
         Try
             Dim dt As DataTable = DAC.ExecuteDataTable(My.Resources.SP_OTAcodeSave, _
@@ -206,6 +210,9 @@ Public Class OTAcode
             Exist = True
             result = True
         Catch ex1 As SqlException
+            Dim ue As New ApplicationServices.UnhandledExceptionEventArgs(True, ex1)
+            ErrorHandler.ProcessException(My.Application, ue, "OTAcode_Save error: " & My.Resources.SP_OTAcodeSave.ToString())
+            result = False
         Catch ex As Exception
             Dim ue As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, ue, "OTAcode_Save error: " & My.Resources.SP_OTAcodeSave.ToString())
