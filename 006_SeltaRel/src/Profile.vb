@@ -206,8 +206,8 @@ Public Class Profile
             Return _Fax
         End Get
         Set(ByVal Value As String)
+            Value = CleanStr(Value, 50)
             If _Fax <> Value Then
-                Value = CleanStr(Value, 50)
                 Dim val As String = CN_Fax
                 DataStateChanged(EntityStateEnum.Modified)
                 _Fax = Value
