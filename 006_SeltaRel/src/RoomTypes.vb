@@ -272,6 +272,10 @@ Public Class RoomTypes
             Save = True
 
         Catch sql_ex As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application,
+                                           New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sql_ex), _
+                                           "RoomTypes_Save error: " & My.Resources.SP_RoomTypesSave.ToString)
+            Save = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application,
                                            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
