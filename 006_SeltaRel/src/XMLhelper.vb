@@ -389,7 +389,7 @@ Public Class XMLhelper
         req.WriteStartElement(NS.ToString)
         req.WriteAttributeString("xmlns", "http://www.opentravel.org/OTA/2003/05")
         req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
-        req.WriteAttributeString("xmlns:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
+        req.WriteAttributeString("xsi:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
         req.WriteAttributeString("Target", "Production")
         req.WriteAttributeString("Version", "1.2")
     End Sub
@@ -401,7 +401,7 @@ Public Class XMLhelper
         req.WriteStartElement(NS.ToString)
         req.WriteAttributeString("xmlns", "http://www.opentravel.org/OTA/2003/05")
         req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
-        req.WriteAttributeString("xmlns:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
+        req.WriteAttributeString("xsi:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
         req.WriteAttributeString("EchoToken", Echo.ToString)
         req.WriteAttributeString("SequenceNmbr", SeqNo.ToString)
         req.WriteAttributeString("Target", "Production")
