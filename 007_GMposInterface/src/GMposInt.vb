@@ -149,7 +149,14 @@ Public Class GMposInt
                 lngStartTick = Now.Ticks
                 ReDim receivedBuf(1024)
                 Dim iRealOffset As Integer
-                iRealOffset = m_ClientSocket.Receive(receivedBuf)
+                Try
+                    m_ClientSocket.ReceiveTimeout = 30000
+                    iRealOffset = m_ClientSocket.Receive(receivedBuf)
+                Catch ex As SocketException
+                    Me.Invoke(showMsg, "Socket Error: " & ex.Message.ToString)
+                    m_ClientSocket.Close()
+                    GoTo TryAgain
+                End Try
                 If (Now.Ticks - lngStartTick) / 10000000.0 > 30 Or m_ThreadActionState.StopThread Then
                     ' Timed out, send notice to client.
                     Try
@@ -161,8 +168,10 @@ Public Class GMposInt
                             Catch ex As Exception
                             End Try
                         End If
+                        m_ClientSocket.Close()
                         GoTo TryAgain
                     Catch ex As Exception
+                        m_ClientSocket.Close()
                         GoTo TryAgain
                     End Try
 
@@ -185,6 +194,7 @@ Public Class GMposInt
                         Application.DoEvents()
                     End If
                 Catch ex As Exception
+                    m_ClientSocket.Close()
                     GoTo tryAgain
                 End Try
 
@@ -204,6 +214,8 @@ TryAgain:
             Me.Invoke(showMsg, "Socket Error: " & exception.Message.ToString)
         Catch exception As Exception
             Me.Invoke(showMsg, "Gen Error: " & exception.Message.ToString)
+        Finally
+            If m_Listener IsNot Nothing Then m_Listener.Close()
         End Try
 
     End Sub
@@ -213,7 +225,7 @@ TryAgain:
         If tbRes.TextLength > 2000 Then
             Dim TextString As String = String.Empty
             TextString = tbRes.Text
-            tbRes.Text = TextString.ToString.Substring(1, 200)
+            tbRes.Text = TextString.ToString.Substring(0, 200)
         End If
     End Sub
 
@@ -359,7 +371,11 @@ TryAgain:
                                                 .bTip = False
                                             End Try
                                             Try
-                                                If .TransTotal <> .Food1 + .Bev1 + .Spare1_1 + .Spare2_1 + .Tip Then
+                                                If sarr(0).ToUpper = "PP01" Then
+                                                    If .TransTotal <> .Food1 + .Bev1 + .Spare1_1 + .Spare2_1 Then
+                                                        .bTotal = False
+                                                    End If
+                                                ElseIf .TransTotal <> .Food1 + .Bev1 + .Spare1_1 + .Spare2_1 + .Tip Then
                                                     .bTotal = False
                                                 End If
                                                 Select Case sarr(2).ToUpper
@@ -606,6 +622,10 @@ TryAgain:
                                                     sRes = "Fail~" & .POSid & "~" & .TransNo & "~INVALID FORMAT"
                                                 ElseIf (Not .bSpare1_2) Or (Not .bSpare1_3) Or _
                                                        (Not .bSpare2_2) Or (Not .bSpare2_3) Then
+                                                    sRes = "Fail~" & .POSid & "~" & .TransNo & "~INVALID FORMAT"
+                                                ElseIf (Not .bTransTotal) Or (Not .bTotal) Or (Not .bFood1) Or (Not .bBev1) Or _
+                                                       (Not .bSpare1_1) Or (Not .bSpare2_1) Or _
+                                                       ((Not .bTip) And sarr(0).ToUpper <> "PP01") Then
                                                     sRes = "Fail~" & .POSid & "~" & .TransNo & "~INVALID FORMAT"
                                                 End If
 
