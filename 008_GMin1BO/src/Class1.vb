@@ -290,7 +290,7 @@ Public Class XMLhelper
         req.WriteStartElement(NS.ToString)
         req.WriteAttributeString("xmlns", "http://www.opentravel.org/OTA/2003/05")
         req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
-        req.WriteAttributeString("xmlns:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
+        req.WriteAttributeString("xsi:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
         req.WriteAttributeString("Target", "Production")
         req.WriteAttributeString("Version", "1.000")
     End Sub
@@ -305,7 +305,7 @@ Public Class XMLhelper
         If OTAtype <> SeltaRel.eResComms.MessType.NoOta Then
             req.WriteStartElement(OTAtype.ToString)
             req.WriteAttributeString("xmlns", "http://www.opentravel.org/OTA/2003/05")
-            req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchemainstance")
+            req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
             req.WriteAttributeString("xsi:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & OTAtype.ToString & ".xsd")
             req.WriteAttributeString("Target", "Production")
             req.WriteAttributeString("Version", "1.000")
@@ -319,7 +319,7 @@ Public Class XMLhelper
         req.WriteStartElement(NS.ToString)
         req.WriteAttributeString("xmlns", "http://www.opentravel.org/OTA/2003/05")
         req.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
-        req.WriteAttributeString("xmlns:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
+        req.WriteAttributeString("xsi:schemaLocation", "http://www.opentravel.org/OTA/2003/05 " & NS.ToString & ".xsd")
         req.WriteAttributeString("EchoToken", Echo.ToString)
         req.WriteAttributeString("SequenceNmbr", SeqNo.ToString)
         req.WriteAttributeString("Target", "Production")
