@@ -279,7 +279,7 @@ Public Class AccountLedgerPosting
 #End Region 'Properties
     ''' <summary>
     ''' An ID of 0 skips the query and yields a new Added object. If the query throws, the error is
-    ''' reported and the result looks the same as a missing row: Added, with Exist False and the
+    ''' reported and rethrown. A missing row gives an Added object with Exist False and the
     ''' requested ID.
     ''' </summary>
     Public Shared Function Create(ByVal UnqID As Integer) As AccountLedgerPosting
@@ -292,6 +292,7 @@ Public Class AccountLedgerPosting
                 dt = ExecuteDataTable(sp, params)
             Catch ex As System.Exception
                 ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AccountLedgerPosting_Create error: " & My.Resources.SP_AccountLedgerPostingRetrieveByID)
+                Throw
             End Try
         End If
         Dim aAccountLedgerPosting As New AccountLedgerPosting()
@@ -373,6 +374,7 @@ Public Class AccountLedgerPosting
             Exist = True
             Success = True
         Catch ex As SqlException
+            ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AccountLedgerPosting_Save error: " & My.Resources.SP_AccountLedgerPostingSave)
         Catch ex As System.Exception
             ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AccountLedgerPosting_Create error: " & My.Resources.SP_AccountLedgerPostingSave)
 
