@@ -632,8 +632,11 @@ Public Class Accounts
             Exist = True 'successfully created and saved
             result = True
         Catch ex As System.Data.SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, _
+            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "Accounts_Create error: " & My.Resources.SP_AccountsSave)
         Catch ex As Exception
-            ' A SqlException is caught by the empty clause above and returns False without
+            ' A SqlException is handled by the clause above and returns False without
             ' reaching this handler. That clause must stay ahead of this one, because Catch
             ' clauses are tried in order.
             ErrorHandler.ProcessException(My.Application, _
@@ -667,7 +670,6 @@ Public Class Accounts
         ' "X" arrives here as "N".
         bPayAcc = CI.bPayAcc
         bPayPOS = CI.bPayPOS
-        bPayRes = CI.bPayPOS
         bPayRes = CI.bPayRes
         bPayTel = CI.bPayTel
         Country = CI.Country
