@@ -182,8 +182,12 @@ Public Class AgentProfile
             Exist = True 'successfully created and saved
             result = True
         Catch ex As System.Data.SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, _
+            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "AgentProfile_Create error: " & My.Resources.SP_AgentProfileSave)
+            result = False
         Catch ex As Exception
-            ' A SqlException is caught by the empty clause above and returns False unreported.
+            ' A SqlException is caught by the clause above, reported there, and returns False.
             ' That clause must stay first.
             ErrorHandler.ProcessException(My.Application, _
             New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
