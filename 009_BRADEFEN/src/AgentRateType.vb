@@ -132,9 +132,10 @@ Public Class AgentRateType
                 dt = DAC.ExecuteDataTable(My.Resources.SP_AgentRateTypeRetrieveByID, _
                                           DAC.Parameter(CN_UnqId, UnqId))
             Catch ex As Exception
-                ' A failed lookup leaves dt Nothing, so the caller still gets an Added object
-                ' carrying the requested id.
+                ' A failed lookup is reported and rethrown, so the caller never gets an Added
+                ' object carrying the requested id.
                 ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AgentRateType_Create error: " & My.Resources.SP_AgentRateTypeRetrieveByID)
+                Throw
             End Try
 
         End If
@@ -200,11 +201,13 @@ Public Class AgentRateType
             ret = True
 
         Catch ex1 As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), "AgentRateType_Create error: " & My.Resources.SP_AgentRateTypeSave)
+            ret = False
         Catch ex2 As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), "AgentRateType_Create error: " & My.Resources.SP_AgentRateTypeSave)
             ret = False
         End Try
-        ' False on any exception. A SqlException returns False without reaching ErrorHandler, and
+        ' False on any exception. A SqlException also reaches ErrorHandler, and
         ' EntityState and Exist keep their earlier values.
         Return ret
 
