@@ -80,7 +80,7 @@ Public Class AssignRooms
         livObj.CurrResLst = resCurrInLst
 
         livObj._groLst = groInLst
-        Dim rLst() As String = Nothing
+        Dim rLst() As String = New String() {}
         Dim Idx As Integer = 0
 
         For Each item In livObj.CurrResLst
