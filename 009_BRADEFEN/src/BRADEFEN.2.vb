@@ -86,6 +86,8 @@ Partial Public Class Holidays
             Exist = True
             Return True
         Catch ex As SqlClient.SqlException
+            Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, e, "Holidays_Create error: " + My.Resources.SP_HolidaysSave)
         Catch ex As Exception
             Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, e, "Holidays_Create error: " + My.Resources.SP_HolidaysSave)
@@ -166,6 +168,8 @@ Partial Public Class Housekeeping
             Exist = True
             Return True
         Catch ex As SqlClient.SqlException
+            Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, e, "Housekeeping_Create error: " + My.Resources.SP_HousekeepingSave)
         Catch ex As Exception
             Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, e, "Housekeeping_Create error: " + My.Resources.SP_HousekeepingSave)
