@@ -584,6 +584,9 @@ Public Class Company
             success = True
 
         Catch sqlexc As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlexc), _
+            "Company_Save SQL Error: " & My.Resources.SP_CompanySave.ToString)
+            success = False
 
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
@@ -821,6 +824,9 @@ Public Class CancelReason
             success = True
 
         Catch sqlexc As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlexc), _
+                                                                      "CancelReason_Save error:")
+            success = False
 
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
