@@ -227,9 +227,10 @@ Public Class Balancing
                 dt = DAC.ExecuteDataTable(My.Resources.SP_BalancingRetrieveByID, _
                                           DAC.Parameter(CN_UnqID, UnqID))
             Catch ex As Exception
-                ' After a reported failure dt stays Nothing and the method goes on to return an
-                ' Added object with the requested id.
+                ' After a reported failure the method returns Nothing rather than an Added object
+                ' with the requested id.
                 ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Balancing_Create error: " & My.Resources.SP_BalancingRetrieveByID)
+                Return Nothing
             End Try
 
         End If
@@ -308,11 +309,12 @@ Public Class Balancing
             ret = True
 
         Catch ex1 As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), "Balancing_Create error: " & My.Resources.SP_BalancingSave)
         Catch ex2 As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), "Balancing_Create error: " & My.Resources.SP_BalancingSave)
             ret = False
         End Try
-        ' Any exception gives False. A SqlException returns without calling ErrorHandler, and
+        ' Any exception gives False. Every exception is passed to ErrorHandler, and
         ' EntityState and Exist stay as they were.
         Return ret
 
