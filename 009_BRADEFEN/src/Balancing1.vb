@@ -116,9 +116,9 @@ Public Class Balancing1
                 dt = DAC.ExecuteDataTable(My.Resources.SP_Balancing1RetrieveByID, _
                                           DAC.Parameter(CN_UnqID, UnqID))
             Catch ex As Exception
-                ' When the lookup fails dt stays Nothing, and an Added object with the requested
-                ' id is still returned.
+                ' When the lookup fails the error is reported and passed on to the caller.
                 ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Balancing1_Create error: " & My.Resources.SP_Balancing1RetrieveByID)
+                Throw
             End Try
 
         End If
@@ -177,11 +177,13 @@ Public Class Balancing1
             ret = True
 
         Catch ex1 As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), "Balancing1_Save error: " & My.Resources.SP_Balancing1Save)
+            ret = False
         Catch ex2 As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), "Balancing1_Create error: " & My.Resources.SP_Balancing1Save)
             ret = False
         End Try
-        ' False on any exception; a SqlException skips ErrorHandler, and the object keeps its
+        ' False on any exception, after ErrorHandler reports it, and the object keeps its
         ' earlier state.
         Return ret
 
