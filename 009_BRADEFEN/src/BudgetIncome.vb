@@ -225,10 +225,11 @@ Public Class BudgetIncome
                                                                             Parameter(CN_BudYear, BudYear),
                                                                              Parameter(CN_Dept, Dept))
         Catch ex As Exception
-            ' The exception goes to the shared handler and is not rethrown, so dt stays Nothing
-            ' and the code below runs as if no row were found.
+            ' The exception goes to the shared handler and is then rethrown, so a failed lookup
+            ' is never treated as if no row were found.
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, args, "BudgetIncome_Create error: " & My.Resources.SP_BudgetIncomeRetrieveByID)
+            Throw
         End Try
         Dim o As New BudgetIncome
         ' Only the first row is used if the procedure returns more than one.
