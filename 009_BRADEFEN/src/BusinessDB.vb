@@ -276,7 +276,8 @@ Parameter(CN_RowState, Me.EntityState.ToString))
       Return True
 
     Catch ex As SqlClient.SqlException
-
+      ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BalancingTemp_Save error: " + My.Resources.Resources.SP_BalancingTempSave)
+      Return False
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BalancingTemp_Create error: " + My.Resources.Resources.SP_BalancingTempSave)
       Return False
@@ -600,7 +601,8 @@ Parameter(CN_RowState, Me.EntityState.ToString))
       Return True
 
     Catch ex As SqlClient.SqlException
-
+      ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BankDeposit_Save error: " + My.Resources.Resources.SP_BankDepositSave)
+      Return False
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BankDeposit_Create error: " + My.Resources.Resources.SP_BankDepositSave)
       Return False
@@ -714,7 +716,8 @@ Parameter(CN_RowState, Me.EntityState.ToString))
       Return True
 
     Catch ex As SqlClient.SqlException
-
+      ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BankFC_Save error: " + My.Resources.Resources.SP_BankFCSave)
+      Return False
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "BankFC_Create error: " + My.Resources.Resources.SP_BankFCSave)
       Return False
