@@ -323,8 +323,8 @@ Public Class CallsProcessed
         ' Used to prevent SonarLint warning
     End Sub
     ''' <summary>
-    ''' Loads the call with this UnqId, or returns a new unsaved object when the id is 0, not found,
-    ''' or the lookup failed.
+    ''' Loads the call with this UnqId, or returns a new unsaved object when the id is 0 or not found.
+    ''' A failed lookup is logged and rethrown.
     ''' </summary>
     Public Shared Function Create(ByVal UnqId As Integer) As CallsProcessed
         Dim dt As DataTable = Nothing
@@ -335,9 +335,10 @@ Public Class CallsProcessed
                 dt = ExecuteDataTable(My.Resources.SP_CallsProcessedRetrieveByID, Parameter(CN_UnqId, UnqId))
             Catch ex As Exception
                 Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
-                ' The exception is logged and not rethrown, so dt stays Nothing and a new Added
-                ' object comes back.
+                ' The exception is logged and rethrown, so no blank Added object is returned for
+                ' an existing id.
                 ProcessException(My.Application, args, "CallsProcessed_Create error: " & My.Resources.SP_CallsProcessedRetrieveByID)
+                Throw
             End Try
         End If
         Dim o As New CallsProcessed
