@@ -378,6 +378,11 @@ Public Class ConfBook
             bRes = True
 
         Catch se As SqlClient.SqlException
+            Dim tmpException As _
+                                New Microsoft.VisualBasic.ApplicationServices. _
+                                UnhandledExceptionEventArgs(True, se)
+            ErrorHandler.ProcessException(My.Application, tmpException, "ConfBook_Create error: " & My.Resources.SP_ConfBookSave)
+            bRes = False
         Catch ex As Exception
             Dim tmpException As _
                                 New Microsoft.VisualBasic.ApplicationServices. _
