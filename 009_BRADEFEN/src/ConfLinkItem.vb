@@ -76,8 +76,8 @@ Public Class ConfLinkItem
     ''' Static method to create class instance with data
     ''' </summary>
     Public Shared Function Create(ByVal LinkKey As String) As ConfLinkItem
-        ' Stays Nothing if the query throws, so a failed read returns a new, Added object just
-        ' as a missing key does.
+        ' Stays Nothing only when no data is read; a failed read is reported and rethrown so it
+        ' is not mistaken for a missing key.
         Dim dt As DataTable = Nothing
         Try
             Dim sql As String = My.Resources.SP_ConfLinkItemRetrieveByID
@@ -89,6 +89,7 @@ Public Class ConfLinkItem
                                 New Microsoft.VisualBasic.ApplicationServices. _
                                 UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, tmpException, "ConfLinkItem_Create error: " & My.Resources.SP_ConfLinkItemRetrieveByID)
+            Throw
         End Try
 
         Dim ret As New ConfLinkItem
@@ -132,6 +133,11 @@ Public Class ConfLinkItem
             bRes = True
 
         Catch se As SqlClient.SqlException
+            Dim tmpSqlException As _
+                                New Microsoft.VisualBasic.ApplicationServices. _
+                                UnhandledExceptionEventArgs(True, se)
+            ErrorHandler.ProcessException(My.Application, tmpSqlException, "ConfLinkItem_Save error: " & My.Resources.SP_ConfLinkItemSave)
+            bRes = False
         Catch ex As Exception
             Dim tmpException As _
                                 New Microsoft.VisualBasic.ApplicationServices. _
