@@ -407,14 +407,15 @@ Public Class ConfRoom
         'Returns ConfRoom object with requested RoomName identification in database.
         Dim dt As DataTable = Nothing
         Try
-            ' If the lookup throws, the error goes to the shared handler and dt stays Nothing. The
-            ' caller then gets the same Added, non-existing room as for an unknown name.
+            ' If the lookup throws, the error goes to the shared handler and is then rethrown, so
+            ' a failed lookup never gives the Added, non-existing room of an unknown name.
             dt = ExecuteDataTable(My.Resources.SP_ConfRoomRetrieveByID, _
                                         Parameter(ConfRoom.CN_RoomName, RoomName))
         Catch ex As Exception
             ProcessException(My.Application, _
                              New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
                              "ConfRoom_Create error: " & My.Resources.SP_ConfRoomRetrieveByID)
+            Throw
         End Try
 
         Dim newConfRoom As New ConfRoom()
@@ -497,9 +498,13 @@ Public Class ConfRoom
             Me.Exist = True
             success = True
         Catch sex As SqlClient.SqlException
+            ProcessException(My.Application, _
+                             New ApplicationServices.UnhandledExceptionEventArgs(True, sex), _
+                             "ConfRoom_Create error: " & My.Resources.SP_ConfRoomSave)
+            success = False
         Catch ex As Exception
-            ' Only non-SQL exceptions are reported. A SqlException is caught above and returns
-            ' False with no report.
+            ' Non-SQL exceptions are reported here. A SqlException is caught and reported above,
+            ' and also returns False.
             ProcessException(My.Application, _
                              New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
                              "ConfRoom_Create error: " & My.Resources.SP_ConfRoomSave)
