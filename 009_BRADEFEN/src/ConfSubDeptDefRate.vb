@@ -158,7 +158,7 @@ Public Class ConfSubDeptDefRate
             ' The state is sent by its enum name, for example "Added" or "Modified".
             params(4) = DAC.Parameter(CN_RowState, EntityState.ToString)
 
-            ' A SqlException skips the state reset below and returns False without logging, so
+            ' A SqlException skips the state reset below and is logged, then returns False, so
             ' the record keeps its pending state. Other exceptions are logged and also return
             ' False.
             DT = DAC.ExecuteDataTable(My.Resources.SP_ConfSubDeptDefRateSave, params)
@@ -166,7 +166,11 @@ Public Class ConfSubDeptDefRate
             Me.Exist = True
             SaveSuccessful = True
         Catch sqlex As SqlException
-            ' Ignore error at this time. If sql-error occured, no Exception will be thrown
+            ' Log the error. If sql-error occured, no Exception will be thrown
+            Dim sqlErrorArgs As New _
+Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, sqlErrorArgs, "ConfSubDeptDefRate_Save error: " & _
+                My.Resources.SP_ConfSubDeptDefRateSave)
         Catch ex As Exception
             Dim errorArgs As New _
 Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
