@@ -379,7 +379,7 @@ Public Class Department
     Public Function Save() As Boolean
         'Performs an upsert on the datasource if an existing record	    
         Dim DT As DataTable
-        ' On a SqlException this stays False and nothing is reported. The entity state and Exist
+        ' On a SqlException this stays False and the error goes to ProcessException. The entity state and Exist
         ' are left as they were, so a later Save resends the same state.
         Dim IsOK As Boolean = False
 
@@ -405,7 +405,9 @@ Public Class Department
             Exist = True
             IsOK = True
         Catch ex As SqlException
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "Department_Create error: " & My.Resources.SP_DepartmentSave)
+            IsOK = False
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
             "Department_Create error: " & My.Resources.SP_DepartmentSave)
