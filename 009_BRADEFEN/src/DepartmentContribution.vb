@@ -300,8 +300,8 @@ Public Class DepartmentContribution
 #Region "Create"
 
     ''' <summary>
-    ''' Never returns Nothing. A failed lookup is passed to ProcessException, DT stays Nothing, and
-    ''' the result is a new Added record with Exist False and the three key values filled in.
+    ''' Never returns Nothing. A failed lookup is passed to ProcessException and then rethrown. A
+    ''' missing row gives a new Added record with Exist False and the three key values filled in.
     ''' </summary>
     Public Shared Function Create(ByVal DeptName As String, ByVal RoomRateDesc As String, ByVal RoomRateType As String) As DepartmentContribution
 
@@ -313,6 +313,7 @@ Public Class DepartmentContribution
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
             "DepartmentContribution_Create error: " & My.Resources.SP_DepartmentContributionRetrieveByID)
+            Throw
         End Try
         BO = New DepartmentContribution()
         Dim DR As DataRow
@@ -363,7 +364,7 @@ Public Class DepartmentContribution
     Public Function Save() As Boolean
         'Performs an upsert on the datasource if an existing record
         Dim DT As DataTable
-        ' On a SqlException this stays False without any report. The entity state and Exist keep
+        ' On a SqlException this stays False and the error is reported. The entity state and Exist keep
         ' their values, so calling Save again resends the same state.
         Dim IsOK As Boolean = False
 
@@ -388,7 +389,8 @@ Public Class DepartmentContribution
             Exist = True
             IsOK = True
         Catch ex As SqlException
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "DepartmentContribution_Save error: " & My.Resources.SP_DepartmentContributionSave)
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
             "DepartmentContribution_Create error: " & My.Resources.SP_DepartmentContributionSave)
