@@ -175,8 +175,8 @@ Public Class DeptDaily
     Public Shared Function Create(ByVal UnqID As Integer) As DeptDaily
         ' Runs the query and get the resultset.
         Dim dt As DataTable = Nothing
-        ' If the lookup throws, the handler is told and dt stays Nothing, so the caller gets the
-        ' same Added object as for a missing row.
+        ' If the lookup throws, the handler is told and the exception is rethrown, so the caller
+        ' never gets the Added object of a missing row.
         Try
             dt = GMIIdac.DAC.ExecuteDataTable(My.Resources.SP_DeptDailyRetrieveByID, _
                             GMIIdac.DAC.Parameter(CN_UnqID, UnqID))
@@ -184,6 +184,7 @@ Public Class DeptDaily
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
                     "DeptDaily_Create error: " + My.Resources.SP_DeptDailyRetrieveByID)
+            Throw
         End Try
 
         ' Creates a new instance to load and return.
@@ -260,6 +261,10 @@ Public Class DeptDaily
             Exist = True
             ret = True
         Catch ex As SqlException
+            Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
+                    "DeptDaily_Create error: " + My.Resources.SP_DeptDailySave)
+            ret = False
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
@@ -267,8 +272,8 @@ Public Class DeptDaily
             ret = False
         End Try
 
-        ' An SqlException returns False without reaching the error handler, while other exceptions
-        ' are reported first.
+        ' An SqlException and any other exception are both reported to the error handler before
+        ' False is returned.
         Return ret
     End Function
 
