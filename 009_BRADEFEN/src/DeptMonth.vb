@@ -279,6 +279,10 @@ Public Class DeptMonth
             Exist = True
             ret = True
         Catch ex As SqlException
+            Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
+                    "DeptMonth_Create error: " + My.Resources.SP_DeptMonthSave)
+            ret = False
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
@@ -286,8 +290,7 @@ Public Class DeptMonth
             ret = False
         End Try
 
-        ' SqlException yields False with no handler call, and other exceptions are passed to the
-        ' handler before False.
+        ' SqlException and other exceptions are passed to the handler before False.
         Return ret
     End Function
 
