@@ -142,14 +142,15 @@ Public Class DeptSubTypes
         ' Runs the query and get the resultset.
         Dim dt As DataTable = Nothing
         Try
-            ' When the lookup throws, the handler is told and dt stays Nothing, and the result is
-            ' treated as not found.
+            ' When the lookup throws, the handler is told and the exception is rethrown, so it is
+            ' never treated as not found.
             dt = GMIIdac.DAC.ExecuteDataTable(My.Resources.SP_DeptSubTypesRetrieveByID, _
                             GMIIdac.DAC.Parameter(CN_DSTid, DSTid))
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
                     "DeptSubTypes_Create error: " + My.Resources.SP_DeptSubTypesRetrieveByID)
+            Throw
         End Try
 
         ' Creates a new instance to load and return.
@@ -209,6 +210,10 @@ Public Class DeptSubTypes
             Exist = True
             ret = True
         Catch ex As SqlException
+            Dim sqlArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, sqlArgs, _
+                    "DeptSubTypes_Create error: " + My.Resources.SP_DeptSubTypesSave)
+            ret = False
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, _
@@ -216,8 +221,8 @@ Public Class DeptSubTypes
             ret = False
         End Try
 
-        ' True only when the call completed. An SqlException returns False without the handler,
-        ' while other exceptions are reported first.
+        ' True only when the call completed. Any exception, SqlException included, is reported
+        ' to the handler before False is returned.
         Return ret
     End Function
 
