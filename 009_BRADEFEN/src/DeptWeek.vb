@@ -205,8 +205,8 @@ Public Class DeptWeek
 
 	''' <summary>
 	''' Loads the first row returned for UnqId. If the query fails, the error goes to
-	''' ErrorHandler and Results stays Nothing. A failed read and a missing row therefore both
-	''' yield a new record with the requested id, Exist False and state Added.
+	''' ErrorHandler and is then rethrown. Only a missing row yields a new record with the
+	''' requested id, Exist False and state Added.
 	''' </summary>
 	Public Shared Function Create(ByVal UnqId As Integer) As DeptWeek
 		Dim Results As DataTable = Nothing
@@ -218,6 +218,7 @@ Public Class DeptWeek
 		Catch ex As Exception
 			Dim exhArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
 			ErrorHandler.ProcessException(My.Application, exhArgs, "DeptWeek_Create error: " & My.Resources.SP_DeptWeekRetrieveByID)
+			Throw
 		End Try
 
 		Dim _DeptWeek As New DeptWeek()
@@ -281,6 +282,9 @@ Public Class DeptWeek
 			Results = True
 
 		Catch exc As Data.SqlClient.SqlException
+			Dim sqlArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exc)
+			ErrorHandler.ProcessException(My.Application, sqlArgs, "DeptWeek_Save error: " & My.Resources.SP_DeptWeekSave)
+			Results = False
 		Catch ex As Exception
 			Dim exhArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
 			ErrorHandler.ProcessException(My.Application, exhArgs, "DeptWeek_Create error: " & My.Resources.SP_DeptWeekSave)
