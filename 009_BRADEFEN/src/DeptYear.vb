@@ -323,6 +323,9 @@ Public Class DeptYear
 			Results = True
 
 		Catch exc As Data.SqlClient.SqlException
+			Dim exhArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exc)
+			ErrorHandler.ProcessException(My.Application, exhArgs, "DeptYear_Save error: " & My.Resources.SP_DeptYearSave)
+			Results = False
 		Catch ex As Exception
 			Dim exhArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
 			ErrorHandler.ProcessException(My.Application, exhArgs, "DeptYear_Create error: " & My.Resources.SP_DeptYearSave)
