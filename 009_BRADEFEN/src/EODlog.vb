@@ -166,6 +166,9 @@ Public Class EODlog
 			Results = True
 
 		Catch exc As Data.SqlClient.SqlException
+			Dim sqlArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exc)
+			ErrorHandler.ProcessException(My.Application, sqlArgs, "EODlog_Save error: " & My.Resources.SP_EODlogSave)
+			Results = False
 		Catch ex As Exception
 			Dim exhArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
 			ErrorHandler.ProcessException(My.Application, exhArgs, "EODlog_Create error: " & My.Resources.SP_EODlogSave)
