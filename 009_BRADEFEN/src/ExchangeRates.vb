@@ -237,10 +237,11 @@ Public Class ExchangeRates : Inherits GMBObase
 
             DataStateChanged(GMBObase.EntityStateEnum.Unchanged) : Exist = True : bSaved = True
         Catch exDb As SqlClient.SqlException           ' catch any database errors
-            ' ignore
+            GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exDb), "ExchangeRates_Create error: " & My.Resources.SP_ExchangeRatesSave)
+            bSaved = False
         Catch ex As Exception                          ' catch any other raised errors
-            ' Other errors reach the shared handler, while a SqlException is caught above without
-            ' it. In both cases the state and Exist keep their earlier values.
+            ' Other errors reach the shared handler, as a SqlException does above. In both cases
+            ' the state and Exist keep their earlier values.
             GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "ExchangeRates_Create error: " & My.Resources.SP_ExchangeRatesSave)
             bSaved = False
         End Try
