@@ -214,9 +214,9 @@ Public Class ExportDetails : Inherits GMBObase
 
             DataStateChanged(GMBObase.EntityStateEnum.Unchanged) : Exist = True : bSaved = True
         Catch exDb As SqlClient.SqlException           ' catch any database errors
-            ' ignore
+            GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exDb), "ExportDetails_Create error: " & My.Resources.SP_ExportDetailsSave)
         Catch ex As Exception                          ' catch any other raised errors
-            ' A SqlException is caught above without reaching this handler. Either way the state
+            ' A SqlException is caught and reported above instead of here. Either way the state
             ' and Exist stay as they were.
             GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "ExportDetails_Create error: " & My.Resources.SP_ExportDetailsSave)
             bSaved = False
