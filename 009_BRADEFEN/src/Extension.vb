@@ -156,9 +156,9 @@ Public Class Extension : Inherits GMBObase
 
             DataStateChanged(GMBObase.EntityStateEnum.Unchanged) : Exist = True : bSaved = True
         Catch exDb As SqlClient.SqlException           ' catch any database errors
-            ' ignore
+            GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exDb), "Extension_Save error: " & My.Resources.SP_ExtensionSave)
         Catch ex As Exception                          ' catch any other raised errors
-            ' A SqlException is caught above without reaching this handler. In both cases the
+            ' A SqlException is caught and reported above instead of here. In both cases the
             ' state and Exist keep their earlier values.
             GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Extension_Create error: " & My.Resources.SP_ExtensionSave)
             bSaved = False
