@@ -66,8 +66,8 @@ Public ReadOnly Property Exist() As Boolean
     End Function
 
     ''' <summary>
-    ''' Saves Guest, then MoreGuest. Only MoreGuest's result is returned, because ret is
-    ''' overwritten.
+    ''' Saves Guest, then MoreGuest. Returns False if Guest fails to save; otherwise MoreGuest's
+    ''' result is returned, because ret is overwritten.
     ''' </summary>
     Public Function Save() As Boolean
         Dim ret As Boolean = False
@@ -79,6 +79,7 @@ Public ReadOnly Property Exist() As Boolean
             flag = True
         End If
         ret = Guest.Save
+        If Not ret Then Return False
         If flag Then
             ' Without a reservation number no log entry is written.
             If Not ResNo = "" Then
