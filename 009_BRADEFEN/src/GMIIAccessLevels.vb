@@ -143,9 +143,10 @@ Public Class GMIIAccessLevels
             End If
 
         Catch ex As Exception
-            ' On failure DT stays Nothing, so the caller still gets an object, built by the
-            ' not-found branch below.
+            ' On failure the error is reported and passed on to the caller, so no
+            ' not-found object is built for a failed lookup.
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "GMIIAccessLevels_Create error: " + My.Resources.SP_GMIIAccessLevelsRetrieveByID)
+            Throw
 
         End Try
 
@@ -171,8 +172,12 @@ Public Class GMIIAccessLevels
             End With
             AccessLevels.Exist = True
         Else
-            ' inID goes into UnqID whichever IDType was asked for.
-            AccessLevels.UnqID = inID
+            ' inID goes into the field matching the IDType that was asked for.
+            If IDType = IDtype.UnqID Then
+                AccessLevels.UnqID = inID
+            Else
+                AccessLevels.AccessID = inID
+            End If
             AccessLevels.Exist = False
             ' Added makes Save send the row state that marks a new row.
             AccessLevels.DataStateChanged(EntityStateEnum.Added)
@@ -209,6 +214,9 @@ Public Class GMIIAccessLevels
             Exist = True
             Result = True
         Catch SQLex As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, SQLex), _
+             "GMIIAccessLevels_Save error: " + My.Resources.SP_GMIIAccessLevelsSave)
+            Result = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
              "GMIIAccessLevels_Create error: " + My.Resources.SP_GMIIAccessLevelsSave)
