@@ -734,15 +734,15 @@ Public Class GMsettings
     End Property
     Public Property Autopost_NonAccom() As Boolean
         Get
-            Return _AllDay.bAuxS2
+            Return _AutoPost.bAuxS2
         End Get
         Set(ByVal value As Boolean)
-            If _AllDay.bAuxS2 <> value Then
-                _AllDay.bAuxS2 = value
+            If _AutoPost.bAuxS2 <> value Then
+                _AutoPost.bAuxS2 = value
                 If value = True Then
-                    _AllDay.AuxS2 = cYes
+                    _AutoPost.AuxS2 = cYes
                 Else
-                    _AllDay.AuxS2 = cNo
+                    _AutoPost.AuxS2 = cNo
                 End If
 
                 DataStateChanged(EntityStateEnum.Modified)
@@ -1233,7 +1233,7 @@ Public Class GMsettings
             If Temp.Length = 3 Then
                 Temp = Current & Temp.Substring(1, 2)
             Else
-                Temp = Temp & "NN"
+                Temp = Current & "NN"
             End If
 
             If _Loyalty.AuxS2 <> Temp Then
@@ -1263,7 +1263,7 @@ Public Class GMsettings
             If Temp.Length = 3 Then
                 Temp = Temp.Substring(0, 1) & Current & Temp.Substring(2, 1)
             Else
-                Temp = "N" & Temp & "N"
+                Temp = "N" & Current & "N"
             End If
 
             If _Loyalty.AuxS2 <> Temp Then
@@ -1291,7 +1291,7 @@ Public Class GMsettings
             If Temp.Length = 3 Then
                 Temp = Temp.Substring(0, 2) & Current
             Else
-                Temp = "NN" & Temp
+                Temp = "NN" & Current
             End If
 
             If _Loyalty.AuxS2 <> Temp Then
@@ -2352,8 +2352,8 @@ Public Class GMsettings
         End Get
         Set(ByVal value As Decimal)
             Try
-                If _RateWizRND.AuxS2 <> _RateWizRND.AuxS2 Then
-                    _RateWizRND.AuxS2 = _RateWizRND.AuxS2
+                If _RateWizRND.AuxS2 <> CStr(value) Then
+                    _RateWizRND.AuxS2 = CStr(value)
                     DataStateChanged(EntityStateEnum.Modified)
                 End If
             Catch ex As Exception
