@@ -142,21 +142,23 @@ Public Class GMversion
 
 
         Dim Rec As New GMversion
-        If dr IsNot Nothing AndAlso dr.HasRows Then
-            dr.Read()
-            Rec.CreateGetInRec(Rec, dr)
-        Else
-            ' The setter marks the record Modified, and the lines below replace that with Added so
-            ' Save inserts. A key of 0 equals the default, so the setter exits without any state
-            ' change.
-            Rec.VersionKey = VersionKey
-            Rec.Exist = False
-            Rec.DataStateChanged(EntityStateEnum.Added)
-        End If
-
-        If dr IsNot Nothing Then
-            dr.Close()
-        End If
+        Try
+            If dr IsNot Nothing AndAlso dr.HasRows Then
+                dr.Read()
+                Rec.CreateGetInRec(Rec, dr)
+            Else
+                ' The setter marks the record Modified, and the lines below replace that with Added so
+                ' Save inserts. A key of 0 equals the default, so the setter exits without any state
+                ' change.
+                Rec.VersionKey = VersionKey
+                Rec.Exist = False
+                Rec.DataStateChanged(EntityStateEnum.Added)
+            End If
+        Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+        End Try
 
         Return Rec
     End Function
@@ -178,18 +180,20 @@ Public Class GMversion
 
 
         Dim Rec As New GMversion
-        If dr IsNot Nothing AndAlso dr.HasRows Then
-            dr.Read()
-            Rec.CreateGetInRec(Rec, dr)
-        Else
-            Rec.FileName = FileName
-            Rec.Exist = False
-            Rec.DataStateChanged(EntityStateEnum.Added)
-        End If
-
-        If dr IsNot Nothing Then
-            dr.Close()
-        End If
+        Try
+            If dr IsNot Nothing AndAlso dr.HasRows Then
+                dr.Read()
+                Rec.CreateGetInRec(Rec, dr)
+            Else
+                Rec.FileName = FileName
+                Rec.Exist = False
+                Rec.DataStateChanged(EntityStateEnum.Added)
+            End If
+        Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+        End Try
 
         Return Rec
     End Function
