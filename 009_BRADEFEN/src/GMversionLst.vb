@@ -29,6 +29,7 @@ Public Class GMversionLst
             ErrorHandler.ProcessException(My.Application, appEx, "GMversionLst_Create error: " + My.Resources.SP_GMversionRetrieveList)
         End Try
 
+        Try
         If dr IsNot Nothing AndAlso dr.HasRows Then
             Do
                 Do While dr.Read
@@ -36,10 +37,11 @@ Public Class GMversionLst
                 Loop
             Loop While dr.NextResult()
         End If
-
+        Finally
         If dr IsNot Nothing Then
             dr.Close()
         End If
+        End Try
 
         Return Lst
     End Function
