@@ -68,8 +68,8 @@ Public Class Guest
     Private _GuestHomeCountry As String = String.Empty
     Private _GuestHomePostCode As String = String.Empty
     ''' <summary>
-    ''' Initials, Surname and Title start as "." rather than empty. So a guest that was never loaded
-    ''' fails the Surname = "" test in CopyToSpecial.
+    ''' Initials, Surname and Title start as "." rather than empty. CopyToSpecial treats a Surname
+    ''' of "." as empty, so a guest that was never loaded still gets the name copied.
     ''' </summary>
     Private _Initials As String = "."
     Private _InterPoints As Integer = 0
@@ -652,8 +652,8 @@ Public Class Guest
         ' For an Integer, Nothing is 0. So AddID 0 skips the lookup and always produces a new,
         ' unsaved guest.
         If AddID <> Nothing Then
-            ' A database error is reported here and then falls through with dTable still Nothing.
-            ' The caller then receives a new Added guest, not an exception.
+            ' A database error is reported here and then raised again, so the caller gets an
+            ' exception rather than a new Added guest for a key that may already exist.
             Try
                 Dim retr As String = My.Resources.Resources.SP_GuestRetrieveByID
                 Dim params(0) As SqlClient.SqlParameter
@@ -661,6 +661,7 @@ Public Class Guest
                 dTable = DAC.ExecuteDataTable(retr, params)
             Catch ex As Exception
                 ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Guest_Create error:  " & My.Resources.Resources.SP_GuestRetrieveByID.ToString)
+                Throw
             End Try
         End If
 
@@ -811,9 +812,9 @@ Public Class Guest
             Me.Exist = True
             result = True
         Catch ex As SqlClient.SqlException
-            'there is no data come back from the datalayer.. ie the method used ExecuteNQuery
-            'hence this exception happens.. but all is good, 
-            'we successfully stored the data.. 
+            'a database error means the guest was not stored, so it is reported
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Guest_Save error: " & My.Resources.Resources.SP_GuestSave.ToString)
+            result = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Guest_Save error: " & My.Resources.Resources.SP_GuestSave.ToString)
             result = False
@@ -900,7 +901,7 @@ Public Class Guest
     Public Sub CopyToSpecial(ByRef g As Guest)
         Try
             'some fields will aleady be filled in so don't overwrite them
-            If g.Surname = "" Then
+            If g.Surname = "" OrElse g.Surname = "." Then
                 g.Surname = Surname
                 g.Title = Title
                 g.Initials = Initials
