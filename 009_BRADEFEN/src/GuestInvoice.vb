@@ -315,14 +315,15 @@ Public Class GuestInvoice
     Public Shared Function Create(ByVal InvoiceNumber As Int32) As GuestInvoice
         Dim dt As DataTable = Nothing
         Try
-            ' Any exception here is passed to ProcessException and then swallowed. dt stays
-            ' Nothing, and the caller gets an Added object exactly as if no row matched.
+            ' Any exception here is passed to ProcessException and then rethrown, so a failed
+            ' lookup never returns an Added object as if no row matched.
             dt = ExecuteDataTable(My.Resources.SP_GuestInvoiceRetrieveByID, _
                                   Parameter(CN_InvoiceNumber, InvoiceNumber))
         Catch ex As Exception
             Dim tmpAE As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, tmpAE, _
                              "GuestInvoice_Create error: " & My.Resources.SP_GuestInvoiceRetrieveByID)
+            Throw
         End Try
 
         Dim RTN As New GuestInvoice
@@ -370,8 +371,8 @@ Public Class GuestInvoice
     End Function
 
     Public Function Save() As Boolean
-        ' Stays False unless the procedure call returns without throwing. A SqlException returns
-        ' False without calling the handler and leaves the entity state and Exist as they were.
+        ' Stays False unless the procedure call returns without throwing. A SqlException is passed
+        ' to the handler, returns False and leaves the entity state and Exist as they were.
         Dim RTN As Boolean = False
         Dim dt As DataTable = Nothing
         Try
@@ -404,6 +405,9 @@ Public Class GuestInvoice
             RTN = True
         Catch sqlex As SqlException
             'catch any messages coming from the database
+            Dim tmpSqlAE As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlex)
+            ProcessException(My.Application, tmpSqlAE, _
+                             "GuestInvoice_Save error: " & My.Resources.SP_GuestInvoiceSave)
         Catch ex As Exception
             Dim tmpAE As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, tmpAE, _
