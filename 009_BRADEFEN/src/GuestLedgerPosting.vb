@@ -551,6 +551,10 @@ Public Class GuestLedgerPosting
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, _
+                            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                            "GuestLedgerPosting_Save error: " & My.Resources.SP_GuestLedgerPostingSave)
+            ret = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                             New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
