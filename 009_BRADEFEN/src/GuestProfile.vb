@@ -217,6 +217,10 @@ Public Class GuestProfile
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, _
+                            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                            "GuestProfile_Create error: " & My.Resources.SP_GuestProfileSave)
+            ret = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                             New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
