@@ -220,6 +220,11 @@ Public Class GuestProfileLink
             Me.Exist = True
             lbResult = True
         Catch SqlEx As SqlClient.SqlException
+            Dim args As New ApplicationServices. _
+                UnhandledExceptionEventArgs(True, SqlEx)
+            ErrorHandler.ProcessException(My.Application, args, _
+                "GuestProfileLink_Save error: " & My.Resources.SP_GuestProfileLinkSave)
+            lbResult = False
 
         Catch ex As Exception
             Dim args As New ApplicationServices. _
