@@ -208,7 +208,11 @@ Public Class GuestRateWiz
             Me.Exist = True
             lbResult = True
         Catch SqlEx As SqlClient.SqlException
-
+            Dim sqlArgs As New ApplicationServices. _
+                UnhandledExceptionEventArgs(True, SqlEx)
+            ErrorHandler.ProcessException(My.Application, sqlArgs, _
+                "GuestRateWiz_Save error: " & My.Resources.SP_GuestRateWizSave)
+            lbResult = False
         Catch ex As Exception
             Dim args As New ApplicationServices. _
                 UnhandledExceptionEventArgs(True, ex)
