@@ -1436,10 +1436,13 @@ Public Class GuestRoomOccupation
             result = True
 
         Catch sqlex As SqlException
+            ProcessException(My.Application, _
+                         New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlex), _
+                         "GuestRoomOccupation_Save error:  " & My.Resources.SP_GuestRoomOccupationSave.ToString)
 
         Catch ex As Exception
-            ' Only exceptions other than SqlException are reported here. An SqlException is
-            ' caught above without a report. Both leave result False and skip the per-day
+            ' Exceptions other than SqlException are reported here. An SqlException is
+            ' reported above in the same way. Both leave result False and skip the per-day
             ' rates.
             ProcessException(My.Application, _
                          New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
