@@ -30,6 +30,7 @@ Public Class GuestRoomOccupationLst
                 ErrorHandler.ProcessException(My.Application, args, "GuestRoomOccupationLst_Create error: " & My.Resources.SP_GuestRoomOccupationRetrieveList)
             End Try
         End If
+        Try
         If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
             ' Rows from all result sets are added.
             Do
@@ -38,10 +39,11 @@ Public Class GuestRoomOccupationLst
                 End While
             Loop While dataReader.NextResult
         End If
-
+        Finally
         If dataReader IsNot Nothing Then
             dataReader.Close()
         End If
+        End Try
         Return lst
     End Function
 
