@@ -31,14 +31,14 @@ Public Class HotelRes
     End Function
 
     'Create by ResNumber
-    Public Function Create(ByVal resNumber As String) As HotelRes
+    Public Shared Function Create(ByVal resNumber As String) As HotelRes
         Dim livObj As New HotelRes
         livObj.Res = Reservation.Create(resNumber.ToString)
         Return livObj
     End Function
 
     'Create by altType and altKey
-    Public Function Create(ByVal altType As String, ByVal altKey As String) As HotelRes
+    Public Shared Function Create(ByVal altType As String, ByVal altKey As String) As HotelRes
         Dim livObj As New HotelRes
         livObj.Res = Reservation.Create(altType.ToString, altKey.ToString)
         Return livObj
