@@ -581,6 +581,9 @@ Public Class IntermediateTransactions
             Me.Exist = True
             Save = True
         Catch ex As SqlClient.SqlException
+            Dim argsSql As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, argsSql, "IntermediateTransactions_Save error: " & My.Resources.SP_IntermediateTransactionsSave)
+            Save = False
         Catch ex As Exception
             ' On failure the state and Exist keep their earlier values, because the reset
             ' lines above are never reached. A retry therefore sends the same row state.
