@@ -128,6 +128,9 @@ Public Class LinkRoomRate
             Me.Exist = True
             Save = True
         Catch ex As SqlClient.SqlException
+            Dim argsSql As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, argsSql, "LinkRoomRate_Save error: " & My.Resources.SP_LinkRoomRateSave)
+            Save = False
         Catch ex As Exception
             Dim argsUnhandled As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, argsUnhandled, "LinkRoomRate_Save error: " & My.Resources.SP_LinkRoomRateSave)
