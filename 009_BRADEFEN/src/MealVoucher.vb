@@ -336,14 +336,15 @@ Public Class MealVoucher
 
         Dim dt As DataTable = Nothing
         Try
-            ' If this call throws, dt stays Nothing and the voucher comes back as a new Added
-            ' instance with Exist False, just as when no row matches the id.
+            ' If this call throws, the error is reported and raised to the caller, so a failed
+            ' read is not mistaken for a missing row.
             dt = ExecuteDataTable(My.Resources.SP_MealVoucherRetrieveByID _
             , Parameter(CN_UnqID, UnqID) _
             )
         Catch ex As Exception
             Dim udhEx As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, udhEx, "MealVoucher_Create error: " & My.Resources.SP_MealVoucherRetrieveByID)
+            Throw
         End Try
 
         Dim instance As New MealVoucher
@@ -429,12 +430,14 @@ Public Class MealVoucher
             bSuccess = True
         Catch se As SqlException
             'problem writing data
+            Dim udhSqlEx As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, se)
+            ProcessException(My.Application, udhSqlEx, "MealVoucher_Save error: " & My.Resources.SP_MealVoucherSave)
         Catch ex As Exception
             Dim udhEx As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, udhEx, "MealVoucher_Create error: " & My.Resources.SP_MealVoucherSave)
             bSuccess = False
         End Try
-        ' A SqlException skips ProcessException and the state changes above. The voucher keeps its
+        ' A SqlException is reported and skips the state changes above. The voucher keeps its
         ' dirty state, Exist is unchanged, and this returns False.
         Return bSuccess
     End Function
