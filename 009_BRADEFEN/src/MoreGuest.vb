@@ -258,6 +258,7 @@ Public Class MoreGuest
                 Dim Attr As String = CN_FurtherInfo
                 DataStateChanged(EntityStateEnum.Modified)
                 _FurtherInfo = Value
+                UpdateInstance.AddUpdate(Attr, Value.ToString)
             End If
         End Set
     End Property
@@ -574,6 +575,10 @@ Public Class MoreGuest
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
+            Dim eventArgs As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, eventArgs, _
+            "MoreGuest_Save error:  " & My.Resources.SP_MoreGuestSave.ToString)
+            ret = False
         Catch ex As Exception
             Dim eventArgs As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, eventArgs, _
