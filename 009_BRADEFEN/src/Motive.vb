@@ -197,6 +197,10 @@ Public Class Motive
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
+            Dim sqlEventArgs As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ProcessException(My.Application, sqlEventArgs, _
+            "Motive_Save error: " & My.Resources.SP_MotiveSave)
+            ret = False
         Catch ex As Exception
             Dim eventArgs As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ProcessException(My.Application, eventArgs, _
