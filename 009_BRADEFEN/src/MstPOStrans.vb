@@ -446,7 +446,9 @@ Public Class MstPOStrans
             bSaved = True
 
         Catch ex As SqlClient.SqlException
-
+            GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "MstPOStrans_Save error: " & My.Resources.SP_MstPOStransSave)
+            bSaved = False
         Catch ex As Exception
             GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
                 "MstPOStrans_Create error: " & My.Resources.SP_MstPOStransSave)
