@@ -350,6 +350,8 @@ Public Class Options
                                   DAC.Parameter(CN_AuxL1, AuxL1), _
                                   DAC.Parameter(CN_AuxL2, AuxL2))
         Catch ex As Exception
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, "Options_Create error:  " + My.Resources.SP_OptionsRetrieveByProcessAuxS2L1L2.ToString)
         End Try
 
         'create a business entity
@@ -448,6 +450,9 @@ Public Class Options
             Exist = True
             Save = True
         Catch ex As SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, "Options_Save error:  " + My.Resources.SP_OptionsSave.ToString)
+            Save = False
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, args, "Options_Save error:  " + My.Resources.SP_OptionsSave.ToString)
