@@ -320,6 +320,9 @@ Public Class OptionsLog
             Exist = True
             Save = True
         Catch ex As SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, _
+                     "OptionsLog_Save error: " + My.Resources.SP_OptionsLogSave)
 
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
