@@ -36,28 +36,29 @@ Public Class POSdbList
 
         dt = GMIIdac.DAC.ExecuteQuery(GMIIdac.DAC.Dbtype.GMIIA, query)
 
-        ' A row that fails ends the loop without an error, and the list keeps the entries added
-        ' before it.
-        Try
-            For Each row As DataRow In dt.Rows
+        ' A row that fails is reported and skipped, and the rows after it are still loaded.
+        For Each row As DataRow In dt.Rows
+            Try
                 items.Add(POSdb.Create(CInt(row(0))))
 
                 items.maxDBid = CInt(row(0))
-            Next
-        Catch ex As Exception
-
-        End Try
+            Catch ex As Exception
+                GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                    "POSdbList_Create error: " & query)
+            End Try
+        Next
         Return items
     End Function
 
 
     Public Function Save() As Boolean
         Save = False
+        Dim allSaved As Boolean = True
         Try
             For Each _item As POSdb In Me
-                _item.Save()
+                If Not _item.Save() Then allSaved = False
             Next
-            Return True
+            Return allSaved
         Catch ex As Exception
             Return False
         End Try
