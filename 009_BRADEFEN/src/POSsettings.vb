@@ -233,13 +233,16 @@ Public Class POSsettings
 
                             If dt IsNot Nothing And dt.Rows.Count > 0 Then
                                 For Each dr In dt.Rows
+                                    Dim rGuestNo As Integer = CInt(dr("GuestNo"))
+                                    Dim rAddid As Integer = CInt(dr("Addid"))
+                                    Dim rRAunqID As Integer = CInt(dr("RAunqID"))
                                     lft = dr("fType").ToString
                                     lResNumber = dr("ResNumber").ToString
-                                    lGuestNO = CInt(dr("GuestNo"))
-                                    lAddid = CInt(dr("Addid"))
+                                    lGuestNO = rGuestNo
+                                    lAddid = rAddid
                                     lRoomRateType = dr("RoomRateType").ToString()
                                     lRoomRateDesc = dr("RoomRateDesc").ToString()
-                                    lRAunqID = CInt(dr("RAunqID"))
+                                    lRAunqID = rRAunqID
                                     Goutside = True
                                 Next
                             End If
