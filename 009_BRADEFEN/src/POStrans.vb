@@ -415,13 +415,13 @@ Public Class POStrans
 
             _Success = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "POStrans_Create error: " & My.Resources.SP_POStransSave)
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "POStrans_Create error: " & My.Resources.SP_POStransSave)
             _Success = False
         End Try
-        ' A SqlException is caught without being reported, so for database errors this False is
-        ' the only signal the caller gets.
+        ' A SqlException is reported to the handler like any other error, and the caller then
+        ' gets False.
         Return _Success
     End Function
 
@@ -587,13 +587,13 @@ Public Class PPOR
 
             _Success = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PPOR_Create error: " & My.Resources.SP_PPORSave)
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PPOR_Create error: " & My.Resources.SP_PPORSave)
             _Success = False
         End Try
-        ' A SqlException is caught without being reported, so False is the only sign of a database
-        ' error.
+        ' A SqlException is reported to the handler like any other error, and the caller then
+        ' gets False.
         Return _Success
     End Function
 
@@ -789,13 +789,13 @@ Public Class PPORcredit
 
             _Success = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PPORcredit_Create error: " & My.Resources.SP_PPORcreditSave)
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PPORcredit_Create error: " & My.Resources.SP_PPORcreditSave)
             _Success = False
         End Try
-        ' A SqlException is caught without being reported, so False is the only sign of a database
-        ' error.
+        ' A SqlException is reported to the handler like any other error, and the caller then
+        ' gets False.
         Return _Success
     End Function
 
