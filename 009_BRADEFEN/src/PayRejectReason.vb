@@ -97,6 +97,9 @@ Public Class PayRejectReason
             Exist = True
             ret = True
         Catch ex As System.Data.SqlClient.SqlException
+            Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PayRejectReason_Save error: " & My.Resources.Resources.SP_PayRejectReasonSave)
+            ret = False
         Catch ex As Exception
             Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PayRejectReason_Create error: " & My.Resources.Resources.SP_PayRejectReasonSave)
