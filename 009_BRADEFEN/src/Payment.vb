@@ -615,6 +615,8 @@ Public Class Payment
 			Me.Exist = True
 			Save = True
 		Catch ex As SqlException
+			ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Payment_Create error: " & My.Resources.SP_PaymentSave)
+			Save = False
 		Catch ex As Exception
 			ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "Payment_Create error: " & My.Resources.SP_PaymentSave)
 			Save = False
