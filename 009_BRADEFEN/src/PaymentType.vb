@@ -282,6 +282,7 @@ Public Class PaymentType
             Me.Exist = True
             Save = True
         Catch ex As SqlException
+            ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PaymentType_Save error: " & My.Resources.SP_PaymentTypeSave)
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "PaymentType_Create error: " & My.Resources.SP_PaymentTypeSave)
             Save = False
