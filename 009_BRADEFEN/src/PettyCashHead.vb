@@ -172,6 +172,8 @@ Public Class PettyCashHead
             Exist = True
             ret = True
         Catch ex As System.Data.SqlClient.SqlException
+            Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PettyCashHead_Save error: " & My.Resources.Resources.SP_PettyCashHeadSave)
         Catch ex As Exception
             Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PettyCashHead_Create error: " & My.Resources.Resources.SP_PettyCashHeadSave)
