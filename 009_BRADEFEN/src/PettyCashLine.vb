@@ -205,6 +205,9 @@ Public Class PettyCashLine
             Exist = True
             ret = True
         Catch ex As System.Data.SqlClient.SqlException
+            Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PettyCashLine_Create error: " & My.Resources.Resources.SP_PettyCashLineSave)
+            ret = False
         Catch ex As Exception
             Dim x As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, x, "PettyCashLine_Create error: " & My.Resources.Resources.SP_PettyCashLineSave)
