@@ -137,7 +137,7 @@ Public Class PrintText
     Public Function Save() As Boolean
 
         Dim dt As DataTable
-        ' This stays False if a SqlException is caught below. That catch returns without calling
+        ' This stays False if a SqlException is caught below. That catch reports it through
         ' the error handler.
         Save = False
         Try
@@ -157,7 +157,10 @@ Public Class PrintText
             Exist = True
             Return True
         Catch myEx As SqlClient.SqlException
-
+            Dim HandleSqlErr As ApplicationServices.UnhandledExceptionEventArgs =
+            New ApplicationServices.UnhandledExceptionEventArgs(True, myEx)
+            ErrorHandler.ProcessException(My.Application, HandleSqlErr,
+            "PrintText_Save error: " & My.Resources.SP_PrintTextSave)
         Catch ex As Exception
             Dim HandleErr As ApplicationServices.UnhandledExceptionEventArgs =
             New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
