@@ -265,8 +265,8 @@ Public Class RateAdjustment
     Public Function Save() As Boolean
 
         Dim dt As DataTable
-        ' This stays False if a SqlException is caught below. That catch returns without calling
-        ' the error handler.
+        ' This stays False if a SqlException is caught below. That catch reports it to the error
+        ' handler.
         Save = False
         Try
             Dim sp As String = My.Resources.SP_RateAdjustmentSave
@@ -301,7 +301,11 @@ Public Class RateAdjustment
             Exist = True
             Return True
         Catch myEx As SqlClient.SqlException
-
+            Dim HandleSqlErr As ApplicationServices.UnhandledExceptionEventArgs =
+            New ApplicationServices.UnhandledExceptionEventArgs(True, myEx)
+            ErrorHandler.ProcessException(My.Application, HandleSqlErr,
+            "RateAdjustment_Save error: " & My.Resources.SP_RateAdjustmentSave)
+            Return False
         Catch ex As Exception
             Dim HandleErr As ApplicationServices.UnhandledExceptionEventArgs =
             New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
