@@ -305,7 +305,7 @@ Public Class RateException
     Public Function Save() As Boolean
 
         Dim dt As DataTable
-        ' This stays False if a SqlException is caught below. That catch returns without calling
+        ' This stays False if a SqlException is caught below. That catch reports the error through
         ' the error handler.
         Save = False
         Try
@@ -335,6 +335,10 @@ Public Class RateException
             Exist = True
             Return True
         Catch myEx As SqlClient.SqlException
+            Dim HandleSqlErr As ApplicationServices.UnhandledExceptionEventArgs =
+            New ApplicationServices.UnhandledExceptionEventArgs(True, myEx)
+            ErrorHandler.ProcessException(My.Application, HandleSqlErr,
+            "RateException_Save error: " & My.Resources.SP_RateExceptionSave)
 
         Catch ex As Exception
             Dim HandleErr As ApplicationServices.UnhandledExceptionEventArgs =
