@@ -164,6 +164,8 @@ Public Class RateExclude
             result = True
         Catch ex As SqlException
             ' Handle all SQL exceptions
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RateExclude_Save error: " & My.Resources.SP_RateExcludeSave)
+            result = False
 
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RateExclude_Create error: " & My.Resources.SP_RateExcludeSave)
