@@ -144,12 +144,12 @@ Public Class RatePlan
         End Get
         Set(ByVal Value As Boolean)
             If Value = False Then
-                ' The weekday setters write _AvailDOW directly, not through AvailDOW, so they
-                ' never change the entity state. Each rebuilds exactly seven characters and drops
-                ' anything past the seventh.
-                _AvailDOW = "N" + _AvailDOW.Substring(1, 6)
+                ' The weekday setters write through AvailDOW, so a change marks the entity
+                ' Modified. Each rebuilds exactly seven characters and drops anything past the
+                ' seventh.
+                AvailDOW = "N" + _AvailDOW.Substring(1, 6)
             Else
-                _AvailDOW = "Y" + _AvailDOW.Substring(1, 6)
+                AvailDOW = "Y" + _AvailDOW.Substring(1, 6)
             End If
 
         End Set
@@ -162,9 +162,9 @@ Public Class RatePlan
         End Get
         Set(ByVal Value As Boolean)
             If Value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 1) + "N" + _AvailDOW.Substring(2, 5)
+                AvailDOW = _AvailDOW.Substring(0, 1) + "N" + _AvailDOW.Substring(2, 5)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 1) + "Y" + _AvailDOW.Substring(2, 5)
+                AvailDOW = _AvailDOW.Substring(0, 1) + "Y" + _AvailDOW.Substring(2, 5)
             End If
 
         End Set
@@ -178,9 +178,9 @@ Public Class RatePlan
         Set(ByVal Value As Boolean)
             If Value = False Then
                 ' For example, "NNNNNNN" with Wed set to True becomes "NNYNNNN".
-                _AvailDOW = _AvailDOW.Substring(0, 2) + "N" + _AvailDOW.Substring(3, 4)
+                AvailDOW = _AvailDOW.Substring(0, 2) + "N" + _AvailDOW.Substring(3, 4)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 2) + "Y" + _AvailDOW.Substring(3, 4)
+                AvailDOW = _AvailDOW.Substring(0, 2) + "Y" + _AvailDOW.Substring(3, 4)
             End If
 
         End Set
@@ -193,9 +193,9 @@ Public Class RatePlan
         End Get
         Set(ByVal Value As Boolean)
             If Value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 3) + "N" + _AvailDOW.Substring(4, 3)
+                AvailDOW = _AvailDOW.Substring(0, 3) + "N" + _AvailDOW.Substring(4, 3)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 3) + "Y" + _AvailDOW.Substring(4, 3)
+                AvailDOW = _AvailDOW.Substring(0, 3) + "Y" + _AvailDOW.Substring(4, 3)
             End If
 
         End Set
@@ -208,9 +208,9 @@ Public Class RatePlan
         End Get
         Set(ByVal Value As Boolean)
             If Value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 4) + "N" + _AvailDOW.Substring(5, 2)
+                AvailDOW = _AvailDOW.Substring(0, 4) + "N" + _AvailDOW.Substring(5, 2)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 4) + "Y" + _AvailDOW.Substring(5, 2)
+                AvailDOW = _AvailDOW.Substring(0, 4) + "Y" + _AvailDOW.Substring(5, 2)
             End If
 
         End Set
@@ -223,9 +223,9 @@ Public Class RatePlan
         End Get
         Set(ByVal Value As Boolean)
             If Value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 5) + "N" + _AvailDOW.Substring(6, 1)
+                AvailDOW = _AvailDOW.Substring(0, 5) + "N" + _AvailDOW.Substring(6, 1)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 5) + "Y" + _AvailDOW.Substring(6, 1)
+                AvailDOW = _AvailDOW.Substring(0, 5) + "Y" + _AvailDOW.Substring(6, 1)
             End If
 
         End Set
@@ -239,9 +239,9 @@ Public Class RatePlan
         Set(ByVal Value As Boolean)
             If Value = False Then
                 ' Keeps positions 0 to 5 and replaces the seventh character.
-                _AvailDOW = _AvailDOW.Substring(0, 6) + "N"
+                AvailDOW = _AvailDOW.Substring(0, 6) + "N"
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 6) + "Y"
+                AvailDOW = _AvailDOW.Substring(0, 6) + "Y"
             End If
 
         End Set
@@ -469,12 +469,14 @@ Public Class RatePlan
             ' Update State Flags
             Me.DataStateChanged(EntityStateEnum.Unchanged)
             ' Reached only when the stored procedure and the UnqID read-back both succeeded. A
-            ' SqlException skips this and the error handler, leaving ret False and the state
+            ' SqlException skips this, leaving ret False and the state
             ' unchanged.
             Me.Exist = True
             ret = True
         Catch ex As SqlException
             ' Application DataBase Errors
+            Dim handler As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, handler, "RatePlan_Save error: " & My.Resources.SP_RatePlanSave.ToString())
         Catch ex As Exception
             ' other errors
             Dim handler As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
@@ -486,7 +488,7 @@ Public Class RatePlan
     End Function
 
     Public Sub DOWclear()
-        ' Goes through AvailDOW, so unlike the weekday setters this marks the entity Modified when
+        ' Goes through AvailDOW, like the weekday setters, so this marks the entity Modified when
         ' the value changes. It also gives the seven characters the weekday properties require.
         AvailDOW = "NNNNNNN"
 
