@@ -82,9 +82,9 @@ Public Class RatePlans
             ' Replaces character 0 and keeps characters 1 to 6, so anything past the seventh
             ' character is dropped.
             If value = False Then
-                _AvailDOW = "N" & _AvailDOW.Substring(1, 6)
+                AvailDOW = "N" & _AvailDOW.Substring(1, 6)
             Else
-                _AvailDOW = "Y" & _AvailDOW.Substring(1, 6)
+                AvailDOW = "Y" & _AvailDOW.Substring(1, 6)
             End If
         End Set
     End Property
@@ -98,9 +98,9 @@ Public Class RatePlans
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 1) & "N" & _AvailDOW.Substring(2, 5)
+                AvailDOW = _AvailDOW.Substring(0, 1) & "N" & _AvailDOW.Substring(2, 5)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 1) & "Y" & _AvailDOW.Substring(2, 5)
+                AvailDOW = _AvailDOW.Substring(0, 1) & "Y" & _AvailDOW.Substring(2, 5)
             End If
         End Set
     End Property
@@ -114,9 +114,9 @@ Public Class RatePlans
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 2) & "N" & _AvailDOW.Substring(3, 4)
+                AvailDOW = _AvailDOW.Substring(0, 2) & "N" & _AvailDOW.Substring(3, 4)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 2) & "Y" & _AvailDOW.Substring(3, 4)
+                AvailDOW = _AvailDOW.Substring(0, 2) & "Y" & _AvailDOW.Substring(3, 4)
             End If
         End Set
     End Property
@@ -130,9 +130,9 @@ Public Class RatePlans
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 3) & "N" & _AvailDOW.Substring(4, 3)
+                AvailDOW = _AvailDOW.Substring(0, 3) & "N" & _AvailDOW.Substring(4, 3)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 3) & "Y" & _AvailDOW.Substring(4, 3)
+                AvailDOW = _AvailDOW.Substring(0, 3) & "Y" & _AvailDOW.Substring(4, 3)
             End If
         End Set
     End Property
@@ -146,9 +146,9 @@ Public Class RatePlans
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 4) & "N" & _AvailDOW.Substring(5, 2)
+                AvailDOW = _AvailDOW.Substring(0, 4) & "N" & _AvailDOW.Substring(5, 2)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 4) & "Y" & _AvailDOW.Substring(5, 2)
+                AvailDOW = _AvailDOW.Substring(0, 4) & "Y" & _AvailDOW.Substring(5, 2)
             End If
         End Set
     End Property
@@ -164,9 +164,9 @@ Public Class RatePlans
             ' Rebuilds the string around one position, e.g. "YYYYYNN" with Sat set to True becomes
             ' "YYYYYYN".
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 5) & "N" & _AvailDOW.Substring(6, 1)
+                AvailDOW = _AvailDOW.Substring(0, 5) & "N" & _AvailDOW.Substring(6, 1)
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 5) & "Y" & _AvailDOW.Substring(6, 1)
+                AvailDOW = _AvailDOW.Substring(0, 5) & "Y" & _AvailDOW.Substring(6, 1)
             End If
         End Set
     End Property
@@ -180,9 +180,9 @@ Public Class RatePlans
         End Get
         Set(ByVal value As Boolean)
             If value = False Then
-                _AvailDOW = _AvailDOW.Substring(0, 6) & "N"
+                AvailDOW = _AvailDOW.Substring(0, 6) & "N"
             Else
-                _AvailDOW = _AvailDOW.Substring(0, 6) & "Y"
+                AvailDOW = _AvailDOW.Substring(0, 6) & "Y"
             End If
         End Set
     End Property
@@ -375,6 +375,8 @@ Public Class RatePlans
             IsSaveSuccessful = True
 
         Catch SqlEx As SqlException
+            ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, SqlEx), "RatePlans_Save error: " & My.Resources.SP_RatePlansSave.ToString)
+            IsSaveSuccessful = False
 
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RatePlans_Save error: " & My.Resources.SP_RatePlansSave.ToString)
