@@ -201,6 +201,7 @@ Public Class RateSegment
             IsSaveSuccessful = True
 
         Catch SqlEx As SqlException
+            ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, SqlEx), "RateSegment_Create error: " & My.Resources.SP_RateSegmentSave)
 
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RateSegment_Create error: " & My.Resources.SP_RateSegmentSave)
