@@ -404,12 +404,15 @@ Public Class RateWizModifiers
             Exist = True
             RetValue = True
         Catch ex As SqlClient.SqlException
+            Dim argException As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, argException, "RateWizModifiers_Save error: " & My.Resources.SP_RateWizModifiersSave)
+            RetValue = False
         Catch ex As Exception
             Dim argException As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, argException, "RateWizModifiers_Create error: " & My.Resources.SP_RateWizModifiersSave)
             RetValue = False
         End Try
-        ' A SqlException is taken by the first Catch without going to ErrorHandler; RetValue keeps
+        ' A SqlException is taken by the first Catch and sent to ErrorHandler; RetValue keeps
         ' its initial False.
         Return RetValue
     End Function
