@@ -447,6 +447,8 @@ Public Class RegInfo
             Exist = True
             b = True
         Catch sex As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sex), "RegInfo_Save error: " & My.Resources.SP_RegInfoSave)
+            b = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RegInfo_Create error: " & My.Resources.SP_RegInfoSave)
             b = False
