@@ -30,8 +30,7 @@ Public Class ResList
 
         dt = gmiiDAC.DAC.ExecuteQuery(sSql)
         Dim resN As String = String.Empty
-        ' If a reservation fails to load, the reservations loaded before it are returned and no
-        ' error is raised.
+        ' If a reservation fails to load, the error is raised to the caller.
         Try
             For Each dr As DataRow In dt.Rows()
                 resN = dr("ResNumber").ToString
@@ -39,7 +38,7 @@ Public Class ResList
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return lst
@@ -67,7 +66,7 @@ Public Class ResList
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return lst
