@@ -878,7 +878,7 @@ Public Class Reservation
                         }
             ' The stored procedure chooses between insert and update from the RowState
             ' parameter, which holds the entity state name, such as "Added". A SqlException
-            ' from this call is caught by the first handler below without being reported.
+            ' from this call is caught and reported by the first handler below.
             ' Success stays False and no room occupations are saved.
             dt = DAC.ExecuteDataTable(sp, param)
 
@@ -910,6 +910,9 @@ Public Class Reservation
             Me.Exist = True
             Success = True
         Catch ex As Data.SqlClient.SqlException
+            Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, args, "SQL SP error: " & My.Resources.SP_ReservationSave)
+            Success = False
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, "SQL SP error: " & My.Resources.SP_ReservationSave)
