@@ -194,8 +194,8 @@ Public Class ReservationCancel
             ' of Create.
             params(6) = Parameter(CN_RowState, EntityState.ToString())
 
-            ' A SqlException here returns False without reaching ProcessException, and state
-            ' and Exist keep their old values.
+            ' A SqlException here is reported through ProcessException and returns False, and
+            ' state and Exist keep their old values.
             Dim dt As DataTable = ExecuteDataTable(sp, params)
             ' Reached only when the call did not throw; saving an untouched object again sends
             ' "Unchanged".
@@ -203,7 +203,10 @@ Public Class ReservationCancel
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "ReservationCancel_Save error: " & My.Resources.SP_ReservationCancelSave)
+            ret = False
         Catch ex As Exception
             ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
