@@ -133,14 +133,17 @@ Public Class ReservationStatus
             params(2) = Parameter(CN_SeqNo, SeqNo)
             params(3) = Parameter(CN_RowState, EntityState.ToString())
 
-            ' A SqlException here returns False with no report, leaving state and Exist
+            ' A SqlException here is reported and returns False, leaving state and Exist
             ' unchanged.
             Dim dt As DataTable = ExecuteDataTable(sp, params)
             DataStateChanged(EntityStateEnum.Unchanged)
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "ReservationStatus_Save error: " & My.Resources.SP_ReservationStatusSave)
+            ret = False
         Catch ex As Exception
             ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
