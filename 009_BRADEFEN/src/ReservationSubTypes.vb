@@ -197,9 +197,9 @@ Public Class ReservationSubTypes
         Dim ret As Boolean = False
         Try
             ' The parent type is stored first when it is not yet saved, so it exists before
-            ' the sub-type that names it. Its False result is not checked; the sub-type save
-            ' still runs.
-            If ResType IsNot Nothing AndAlso Not ResType.Exist Then ResType.Save()
+            ' the sub-type that names it. If that save returns False, the sub-type save does
+            ' not run.
+            If ResType IsNot Nothing AndAlso Not ResType.Exist AndAlso Not ResType.Save() Then Return False
             ' 0 means no id yet. If the save below fails, the object keeps this new id and a
             ' retry reuses it.
             If RSTid = 0 Then RSTid = GMCommon.Instance.GetNextSeq()
@@ -216,14 +216,16 @@ Public Class ReservationSubTypes
             ' cause is what the procedure receives.
             params(4) = Parameter(CN_RowState, EntityState.ToString())
 
-            ' A SqlException here returns False with no report; RSTid and Active keep the
+            ' A SqlException here is reported and returns False; RSTid and Active keep the
             ' values just set.
             Dim dt As DataTable = ExecuteDataTable(sp, params)
             DataStateChanged(EntityStateEnum.Unchanged)
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, _
+                  New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                  "ReservationSubTypes_Save error:  " & My.Resources.SP_ReservationSubTypesSave.ToString)
         Catch ex As Exception
             ProcessException(My.Application, _
                   New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
