@@ -39,8 +39,9 @@ Public Class RevCentre
         Dim retvalue As Boolean = False
 
         Try
+            retvalue = True
             For Each apt As RevDept In revDeptList
-                apt.Save()
+                If Not apt.Save() Then retvalue = False
             Next
         Catch ex As Exception
             retvalue = False
@@ -54,8 +55,10 @@ Public Class RevCentre
         Dim retvalue As Boolean = False
 
         Try
+            retvalue = True
             For Each apt As RevDept In revDeptList
                 Dim ret As Boolean = apt.Delete()
+                If Not ret Then retvalue = False
             Next
         Catch ex As Exception
             retvalue = False
@@ -88,7 +91,7 @@ Public Class RevCentreList
         End Try
 
         Try
-            If dt IsNot Nothing OrElse dt.Rows.Count > 0 Then
+            If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                 For Each dr As DataRow In dt.Rows
                     retvalue.Add(RevCentre.Create(dr.Item(0).ToString))
                 Next
@@ -179,7 +182,7 @@ Public Class RevDept
             Return tcHH
         End Get
         Set(ByVal value As Integer)
-            If value >= 0 And value <= 24 Then
+            If value >= 0 And value <= 23 Then
                 ' Only the hour and minute of the stored date are read back; the date part and the
                 ' seconds are fixed.
                 Dim tcTime As Date = New DateTime(2099, 12, 31, value, _options.AuxD1.Minute, 1)
@@ -193,7 +196,7 @@ Public Class RevDept
             Return tcMM
         End Get
         Set(ByVal value As Integer)
-            If value >= 0 And value <= 60 Then
+            If value >= 0 And value <= 59 Then
                 Dim tcTime As Date = New DateTime(2099, 12, 31, _options.AuxD1.Hour, value, 1)
                 _options.AuxD1 = tcTime
             End If
@@ -205,7 +208,7 @@ Public Class RevDept
             Return tcHH
         End Get
         Set(ByVal value As Integer)
-            If value >= 0 And value <= 24 Then
+            If value >= 0 And value <= 23 Then
                 Dim tcTime As Date = New DateTime(2099, 12, 31, value, _options.AuxD2.Minute, 1)
                 _options.AuxD2 = tcTime
             End If
@@ -217,7 +220,7 @@ Public Class RevDept
             Return tcMM
         End Get
         Set(ByVal value As Integer)
-            If value >= 0 And value <= 60 Then
+            If value >= 0 And value <= 59 Then
                 Dim tcTime As Date = New DateTime(2099, 12, 31, _options.AuxD2.Hour, value, 1)
                 _options.AuxD2 = tcTime
             End If
@@ -382,10 +385,10 @@ Public Class RevDeptList
         Dim retvalue As Boolean = False
 
         Try
-            For Each apt As RevDept In Me
-                apt.Save()
-            Next
             retvalue = True
+            For Each apt As RevDept In Me
+                If Not apt.Save() Then retvalue = False
+            Next
         Catch ex As Exception
             retvalue = False
         End Try
@@ -418,7 +421,7 @@ Public Class RevDeptList
     ''' </summary>
     Public Sub calEndTimes()
         Dim i As Integer = 0
-        Do While i <= 8
+        Do While i <= 9
             If Me(i).DeptName <> "" Then
                 If Me(i + 1).DeptName <> "" Then
                     'ok get time of next slot and end today
