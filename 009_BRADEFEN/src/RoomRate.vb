@@ -448,14 +448,15 @@ Public Class RoomRate
             dt = DAC.ExecuteDataTable(strSQL, args)
 
         Catch ex As SqlClient.SqlException
+            Throw
         Catch ex As Exception
             Dim myArg As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, myArg, "RoomRate_Create error: " & My.Resources.SP_RoomRateRetrieveByID)
         End Try
 
-        ' A SqlException is swallowed without being reported, and any other error is reported.
-        ' Either way dt stays Nothing, and a new Added record with Exist False comes back, the
-        ' same as for a missing row.
+        ' A SqlException is passed on to the caller, and any other error is reported.
+        ' After a reported error dt stays Nothing, and a new Added record with Exist False comes
+        ' back, the same as for a missing row.
         Dim RoomRate As New RoomRate
         With RoomRate
             If (Not (dt Is Nothing)) AndAlso dt.Rows.Count > 0 Then
