@@ -403,6 +403,9 @@ Public Class RoomRateType
             Me.Exist = True
             rt = True
         Catch sqlEx As SqlException
+            Dim rtsqlex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlEx)
+            ErrorHandler.ProcessException(My.Application, rtsqlex, "RoomRateType_Create error: " & My.Resources.SP_RoomRateTypeSave)
+            rt = False
         Catch ex As Exception
             Dim rtex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, rtex, "RoomRateType_Create error: " & My.Resources.SP_RoomRateTypeSave)
