@@ -102,6 +102,9 @@ Public Class RoomReason
             Me.Exist = True
             rt = True
         Catch sqlEx As SqlException
+            Dim rtsqlex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlEx)
+            ErrorHandler.ProcessException(My.Application, rtsqlex, "RoomReason_Save error: " & My.Resources.SP_RoomReasonSave)
+            rt = False
         Catch ex As Exception
             Dim rtex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, rtex, "RoomReason_Create error: " & My.Resources.SP_RoomReasonSave)
