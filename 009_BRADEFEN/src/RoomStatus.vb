@@ -184,6 +184,9 @@ Public Class RoomStatus
             Me.Exist = True
             rt = True
         Catch sqlEx As SqlException
+            Dim rtsqlex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlEx)
+            ErrorHandler.ProcessException(My.Application, rtsqlex, "RoomStatus_Save error: " & My.Resources.SP_RoomStatusSave)
+            rt = False
         Catch ex As Exception
             Dim rtex As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, rtex, "RoomStatus_Create error: " & My.Resources.SP_RoomStatusSave)
