@@ -172,11 +172,12 @@ Public Class RoomStatusReason
             args(2) = DAC.Parameter(CN_StatusID, StatusID)
             args(3) = DAC.Parameter(CN_StatusName, StatusName)
 
-            ' If this call fails, ErrorHandler receives the exception and dTbl stays Nothing. The
-            ' not-found branch below then runs and returns a new Added record.
+            ' If this call fails, ErrorHandler receives the exception and it is then rethrown, so
+            ' a failed lookup never returns a new Added record.
             dTbl = DAC.ExecuteDataTable(sp, args)
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomStatusReason_Create error: " & My.Resources.SP_RoomStatusReasonRetrieveByID)
+            Throw
         End Try
 
         If (Not dTbl Is Nothing) AndAlso (dTbl.Rows.Count > 0) Then
@@ -243,6 +244,8 @@ Public Class RoomStatusReason
             Me.Exist = True
             rc = True
         Catch ex As SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomStatusReason_Save error: " & My.Resources.SP_RoomStatusReasonSave)
+            rc = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomStatusReason_Create error: " & My.Resources.SP_RoomStatusReasonSave)
             rc = False
