@@ -162,6 +162,8 @@ Public Class RoomType
             Me.Exist = True
             rc = True
         Catch ex As SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomType_Create error: " & My.Resources.SP_RoomTypeSave)
+            rc = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomType_Create error: " & My.Resources.SP_RoomTypeSave)
             rc = False
