@@ -91,6 +91,8 @@ Public Class RoomView
             Me.Exist = True
             rc = True
         Catch ex As SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomView_Save error: " & My.Resources.SP_RoomViewSave)
+            rc = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RoomView_Create error: " & My.Resources.SP_RoomViewSave)
             rc = False
