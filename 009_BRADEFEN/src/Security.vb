@@ -267,6 +267,10 @@ Public Class security
             Exist = True
             returnvalue = True
         Catch sqlEx As SqlClient.SqlException
+            ErrorHandler.ProcessException(My.Application, _
+                            New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlEx), _
+                            "Security_Create error: " & My.Resources.SP_SecuritySave)
+            returnvalue = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                             New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
