@@ -181,6 +181,8 @@ Public Class SegmentGroup
             Me.Exist = True
             rc = True
         Catch ex As SqlException
+            ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "SegmentGroup_Create error: " & My.Resources.SP_SegmentGroupSave)
+            rc = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "SegmentGroup_Create error: " & My.Resources.SP_SegmentGroupSave)
             rc = False
