@@ -68,7 +68,7 @@ Public Class TMS
             End If
             EXT.DBname = Sing.Instance.sConnGM2dbname
             ' A duplicate extension number throws here and ends Create.
-            GO.ET.Add(item.TelExt, EXT)
+            GO.ET.Add(EXT.TelExt, EXT)
         Next
         'Update room occupation info
         Dim sSQL As String
@@ -86,9 +86,9 @@ Public Class TMS
                 ' entry is removed, changed and added back. If a room has several active rows, the
                 ' last one read wins.
                 Dim eTx As ExtTable = Nothing
-                If GO.ET.ContainsKey(dr("TELEXT").ToString) Then
-                    eTx = GO.ET(dr("TELEXT").ToString)
-                    GO.ET.Remove(dr("TELEXT").ToString)
+                If GO.ET.ContainsKey(Trim(dr("TELEXT").ToString)) Then
+                    eTx = GO.ET(Trim(dr("TELEXT").ToString))
+                    GO.ET.Remove(Trim(dr("TELEXT").ToString))
                     eTx.ResNo = dr("RESNUMBER").ToString
                     eTx.GuestNo = dr("GUESTNO")
                     eTx.GuestName = dr("GNAME").ToString
@@ -131,7 +131,7 @@ Public Class TMS
             Try
                 ' An extension already in the table throws on Add. The error is swallowed, so its
                 ' current data is kept rather than reset.
-                ET.Add(item.TelExt, EXT)
+                ET.Add(EXT.TelExt, EXT)
             Catch ex As Exception
             End Try
         Next
@@ -144,9 +144,9 @@ Public Class TMS
         For Each dr As DataRow In dtRT.Rows
             Try
                 Dim eTx As ExtTable = Nothing
-                If ET.ContainsKey(dr("TELEXT").ToString) Then
-                    eTx = ET(dr("TELEXT").ToString)
-                    ET.Remove(dr("TELEXT").ToString)
+                If ET.ContainsKey(Trim(dr("TELEXT").ToString)) Then
+                    eTx = ET(Trim(dr("TELEXT").ToString))
+                    ET.Remove(Trim(dr("TELEXT").ToString))
                     eTx.ResNo = dr("RESNUMBER").ToString
                     eTx.GuestNo = dr("GUESTNO")
                     eTx.GuestName = dr("GNAME").ToString
