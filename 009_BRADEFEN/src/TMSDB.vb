@@ -185,12 +185,15 @@ Public Class TMSdbList
         Save = False
         Try
             Dim TM As TMSdb
+            Dim AllSaved As Boolean = True
             For Each TM In Me
-                ' Item results are not checked. TMSdb.Save catches its own errors, so this returns
-                ' True once the loop ends.
-                TM.Save()
+                ' Item results are checked. TMSdb.Save catches its own errors, so this returns
+                ' False if any item failed to save.
+                If Not TM.Save() Then
+                    AllSaved = False
+                End If
             Next
-            Save = True
+            Save = AllSaved
         Catch ex As Exception
             Save = False
         End Try
