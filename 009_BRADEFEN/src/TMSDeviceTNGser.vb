@@ -46,13 +46,13 @@ Public Class TMSDeviceTNGser
 
                 End Try
 
-                ' Hours are built only from minutes over 59. For example, "75:10" is padded to
+                ' The hours part is kept and minutes over 59 are carried into it. For example, "75:10" is padded to
                 ' "00:75:10", and 75 minutes becomes 01 hour and 15 minutes, giving "01:15:10".
-                Dim iAddHours As Integer = 0
+                Dim iAddHours As Integer = CInt(Val(aStartTIME(0)))
                 If nan > 0 Then
                     If nan > 59 Then
-                        iAddHours = nan \ 60
-                        nan = nan - (iAddHours * 60)
+                        iAddHours += nan \ 60
+                        nan = nan Mod 60
                     End If
                 End If
                 ' A duration with fewer than three parts throws here, and the record is marked
