@@ -70,15 +70,14 @@ Public Class TMSDeviceMan3000
                     ss = DA(1)
                 Catch ex As Exception
                 End Try
-                Dim mm As Integer = 0
-                ' The new first part comes only from the middle part divided by 60, and the old
-                ' first part is not kept. For example, "00:75:10" gives "01:15:10" and "01:05:10"
-                ' gives "00:05:10". A non-numeric middle part counts as 0. A missing third part
-                ' throws and sets BadData.
+                Dim mm As Integer = Val(DA(0))
+                ' The middle part divided by 60 is added to the first part. For example,
+                ' "00:75:10" gives "01:15:10" and "01:05:10" gives "01:05:10". A non-numeric
+                ' middle or first part counts as 0. A missing third part throws and sets BadData.
                 If ss > 0 Then
                     If ss > 59 Then
-                        mm = ss \ 60
-                        ss = ss - (mm * 60)
+                        mm = mm + ss \ 60
+                        ss = ss Mod 60
                     End If
                 End If
                 TM.Duration = Format(mm, "00") & ":" & Format(ss, "00") & ":" & DA(2)
@@ -217,13 +216,14 @@ Public Class TMSDeviceMidasSER
                 Dim ss As Integer = 0
                 Dim dsec As Integer = 0
                 Dim mm As Integer = 0
-                ' The first two digits are converted as if they were seconds over 59. For example,
-                ' "0325" gives "00:03:25" and "7512" gives "01:15:12". A non-numeric duration
-                ' gives "00:00:00".
+                ' The first two digits are converted as if they were seconds over 59; the last two
+                ' are hundredths of a minute. For example, "0325" gives "00:03:15" and "7550" gives
+                ' "01:15:30". A non-numeric duration gives "00:00:00".
                 If IsNumeric(inMsg.Substring(13, 4).Trim) Then
                     Try
                         ss = inMsg.Substring(13, 2).Trim
                         dsec = inMsg.Substring(15, 2).Trim  'Its in decimal of the minute
+                        dsec = dsec * 60 \ 100
                         'convert ss to mm:ss
                     Catch ex As Exception
                     End Try
@@ -273,6 +273,8 @@ Public Class TMSDeviceMidasSER
                     Case Else
                         rs.Status = "XX"  'not wanted
                 End Select
+            Else
+                rs.Status = "XX"  'not wanted
             End If
             ' Only code 1 (clean) and code 2 (dirty) are returned; every other code gives Nothing.
             If rs.Status <> "XX" Then RetObj = rs  'pass only clean and dirty
@@ -538,15 +540,15 @@ ProcRet:
                         ss = DA(1)
                     Catch ex As Exception
                     End Try
-                    Dim mm As Integer = 0
+                    Dim mm As Integer = Val(DA(0))
                     If ss > 0 Then
                         If ss > 59 Then
-                            mm = ss \ 60
-                            ss = ss - (mm * 60)
+                            mm = mm + ss \ 60
+                            ss = ss Mod 60
                         End If
                     End If
-                    ' Same duration rule as the Man3000: the new first part comes only from the
-                    ' middle part divided by 60.
+                    ' Same duration rule as the Man3000: the middle part divided by 60 is added
+                    ' to the first part.
                     TM.Duration = Format(mm, "00") & ":" & Format(ss, "00") & ":" & DA(2)
                     TM.Cost = UB(10).Replace(";", "").Trim
                     If Not IsNumeric(TM.Cost) Then
