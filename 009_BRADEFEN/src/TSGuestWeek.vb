@@ -232,8 +232,10 @@ Public Class TSGuestWeek
 
             result = True
         Catch ex As System.Data.SqlClient.SqlException
-            'FOR NOW < JUST DO NOTHING B/C WE ARE TRYING TO 
-            'INSETR NCD AME FOR SECOND TIME
+            'SQL errors, such as inserting the same record a second time, are reported and return False
+            ErrorHandler.ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "TSGuestWeek_Save error: " & My.Resources.SP_TSGuestWeekSave)
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
@@ -243,7 +245,7 @@ Public Class TSGuestWeek
         End Try
 
 
-        ' A SqlException returns False unreported, and EntityState and Exist stay as they were.
+        ' A SqlException is reported and returns False, and EntityState and Exist stay as they were.
         Return result
 
     End Function
