@@ -206,6 +206,9 @@ Public Class TSreservation
             Exist = True
             success = True
         Catch ex As SqlClient.SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, "TSreservation_Save error: " & My.Resources.SP_TSreservationSave)
+            success = False
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, args, "TSreservation_Create error: " & My.Resources.SP_TSreservationSave)
