@@ -204,6 +204,9 @@ Public Class TSweeks
             Exist = True
             success = True
         Catch ex As SqlClient.SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, "TSweeks_Save error: " & My.Resources.SP_TSweeksSave)
+            success = False
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, args, "TSweeks_Create error: " & My.Resources.SP_TSweeksSave)
