@@ -162,6 +162,9 @@ Public Class UserFCdeclare
             Me.Exist = True
             result = True
         Catch ex As SqlClient.SqlException
+            Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, mEx, "UserFCdeclare_Create error: " & My.Resources.SP_UserFCdeclareSave)
+            result = False
         Catch ex As Exception
             Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, mEx, "UserFCdeclare_Create error: " & My.Resources.SP_UserFCdeclareSave)
@@ -428,6 +431,8 @@ Public Class Users
                 dt = DAC.ExecuteDataTable(Query, arParams)
 
             Catch ex As Exception
+                Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+                ErrorHandler.ProcessException(My.Application, mEx, "Users_Create error: " & My.Resources.SP_UsersRetrieveByID)
             End Try
         End If
 
@@ -476,6 +481,9 @@ Public Class Users
             Me.Exist = True
             result = True
         Catch ex As SqlClient.SqlException
+            Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, mEx, "Users_Create error: " & My.Resources.SP_UsersSave)
+            result = False
         Catch ex As Exception
             Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, mEx, "Users_Create error: " & My.Resources.SP_UsersSave)
@@ -771,6 +779,9 @@ Public Class UserSummary
             Me.Exist = True
             result = True
         Catch ex As SqlClient.SqlException
+            Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, mEx, "UserSummary_Create error: " & My.Resources.SP_UserSummarySave)
+            result = False
         Catch ex As Exception
             Dim mEx As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, mEx, "UserSummary_Create error: " & My.Resources.SP_UserSummarySave)
