@@ -128,6 +128,9 @@ Public Class TelBadRecords
             ret = True
 
         Catch exp As SqlException
+            Dim sqlArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exp)
+            ErrorHandler.ProcessException(My.Application, sqlArgs, _
+                    "TelBadRecords_Save error: " & My.Resources.SP_TelBadRecordsSave)
             Return ret
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
