@@ -314,7 +314,12 @@ Public Class TelCallData
       Exist = True
       success = True
     Catch sex As SqlException
-
+      ErrorHandler.ProcessException(My.Application, _
+         New Microsoft.VisualBasic.ApplicationServices. _
+             UnhandledExceptionEventArgs(True, sex), _
+             "TelCallData_Save error: " & _
+             My.Resources.SP_TelCallDataSave)
+      success = False
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, _
          New Microsoft.VisualBasic.ApplicationServices. _
