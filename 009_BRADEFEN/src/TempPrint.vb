@@ -439,6 +439,13 @@ Public Class TempPrint
     End Function
 
 
+    ''' <summary>
+    ''' Marks the line Added, so that Save inserts it again once its stored row is deleted.
+    ''' </summary>
+    Friend Sub MarkAdded()
+        DataStateChanged(GMBObase.EntityStateEnum.Added)
+    End Sub
+
     Public Function Save() As Boolean
         Dim dt As DataTable
         Dim SaveOK As Boolean = False

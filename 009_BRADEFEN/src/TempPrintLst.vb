@@ -48,23 +48,21 @@ Public Class TempPrintLst
     End Property
 
     ''' <summary>
-    ''' Replaces every stored TempPrint row of UserID with the dirty items of this list. Always
-    ''' returns True.
+    ''' Replaces every stored TempPrint row of UserID with the items of this list. Returns
+    ''' False if the delete fails.
     ''' </summary>
     Public Function Save(ByVal UserID As String) As Boolean
         Try
-            ' If the delete fails, the error is ignored and saving still goes on.
+            ' If the delete fails, nothing is saved and False is returned.
             DAC.ExecuteNonquery("Delete FROM TempPrint WHERE USERID='" & Replace(UserID, "'", "''") & "'")
         Catch ex As Exception
-            'do nothings
+            Return False
         End Try
         For Each item As TempPrint In Me
-            ' Items that are not dirty are not written back after the delete. Dirty items are
-            ' stamped with UserID before saving.
-            If item.IsDirty Then
-                item.UserId = UserID
-                item.Save()
-            End If
+            ' Every item is stamped with UserID and inserted again after the delete.
+            item.UserId = UserID
+            item.MarkAdded()
+            item.Save()
         Next
 
         Return True
