@@ -188,6 +188,8 @@ Public Class Token
    Exist = True
    isok = True
   Catch ex1 As System.Data.SqlClient.SqlException
+   GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), _
+    "Token_Save error:  " & My.Resources.SP_TokenSave.ToString)
   Catch ex2 As Exception
    GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), _
     "Token_Save error:  " & My.Resources.SP_TokenSave.ToString)
