@@ -142,6 +142,8 @@ Public Class TransParam
    Exist = True
    isok = True
   Catch ex1 As System.Data.SqlClient.SqlException
+   GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), _
+    "TransParam_Save error: " & My.Resources.SP_TransParamSave)
   Catch ex2 As Exception
    GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), _
     "TransParam_Create error: " & My.Resources.SP_TransParamSave)
