@@ -298,6 +298,9 @@ Public Class TransactionLog
       Exist = True
       isok = True
     Catch ex1 As System.Data.SqlClient.SqlException
+      GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex1), _
+        "TransactionLog_Save error:  " & My.Resources.SP_TransactionLogSave.ToString)
+      isok = False
     Catch ex2 As Exception
       GMIIdac.ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex2), _
         "TransactionLog_Save error:  " & My.Resources.SP_TransactionLogSave.ToString)
