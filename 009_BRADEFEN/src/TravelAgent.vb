@@ -479,16 +479,15 @@ Public Class TravelAgent
         'populate values
 
         Try
-            ' If this call throws, the error is reported and execution continues with dtE still
-            ' Nothing. The caller then gets a new Added record, exactly as if the id had not been
-            ' found.
+            ' If this call throws, the error is reported and rethrown, so a failed load is never
+            ' mistaken for an id that was not found.
             dtE = DAC.ExecuteDataTable(My.Resources.SP_TravelAgentRetrieveByID, _
                             DAC.Parameter(CN_UnqID, UnqID))
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
                 "TravelAgent_Create error: " & My.Resources.SP_TravelAgentRetrieveByID)
-
+            Throw
 
         End Try
 
@@ -595,10 +594,13 @@ Public Class TravelAgent
 
             result = True
         Catch ex As System.Data.SqlClient.SqlException
-            'FOR NOW < JUST DO NOTHING B/C WE ARE TRYING TO 
-            'INSETR NCD AME FOR SECOND TIME
+            'SQL errors, such as inserting the same record a second time, are reported and return False
+            ErrorHandler.ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "TravelAgent_Save error: " & My.Resources.SP_TravelAgentSave)
+            result = False
         Catch ex As Exception
-            ' Any failure other than a SqlException is reported and returns False. The entity
+            ' Any other failure is reported and returns False. The entity
             ' state and Exist stay as they were before the call.
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
@@ -608,8 +610,8 @@ Public Class TravelAgent
         End Try
 
 
-        ' A SqlException returns False without being reported, and it leaves EntityState and Exist
-        ' untouched, so the caller learns of it only from this value.
+        ' A SqlException is reported and returns False, and it leaves EntityState and Exist
+        ' untouched.
         Return result
 
     End Function
