@@ -127,14 +127,15 @@ Public Class TravelAgentAccount
         'populate values
 
         Try
-            ' A failed retrieve is reported and leaves dtE Nothing, so the caller gets a new Added
-            ' record as if the id did not exist.
+            ' A failed retrieve is reported and rethrown, so the caller never gets a new Added
+            ' record for an id that may exist.
             dtE = DAC.ExecuteDataTable(My.Resources.SP_TravelAgentAccountRetrieveByID, _
                             DAC.Parameter(CN_UnqID, UnqID))
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
                 "TravelAgentAccount_Create error: " & My.Resources.SP_TravelAgentAccountRetrieveByID)
+            Throw
 
 
         End Try
@@ -206,8 +207,11 @@ Public Class TravelAgentAccount
 
             result = True
         Catch ex As System.Data.SqlClient.SqlException
-            'FOR NOW < JUST DO NOTHING B/C WE ARE TRYING TO 
-            'INSETR NCD AME FOR SECOND TIME
+            'SQL errors, such as inserting the same record a second time, are reported and return False
+            ErrorHandler.ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "TravelAgentAccount_Save error: " & My.Resources.SP_TravelAgentAccountSave)
+            result = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
@@ -217,7 +221,7 @@ Public Class TravelAgentAccount
         End Try
 
 
-        ' A SqlException returns False unreported, with EntityState and Exist unchanged.
+        ' A SqlException is reported and returns False, with EntityState and Exist unchanged.
         Return result
 
     End Function
