@@ -137,8 +137,7 @@ Public Class TypeList
                         Types.Rows.Add(DR(0).ToString, 1)
                     Next
                     ' The blank row is added only when at least one department exists. Its empty
-                    ' TypeValue cannot pass CInt, so GetValue or GetName throw if they reach this
-                    ' row.
+                    ' TypeValue is skipped by GetName and read as 0 by GetValue.
                     Types.Rows.Add("", "")
                 End If
             Case TypeEnum.TMS_Type
@@ -234,7 +233,7 @@ Public Class TypeList
             For Each DR As DataRow In Dt.Rows
                 ' A Nothing typeName throws here, but only when the table has rows.
                 If UCase(typeName.ToString) = UCase(DR("TypeName").ToString) Then
-                    Value = CInt(DR("TypeValue"))
+                    If DR("TypeValue").ToString <> "" Then Value = CInt(DR("TypeValue"))
                     Exit For
                 End If
             Next
@@ -251,7 +250,7 @@ Public Class TypeList
         Dim Value As String = String.Empty
         If Dt IsNot Nothing AndAlso Dt.Rows.Count > 0 Then
             For Each DR As DataRow In Dt.Rows
-                If typeValue = CInt(DR("TypeValue")) Then
+                If DR("TypeValue").ToString <> "" AndAlso typeValue = CInt(DR("TypeValue")) Then
                     Value = DR("TypeName").ToString
                     Exit For
                 End If
