@@ -458,6 +458,9 @@ Public Class UserDeclare
             Exist = True
             success = True
         Catch ex As SqlClient.SqlException
+            Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, args, "UserDeclare_Save error: " & My.Resources.SP_UserDeclareSave)
+            success = False
         Catch ex As Exception
             Dim args As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, args, "UserDeclare_Create error: " & My.Resources.SP_UserDeclareSave)
