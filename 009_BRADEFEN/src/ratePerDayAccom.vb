@@ -417,8 +417,8 @@ Public Class RatePerDayAccom
 
 
     ''' <summary>
-    ''' Returns True only when the procedure call completes. A SqlException returns False without
-    ''' reaching ProcessException. Any other exception is reported and also returns False.
+    ''' Returns True only when the procedure call completes. A SqlException is reported through
+    ''' ProcessException and returns False. Any other exception is reported and also returns False.
     ''' </summary>
     Public Function Save() As Boolean
         Dim rc As DataTable
@@ -458,6 +458,7 @@ Public Class RatePerDayAccom
             result = True
         Catch ex As SqlException
             ' Handle all SQL exceptions
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RatePerDayAccom_Save error:  " & My.Resources.SP_RatePerDayAccomSave.ToString)
 
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RatePerDayAccom_Save error:  " & My.Resources.SP_RatePerDayAccomSave.ToString)
