@@ -508,6 +508,12 @@ Public Class TelCallsProcessed
       Exist = True
       success = True
     Catch sex As SqlException
+      ErrorHandler.ProcessException(My.Application, _
+         New Microsoft.VisualBasic.ApplicationServices. _
+             UnhandledExceptionEventArgs(True, sex), _
+             "TelCallsProcessed_Create error: " & _
+             My.Resources.SP_TelCallsProcessedSave)
+      success = False
 
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, _
