@@ -19,14 +19,14 @@ Public Class xResList
         ' Only reservations whose CancellationDate is in the year 2099 are listed.
         sqlQuery = "Select ResNumber from Reservation where AltType='" & AltType.Replace("'", "''") & "' and AltKey='" & AltKey.Replace("'", "''") & "' and Year(CancellationDate)=2099 "
         rdt = DAC.ExecuteQuery(sqlQuery)
-        ' If creating a reservation fails, the loop stops without an error and returns the
-        ' reservations added so far.
+        ' If creating a reservation fails, the loop stops and the error is passed on to the
+        ' caller.
         Try
             For Each row As DataRow In rdt.Rows
                 newL.Add(xReservation.Create(row("ResNumber").ToString))
             Next
         Catch ex As Exception
-
+            Throw
         End Try
         Return newL
     End Function
@@ -47,7 +47,7 @@ Public Class xResList
                 newL.Add(xReservation.Create(row("ResNumber").ToString))
             Next
         Catch ex As Exception
-
+            Throw
         End Try
         Return newL
     End Function
@@ -69,6 +69,7 @@ Public Class xResList
                 newL.Add(xReservation.Create(row("ResNumber").ToString))
             Next
         Catch ex As Exception
+            Throw
         End Try
         Return newL
     End Function
