@@ -995,6 +995,8 @@ Public Class xReservation  'xReservation
 
       l_result = True
     Catch SqlEx As SqlException
+      ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, SqlEx), "SQL SP error: " & My.Resources.SP_ReservationSave)
+      l_result = False
     Catch ex As Exception
       ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "SQL SP error: " & My.Resources.SP_ReservationSave)
       l_result = False
