@@ -46,6 +46,7 @@ Public Class DAC
                 Catch ex As SqlClient.SqlException
                     Throw New Exception("SQLerr :'" & storedProcedureName.ToString & "' " + ex.Message.ToString())
                 Catch ex As Exception
+                    Dt = Nothing
                 Finally
 
                     conn.Close()
@@ -53,6 +54,7 @@ Public Class DAC
 
             End Using
         Catch eX As Exception
+            Dt = Nothing
 
 
         End Try
@@ -96,6 +98,7 @@ Public Class DAC
                 Catch ex As SqlClient.SqlException
                     Throw New Exception("SQLerr :'" & storedProcedureSQL.ToString & "' " + ex.Message.ToString())
                 Catch ex As Exception
+                    Dt = Nothing
                 Finally
 
                     conn.Close()
@@ -103,6 +106,7 @@ Public Class DAC
 
             End Using
         Catch eX As Exception
+            Dt = Nothing
 
 
         End Try
@@ -202,6 +206,7 @@ Public Class DAC
                 result = sqlCommand.ExecuteNonQuery()
 
             Catch ex As Exception
+                Throw
 
             Finally
                 sqlConnection.Close()
@@ -220,7 +225,7 @@ Public Class DAC
 
         Dim sConnection As String = Sing.Instance.sConn.ToString
 
-        Dim result As SqlDataReader
+        Dim result As DbDataReader
 
         result = Nothing
 
@@ -236,7 +241,9 @@ Public Class DAC
 
             Try
 
-                result = sqlCommand.ExecuteReader
+                Dim table As New DataTable()
+                table.Load(sqlCommand.ExecuteReader)
+                result = table.CreateDataReader()
 
             Catch ex As SqlClient.SqlException
                 Throw New Exception("SQLerr :'" & inputQuery & "' " + ex.Message.ToString())
