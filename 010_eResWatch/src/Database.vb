@@ -36,11 +36,13 @@ Public Class Database
                 bldr.UserID = UserIDTextBox.Text
                 bldr.Password = PasswordTextBox.Text
             End If
-            ' ConnectTimeout is in seconds, so 2000 lets a single Open wait about 33 minutes
-            ' before failing.
+            ' ConnectTimeout is in seconds. The saved string keeps 2000, but the test below
+            ' opens with the default timeout so the form does not wait that long.
             bldr.ConnectTimeout = 2000
+            Dim testBldr As New SqlConnectionStringBuilder(bldr.ConnectionString)
+            testBldr.Remove("Connect Timeout")
             Dim cn As New SqlConnection
-            cn = New SqlConnection(bldr.ConnectionString)
+            cn = New SqlConnection(testBldr.ConnectionString)
             Cursor.Current = Cursors.WaitCursor
             Try
                 cn.Open()
