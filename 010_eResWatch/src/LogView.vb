@@ -137,7 +137,7 @@ Public Class LogView
         Try
             DAC.ExecuteNonquery(str)
         Catch ex As Exception
-
+            MessageBox.Show("Log cleanup failed: " & ex.Message)
         End Try
 
         ' 22 is the length of '<In1_FetchBookingsRS/>', so only payloads starting with exactly
@@ -148,7 +148,7 @@ Public Class LogView
         Try
             DAC.ExecuteNonquery(str)
         Catch ex As Exception
-
+            MessageBox.Show("Log cleanup failed: " & ex.Message)
         End Try
 
 
@@ -177,6 +177,8 @@ Public Class LogView
         If Not System.IO.Directory.Exists(strFile) Then
             System.IO.Directory.CreateDirectory(strFile)
         End If
+
+        If LogRec Is Nothing Then Exit Sub
 
         If bPayload Then
             ' Saving the same entry again overwrites the file, since the name depends only on
