@@ -68,8 +68,8 @@ Public Class GMenvi
         Get
             'returns x86 or x64 depending if this is a 64-bit flavor of WinXP
             Dim sOS64 As String = "x86"
-            ' Reports x64 only when this folder exists on drive C; every other case returns x86.
-            If Directory.Exists("c:\program files (x86)") Then
+            ' Reports x64 when the system defines the x86 program folder variable; otherwise x86.
+            If Not String.IsNullOrEmpty(System.Environment.GetEnvironmentVariable("ProgramFiles(x86)")) Then
                 sOS64 = "x64"
             End If
             Return sOS64
