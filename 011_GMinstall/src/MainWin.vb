@@ -441,7 +441,7 @@ Public Class MainWin
             ShowProgress("Start GM remote support", 0)
 
             ' The support tool is started without waiting, and any error is silently ignored.
-            Dim GMSfile As String = IO.Path.Combine(runPath, GMdir & "\GuestManagerQS.exe")
+            Dim GMSfile As String = IO.Path.Combine(runPath, GMdir & "GuestManagerQS.exe")
             'find GM support file
             If IO.File.Exists(GMSfile) Then
                 '----------------------
@@ -456,7 +456,7 @@ Public Class MainWin
     End Sub
     Private Sub btnScreenCam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScreenCam.Click
         Dim exeF As String = "GMscreencam.exe"
-        Dim exeFp As String = IO.Path.Combine(runPath, GMdir & "\" & exeF)
+        Dim exeFp As String = IO.Path.Combine(runPath, GMdir & exeF)
         Dim oTry As New FileInfo(exeFp)
         If oTry.Exists Then
             ' End terminates the whole installer right after launching the video.
@@ -744,7 +744,7 @@ Public Class MainWin
         Try
             Using t As DataTable = SqlDataSourceEnumerator.Instance.GetDataSources
                 For Each row As Data.DataRow In t.Rows
-                    If row("ServerName") = MachineName And row("InstanceName") = "GM" Then
+                    If row("ServerName").ToString() = MachineName And row("InstanceName").ToString() = "GM" Then
                         SQLserv = True
                     End If
                 Next
@@ -1012,7 +1012,7 @@ TerminateError:
         gmdebug = Not gmdebug
         If gmdebug Then
             SetupProgress()
-            ShowProgress("cmdLine : [" & Environment.GetCommandLineArgs()(1) & "]", 0)
+            ShowProgress("cmdLine : [" & If(Environment.GetCommandLineArgs().Length > 1, Environment.GetCommandLineArgs()(1), "") & "]", 0)
             ShowProgress("runPath : [" & runPath & "]", 0)
             ShowProgress("currPath: [" & Environment.CurrentDirectory & "]", 0)
             ShowProgress("GMdir   : [" & GMdir & "]", 0)
