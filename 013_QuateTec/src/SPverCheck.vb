@@ -43,6 +43,7 @@ Public Class SPverCheck
         Dim bSave As Boolean
 
         ver = FillTable()
+        Dim errStart As Integer = _Errors.Length
 
 
         verDone = False
@@ -196,7 +197,7 @@ Public Class SPverCheck
 
         Next
 
-
+        Return _Errors.Length = errStart
     End Function
 
     ''' <summary>
@@ -1068,7 +1069,7 @@ Public Class SPverCheck
         sb.AppendLine(" 	@pRoomsSold	int, ")
         sb.AppendLine(" 	@Flag		char(1)")
         sb.AppendLine(" DECLARE CT CURSOR FOR")
-        sb.AppendLine(" 	SELECT * from #T")
+        sb.AppendLine(" 	SELECT * from #T ORDER BY DBid,RoomType,AvailDate,AvailableRooms,RoomsSold")
         sb.AppendLine(" OPEN CT;")
         ' @Flag stays 'Y' until the first row is read and shows that no range is open yet.
         sb.AppendLine(" 	SET @Flag=''Y''")
@@ -1124,7 +1125,7 @@ Public Class SPverCheck
         sb.AppendLine("CLOSE CT;")
         sb.AppendLine("DEALLOCATE CT;")
         sb.AppendLine("DROP TABLE #T;")
-        ver.Rows.Add(New Object() {"AvailSummary_sp", "200803264", sb.ToString})
+        ver.Rows.Add(New Object() {"AvailSummary_sp", "200803265", sb.ToString})
 
         sb.Length = 0
         sb.AppendLine("CREATE PROCEDURE dbo.AvailabilitySummRetrieveByID_sp")
