@@ -75,7 +75,7 @@ Public Class SchemaCheckeRes
         Try
             dt = DAC.ExecuteQuery(sSql)
         Catch ex As Exception
-
+            dt = Nothing
         End Try
         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
             With dt.Rows(0)
