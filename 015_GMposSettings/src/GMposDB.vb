@@ -138,6 +138,8 @@ Public Class GMposDB
             ' user answers below.
             POSset.Save()
         Catch ex As Exception
+            MessageBox.Show("Settings could not be saved." & vbCrLf & ex.Message, Caption, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Exit Sub
         End Try
         Try
             Dim ExistOrNot As Boolean
@@ -182,9 +184,10 @@ Public Class GMposDB
                                 'change db
                                 _Settings.DBconnGM2(s.ConnectionString)
                                 GMGlobal.Instance.ThisSec = s
+                            End If
 
-                                ' Each active database that is not the one already connected is
-                                ' switched to in turn. The first missing department adds that
+                                ' Each active database is switched to in turn unless already
+                                ' connected, and then checked. The first missing department adds that
                                 ' database to tmpDBs once and stops its check, so no database is
                                 ' listed twice.
                                 For i = 0 To UBound(tmpDeptArray)
@@ -197,7 +200,6 @@ Public Class GMposDB
                                         Exit For
                                     End If
                                 Next
-                            End If
                         End If
 
                         ' Once this database is recorded, the remaining SecList entries are
@@ -256,6 +258,7 @@ Public Class GMposDB
 
             MessageBox.Show(Mess, Caption, Buttons, MessageBoxIcon.Information)
         Catch ex As Exception
+            MessageBox.Show("Errors while checking or creating departments." & vbCrLf & ex.Message, Caption, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
 
