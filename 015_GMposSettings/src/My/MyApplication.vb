@@ -14,8 +14,8 @@ Namespace My
             ' Build the error message
             strBuffer.Length = 0
 
-            ' Any failure while building the report leaves UnhandledErrorText empty, and the empty
-            ' text is still logged and mailed.
+            ' Any failure while building the report keeps the partial text and adds the full
+            ' exception text, which is then logged and mailed.
             Try
                 ' Passing True asks for file and line data. Without symbol files the file name
                 ' comes back empty and the line number is 0. Frame 0 is the method that threw.
@@ -53,7 +53,7 @@ Namespace My
 
                 UnhandledErrorText = strBuffer.ToString
             Catch wtf As Exception
-
+                UnhandledErrorText = strBuffer.ToString & e.Exception.ToString
             End Try
 
             ' Save error information to event log
@@ -62,8 +62,8 @@ Namespace My
                 If UnhandledErrorText.Length > 10000 Then
                     UnhandledErrorText = UnhandledErrorText.Substring(0, 10000)
                 End If
-                ' If neither check below sets a source, WriteEntry throws and the outer Catch
-                ' drops the entry. GMII is tried only when checking for GMpos throws, not when
+                ' If neither check below sets a source, "Other" is used before writing.
+                ' GMII is tried only when checking for GMpos throws, not when
                 ' GMpos is simply absent.
                 Dim elog As New System.Diagnostics.EventLog
                 Try
@@ -80,7 +80,7 @@ Namespace My
                         End If
 
                     Catch ex2 As Exception
-                        ' Other is used only when both source checks threw and no source was set.
+                        ' Other is used whenever no source was set.
                         Try
                             ' if all else fails .. use "Other"
                             If elog.Source = "" Then
@@ -93,6 +93,9 @@ Namespace My
 
                 End Try
 
+                If elog.Source = "" Then
+                    elog.Source = "Other"
+                End If
                 elog.WriteEntry(UnhandledErrorText)
             Catch wtf As Exception
 
@@ -121,9 +124,9 @@ Namespace My
                 Dim smtp As System.Net.Mail.SmtpClient = Nothing
 
 
-                ' The configured port and credentials are used only when a user name is set.
+                ' Credentials are used only when a user name is set.
                 If GMGlobal.Instance.SMTPuserName = "" Then
-                    smtp = New System.Net.Mail.SmtpClient(GMGlobal.Instance.SMTPserverName)
+                    smtp = New System.Net.Mail.SmtpClient(GMGlobal.Instance.SMTPserverName, GMGlobal.Instance.SMTPport)
                     smtp.UseDefaultCredentials = False
                 Else
                     smtp = New System.Net.Mail.SmtpClient(GMGlobal.Instance.SMTPserverName, GMGlobal.Instance.SMTPport)
