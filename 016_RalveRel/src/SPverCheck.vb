@@ -51,13 +51,13 @@ Partial Public Class SPverCheck
                     update = True
                 End If
                 If Not update Then
-                    ' Versions compare as text, not as numbers.
+                    ' Versions compare as numbers, not as text.
                     Dim section As String = _array(2).ToString()
                     section = section.Replace("Version=", "")
                     section = section.Replace(",", "")
                     section = section.Replace(" ", "")
                     ' version check
-                    If section.ToString < spVersion.ToString Then update = True
+                    If Val(section.ToString) < Val(spVersion.ToString) Then update = True
                 End If
                 If Not update Then
                     Dim section As String = _array(4).ToString()
@@ -97,6 +97,6 @@ Partial Public Class SPverCheck
             End If
 
         Next
-
+        Return _Errors = String.Empty
     End Function
 End Class
