@@ -39,7 +39,8 @@ Public Class SchemaCheck
         If DBversion = _ThisDBversion Then
         Else
             OrigVersion = DBversion
-            If DBversion < "3.4.188" Then
+            Dim dbVer As Version = Nothing
+            If Not Version.TryParse(DBversion, dbVer) OrElse dbVer < New Version("3.4.188") Then
                 ErrorHandler.WriteToEventLog("Cannot upgrade Database. It is too old, version=" & DBversion & vbNewLine & "Database: " & Sing.Instance.sConnGM2dbname.ToString())
                 Exit Function
             End If
@@ -52,10 +53,12 @@ Public Class SchemaCheck
         bSchemaOK = True
         ' Find out if we must upgrade data base schema
         sSql = "Select AuxS1 from Options where ProcessName='DB2version'"
+        dt = Nothing
         Try
             dt = DAC.ExecuteQuery(sSql)
         Catch ex As Exception
-
+            ErrorHandler.WriteToEventLog("Reading Database Version failed: " & ex.ToString() & vbNewLine & "Database: " & Sing.Instance.sConnGM2dbname.ToString())
+            Return False
         End Try
 
         If Not dt Is Nothing Then
@@ -81,7 +84,7 @@ Public Class SchemaCheck
             DAC.ExecuteNonquery(sSql)
             bOk = True
         Catch ex As Exception
-
+            ErrorHandler.WriteToEventLog("Schema Update SQL failed: " & ex.ToString() & vbNewLine & "SQL: " & sSql.ToString() & vbNewLine & "Database: " & Sing.Instance.sConnGM2dbname.ToString())
         End Try
         Return bOk
     End Function
