@@ -67,6 +67,7 @@ Public Class SchemaCheckG2M
         Try
             tmpTable = DAC.ExecuteQuery(DAC.Dbtype.MSSQL, sSql)
         Catch ex As Exception
+            tmpTable = Nothing
         End Try
         If tmpTable IsNot Nothing AndAlso tmpTable.Rows.Count > 0 Then
             Dim dr As DataRow = tmpTable.Rows(0)
@@ -134,8 +135,9 @@ Public Class SchemaCheckG2M
             sSql &= "[RawMess] [varchar](200) NULL,"
             sSql &= "CONSTRAINT [PK_POStrans] PRIMARY KEY CLUSTERED ([UnqID] ASC "
             sSql &= ")WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS  = ON, ALLOW_PAGE_LOCKS  = ON) ON [PRIMARY]) ON [PRIMARY]"
-            SQLexecute(sSql)
-            DBversion = "1.0.2"
+            If SQLexecute(sSql) Then
+                DBversion = "1.0.2"
+            End If
         End If
 
         'Updating is complete now
