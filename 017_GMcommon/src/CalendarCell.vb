@@ -21,7 +21,9 @@ Public Class CalendarCell
 
         ' CDate throws InvalidCastException when the cell holds DBNull or a value that cannot
         ' convert to a date.
-        ctl.Value = CDate(Me.Value)
+        Dim cellDate As DateTime = CDate(Me.Value)
+        If cellDate < ctl.MinDate Then cellDate = ctl.MinDate
+        ctl.Value = cellDate
 
     End Sub
 
