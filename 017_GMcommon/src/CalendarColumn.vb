@@ -16,7 +16,7 @@ Public Class CalendarColumn
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
             ' A null template is passed to the base without a type check.
             If Not value Is Nothing AndAlso
-                  Not value.[GetType]().IsAssignableFrom(GetType(CalendarCell)) Then
+                  Not GetType(CalendarCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a CalendarCell")
             End If
             MyBase.CellTemplate = value
