@@ -113,7 +113,11 @@ Partial Class MyApplication
                 objSM.Credentials = New System.Net.NetworkCredential(BRADEFEN.GMGlobal.Instance.SMTPuserName, BRADEFEN.GMGlobal.Instance.SMTPpassword)
 
             End If
-            objSM.Send(objMM)
+            Try
+                objSM.Send(objMM)
+            Finally
+                objSM.Dispose()
+            End Try
         End Using
     End Sub
     Private Function CreateExceptionText(ByVal ex As Exception) As String
