@@ -24,7 +24,10 @@ Public Class TimeCell
 
         ' CDate throws InvalidCastException when the cell holds DBNull or a value that cannot
         ' convert to a date.
-        ctl.Value = CDate(Me.Value)
+        Dim cellDate As DateTime = CDate(Me.Value)
+        If cellDate < ctl.MinDate Then cellDate = ctl.MinDate.Date.Add(cellDate.TimeOfDay)
+        If cellDate < ctl.MinDate Then cellDate = ctl.MinDate
+        ctl.Value = cellDate
 
     End Sub
 
