@@ -16,7 +16,7 @@ Public Class TimeColumn
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
             ' A null template is passed to the base without a type check.
             If Not value Is Nothing AndAlso
-                  Not value.[GetType]().IsAssignableFrom(GetType(TimeCell)) Then
+                  Not GetType(TimeCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a TimeCell")
             End If
             MyBase.CellTemplate = value
