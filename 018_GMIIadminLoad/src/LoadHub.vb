@@ -48,7 +48,7 @@ Module LoadHub
             'Set GM server
             objRegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE", True)
             ' Creates the key if it is absent, because opening a missing key returns Nothing.
-            objRegKey.CreateSubKey("Guest Manager")
+            objRegKey.CreateSubKey("Guest Manager").Close()
             objRegKey.Close()
 
             objRegKey = My.Computer.Registry.LocalMachine.OpenSubKey(strRegPath, True)
@@ -80,7 +80,9 @@ Module LoadHub
             End If
             objRegKey.Close()
         Catch ex As Exception
+            Console.Error.WriteLine("Guest Manager server settings were not stored: " & ex.Message)
         Finally
+            If objRegKey IsNot Nothing Then objRegKey.Close()
             objRegKey = Nothing
         End Try
         Exit Sub
