@@ -61,6 +61,9 @@ Public Class GMtmsDB
             Try
                 TMSset.Save()
             Catch ex As Exception
+                Mess = "Error detected: " + ex.Message.ToString
+                MessageBox.Show(Mess, Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             End Try
 
         End If
@@ -116,10 +119,9 @@ Public Class GMtmsDB
                                 ExCopy = True
                             End If
 
-                            ' Corrected is never reset between databases. Once one database is
-                            ' listed, later databases get only the account checks and not the
-                            ' department check.
-                            If Not Corrected Then
+                            ' Copied is reset for each database, so every database that is not
+                            ' yet listed also gets the department check.
+                            If Not Copied Then
                                 Dim tmpDept As Department = Department.Create(TMSset.BadDeptName)
                                 If Not tmpDept.Exist Then
                                     Corrected = True
@@ -141,9 +143,8 @@ Public Class GMtmsDB
         Dim SuccCopy As Boolean = False
         Mess = "The Bad Call account/Department does not exist in all the active databases." & vbCrLf & "Select <OK> to create them"
         If Corrected Then
-            ' Buttons still holds OKCancel unless an earlier message in this session set it to OK,
-            ' in which case the prompt offers only OK.
-            Result = MessageBox.Show(Mess, Caption, Buttons, MessageBoxIcon.Question)
+            ' The prompt always offers OK and Cancel.
+            Result = MessageBox.Show(Mess, Caption, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
             If Result = DialogResult.OK Then
                 For Each sec As Security In LstSec
                     _Settings.DBconnGM2(sec.ConnectionString)
@@ -204,9 +205,8 @@ Public Class GMtmsDB
             ' Allows naming a file that does not exist yet.
             ofd.CheckFileExists = False
             ofd.AutoUpgradeEnabled = True
-            ' The dialog result is not checked. On Cancel, FileName keeps its earlier value and
-            ' that value is written back.
-            ofd.ShowDialog()
+            ' On Cancel nothing is written back.
+            If ofd.ShowDialog() <> DialogResult.OK Then Return
             DefCommonDirTextBox.Text = ofd.FileName
             TMSset.defCommonDir = ofd.FileName  'update this property 
         Catch ex As Exception
