@@ -39,7 +39,6 @@ Partial Public Class SPverCheckG2M
     ''' Outcomes are reported through ProcsDone and Errors.
     ''' </summary>
     Public Function CheckStoredProcs() As Boolean
-        Dim b As Boolean
         Dim dt As DataTable = FillTable()
         Dim SQLstring As String
         Dim c As StringBuilder = New StringBuilder
@@ -93,12 +92,9 @@ Partial Public Class SPverCheckG2M
                         strVer = strVer.Replace("Version=", "")
                         strVer = strVer.Replace(",", "")
                         strVer = strVer.Replace(" ", "")
-                        ' Versions compare as strings, not numbers, so every Version value must
-                        ' keep the same number of digits. For example, "200907231" < "200908251"
-                        ' is True and triggers a rebuild, but a shorter value such as "99" would
-                        ' sort above both. Only an older installed version triggers a rebuild; an
-                        ' equal or newer one is kept.
-                        If strVer.ToString < ProcVer.ToString Then outerProcError = True
+                        ' Versions compare as numbers. Only an older installed version triggers a
+                        ' rebuild; an equal or newer one is kept.
+                        If Val(strVer.ToString) < Val(ProcVer.ToString) Then outerProcError = True
                     End If
 
                     If Not outerProcError Then
@@ -148,7 +144,7 @@ Partial Public Class SPverCheckG2M
             End With
         Next
 
-        Return b
+        Return _Errors = String.Empty
     End Function
     ''' <summary>
     ''' Builds the list of expected procedures, checked in row order. Name must match the name in
