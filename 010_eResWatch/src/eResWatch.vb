@@ -113,8 +113,12 @@ Public Class eResWatch
             ' throws an ArgumentException to the caller.
             bldr.ConnectionString = sConn
             ToolStripStatusLabel.Text = "Server:" & bldr.DataSource
+            ' The saved string keeps Connect Timeout 2000 (seconds); the test opens with the
+            ' default timeout so the start does not wait that long.
+            Dim testBldr As New SqlConnectionStringBuilder(bldr.ConnectionString)
+            testBldr.Remove("Connect Timeout")
             Dim oConn As New SqlConnection
-            oConn = New SqlConnection(bldr.ConnectionString.ToString)
+            oConn = New SqlConnection(testBldr.ConnectionString)
             Try
                 oConn.Open()
                 ToolStripStatusLabel.Text = ToolStripStatusLabel.Text & " (Connected)"
