@@ -413,8 +413,8 @@ Public Class AccountInvoice
 #Region " Public Methods "
     ''' <summary>
     ''' Writes every field through the save procedure and returns True only on success. It runs
-    ''' whatever the current state is, including Unchanged. A SqlException returns False with
-    ''' nothing logged, and the state and Exist are left as they were.
+    ''' whatever the current state is, including Unchanged. A SqlException is logged and returns
+    ''' False, and the state and Exist are left as they were.
     ''' </summary>
     Public Function Save() As Boolean
         Dim bSaved As Boolean = False
@@ -468,8 +468,9 @@ Public Class AccountInvoice
             Exist = True
             bSaved = True
         Catch ex As Data.SqlClient.SqlException
-            ' process or suppress sql errors
-
+            ' log and process sql errors
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AccountInvoice_Save error: " & My.Resources.SP_AccountInvoiceSave)
+            bSaved = False
         Catch ex As Exception
             ' log and process all other errors
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "AccountInvoice_Create error: " & My.Resources.SP_AccountInvoiceSave)

@@ -288,7 +288,7 @@ Public Class ConfSubDept
     End Function
 
     ''' <summary>
-    ''' True only when the call did not throw. A SqlException returns False without a report, and
+    ''' True only when the call did not throw. A SqlException is reported and returns False, and
     ''' other exceptions go to the shared handler. The entity state and Exist change only on
     ''' success.
     ''' </summary>
@@ -316,6 +316,10 @@ Public Class ConfSubDept
             Me.Exist = True
             success = True
         Catch sex As SqlClient.SqlException
+            ProcessException(My.Application, _
+                             New ApplicationServices.UnhandledExceptionEventArgs(True, sex), _
+                             "ConfSubDept_Save error: " & My.Resources.SP_ConfSubDeptSave)
+            success = False
         Catch ex As Exception
             ProcessException(My.Application, _
                              New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _

@@ -236,7 +236,12 @@ Public Class Country
             Me.Exist = True
             SaveSuccessful = True
         Catch sqlex As SqlException
-            ' Ignore error at this time. If sql-error occured, no Exception will be thrown
+            ' Log the error. If sql-error occured, no Exception will be thrown
+            Dim sqlErrorArgs As New _
+                Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, sqlErrorArgs, "Country_Save error: " & _
+                My.Resources.SP_CountrySave)
+            SaveSuccessful = False
         Catch ex As Exception
             Dim errorArgs As New _
                 Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)

@@ -219,14 +219,18 @@ Public Class CurrencyRates
             ' The state is sent by its enum name, for example "Added" or "Modified".
             params(6) = DAC.Parameter(CN_RowState, EntityState.ToString)
 
-            ' A SqlException skips the reset below and returns False without logging, leaving
+            ' A SqlException skips the reset below and returns False after logging, leaving
             ' the pending state in place for another Save.
             DT = DAC.ExecuteDataTable(My.Resources.SP_CurrencyRatesSave, params)
             Me.DataStateChanged(GMBObase.EntityStateEnum.Unchanged)
             Me.Exist = True
             SaveSuccessful = True
         Catch sqlex As SqlException
-            ' Ignore error at this time. If sql-error occured, no Exception will be thrown
+            ' Log the error. If sql-error occured, no Exception will be thrown
+            Dim sqlError As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sqlex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, sqlError, "CurrencyRates_Save error: " & _
+                                                My.Resources.SP_CurrencyRatesSave.ToString)
+            SaveSuccessful = False
         Catch ex As Exception
             Dim prjError As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, prjError, "CurrencyRates_Save error: " & _

@@ -205,11 +205,14 @@ Public Class RatePerDayDept
             ' Update State Flags
             Me.DataStateChanged(EntityStateEnum.Unchanged)
             ' Reached only when the stored procedure returned without an exception. A SqlException
-            ' skips this and the error handler, leaving ret False and the state unchanged.
+            ' skips this and is reported, leaving ret False and the state unchanged.
             Me.Exist = True
             ret = True
         Catch ex As SqlException
             ' Application DataBase Errors
+            Dim sqlHandler As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, sqlHandler, "RatePerDayDept_Save error: " & My.Resources.SP_RatePerDayDeptSave)
+            ret = False
         Catch ex As Exception
             ' other errors
             Dim handler As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)

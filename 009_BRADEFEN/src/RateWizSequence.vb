@@ -160,12 +160,15 @@ Public Class RateWizSequence
             Exist = True
             RetValue = True
         Catch ex As SqlClient.SqlException
+            Dim argSqlException As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, argSqlException, "RateWizSequence_Save error: " & My.Resources.SP_RateWizSequenceSave)
+            RetValue = False
         Catch ex As Exception
             Dim argException As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, argException, "RateWizSequence_Create error: " & My.Resources.SP_RateWizSequenceSave)
             RetValue = False
         End Try
-        ' A SqlException skips ErrorHandler and returns False, leaving the state and Exist
+        ' A SqlException is reported and returns False, leaving the state and Exist
         ' unchanged.
         Return RetValue
     End Function

@@ -97,6 +97,9 @@ DAC.Parameter(CN_RowState, EntityState.ToString())}
             Exist = True
             Result = True
         Catch ex As SqlClient.SqlException
+            Dim sqlArgs As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            GMIIdac.ErrorHandler.ProcessException(My.Application, sqlArgs, "RoomBedconfig_Save error: " & My.Resources.SP_RoomBedconfigSave)
+            Result = False
         Catch ex As Exception
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             GMIIdac.ErrorHandler.ProcessException(My.Application, args, "RoomBedconfig_Create error: " & My.Resources.SP_RoomBedconfigSave)

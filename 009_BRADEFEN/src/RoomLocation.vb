@@ -113,8 +113,11 @@ Public Class RoomLocation
 
         Catch ex As SqlClient.SqlException
             ' An exception is thrown if the stored procedure
-            ' fails based on referential integrity.  In this case, simply
-            ' declare the save as not complete.
+            ' fails based on referential integrity.  In this case, report it
+            ' and declare the save as not complete.
+            Dim sqlArg As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, sqlArg, "RoomLocation_Save error: " & My.Resources.SP_RoomLocationSave)
+            blnResult = False
         Catch ex As Exception
             Dim myArg As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, myArg, "RoomLocation_Create error: " & My.Resources.SP_RoomLocationSave)

@@ -205,8 +205,11 @@ Public Class RoomRateTable
 
         Catch ex As SqlClient.SqlException
             ' An exception is thrown if the stored procedure
-            ' fails based on referential integrity.  In this case, simply
-            ' declare the save as not complete.
+            ' fails based on referential integrity.  In this case, report it
+            ' and declare the save as not complete.
+            Dim sqlArg As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, sqlArg, "RoomRateTable_Save error: " & My.Resources.SP_RoomRateTableSave)
+            blnResult = False
         Catch ex As Exception
             Dim myArg As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, myArg, "RoomRateTable_Create error: " & My.Resources.SP_RoomRateTableSave)

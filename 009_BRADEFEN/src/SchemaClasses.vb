@@ -208,9 +208,8 @@ Public Class SegmentGrouping
     ''' </summary>
     Public Function Save() As Boolean   'Writes the segment grouping mapping to the database
         Dim dtsave As DataTable
-        ' RetVal starts False, so a SqlException still makes Save return False even though it
-        ' is caught without logging. The Unchanged reset and Exist = True below are then
-        ' skipped.
+        ' RetVal starts False, so a SqlException, which is logged, makes Save return False.
+        ' The Unchanged reset and Exist = True below are then skipped.
         Dim RetVal As Boolean = False
         Try
             Dim sqlSP As String = My.Resources.SP_SegmentGroupingSave
@@ -242,6 +241,9 @@ Public Class SegmentGrouping
             RetVal = True
         Catch ex As SqlException
             'This catch block will handle validation errors.
+            Dim se As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, se, "SegmentGrouping_Save error: " & My.Resources.SP_SegmentGroupingSave)
+            RetVal = False
         Catch ex As Exception
             Dim e As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, e, "SegmentGrouping_Create error: " & My.Resources.SP_SegmentGroupingSave)
@@ -728,7 +730,7 @@ Public Class Statistics
     ''' </summary>
     Public Function Save() As Boolean
         Dim dtsave As DataTable
-        ' As in SegmentGrouping.Save, a SqlException leaves RetVal False with nothing logged,
+        ' As in SegmentGrouping.Save, a SqlException is logged and leaves RetVal False,
         ' and the state and Exist stay as they were.
         Dim RetVal As Boolean = False
         Try
@@ -773,6 +775,9 @@ Public Class Statistics
             RetVal = True
         Catch ex As SqlException
             'This catch block will handle validation errors.
+            Dim se As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
+            ErrorHandler.ProcessException(My.Application, se, "[Statistics]_Save error: " & My.Resources.SP_StatisticsSave)
+            RetVal = False
         Catch ex As Exception
             Dim e As New ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, e, "[Statistics]_Create error: " & My.Resources.SP_StatisticsSave)

@@ -117,7 +117,7 @@ Public Class Status
         Dim dt As DataTable
         Dim SaveOK As Boolean = False
 
-        ' A SqlException returns False without any report. The state and Exist stay as they were,
+        ' A SqlException is reported and returns False. The state and Exist stay as they were,
         ' so the same object can be saved again.
         Try
             '  params - 2
@@ -131,7 +131,10 @@ Public Class Status
             SaveOK = True
 
         Catch sex As SqlException
-            'don't throw anything, just let  SaveOK = False
+            'don't throw anything, report it and let  SaveOK = False
+            Dim se As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sex)
+            ErrorHandler.ProcessException(My.Application, se, _
+                "Status_Save error: " & My.Resources.SP_StatusSave)
         Catch ex As Exception
             Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, e, _

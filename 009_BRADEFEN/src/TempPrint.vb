@@ -450,7 +450,7 @@ Public Class TempPrint
         Dim dt As DataTable
         Dim SaveOK As Boolean = False
 
-        ' A SqlException returns False without any report. The state and Exist are left as they
+        ' A SqlException is reported and returns False. The state and Exist are left as they
         ' were, so the line can be saved again.
         Try
             '  params - 23
@@ -493,7 +493,10 @@ Public Class TempPrint
             SaveOK = True
 
         Catch sex As SqlException
-            'don't throw anything, just let  SaveOK = False
+            'don't throw anything, report it and let  SaveOK = False
+            Dim se As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, sex)
+            ErrorHandler.ProcessException(My.Application, se, _
+                "TempPrint_Save error: " & My.Resources.SP_TempPrintSave)
         Catch ex As Exception
             Dim e As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, e, _

@@ -180,8 +180,11 @@ Public Class TravelAgentGroup
 
             result = True
         Catch ex As System.Data.SqlClient.SqlException
-            'FOR NOW < JUST DO NOTHING B/C WE ARE TRYING TO 
-            'INSETR NCD AME FOR SECOND TIME
+            'SQL errors, such as inserting the same record a second time, are reported and return False
+            ErrorHandler.ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "TravelAgentGroup_Save error: " & My.Resources.SP_TravelAgentGroupSave)
+            result = False
         Catch ex As Exception
             ErrorHandler.ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
@@ -191,7 +194,7 @@ Public Class TravelAgentGroup
         End Try
 
 
-        ' A SqlException returns False unreported, with EntityState and Exist unchanged.
+        ' A SqlException is reported and returns False, with EntityState and Exist unchanged.
         Return result
 
     End Function

@@ -2,8 +2,8 @@ Imports GMIIdac
 
 ''' <summary>
 ''' One log entry for an electronic reservation, pairing eResNo with ResNo, a record type and an
-''' update time. Unlike the other records, load and save errors are rethrown rather than passed
-''' to ErrorHandler, and Exist is shown in property grids.
+''' update time. Unlike the other records, load errors and save errors other than SQL errors are
+''' rethrown rather than passed to ErrorHandler, and Exist is shown in property grids.
 ''' </summary>
 Public Class eResLog
 	Inherits GMBObase
@@ -169,8 +169,8 @@ Public Class eResLog
 	End Function
 
 	''' <summary>
-	''' A SqlException returns False without rethrowing. Any other exception is rethrown as a
-	''' plain Exception with the message, so callers must handle both outcomes.
+	''' A SqlException is reported and returns False without rethrowing. Any other exception is
+	''' rethrown as a plain Exception with the message, so callers must handle both outcomes.
 	''' </summary>
 	Public Function Save() As Boolean
 		Dim ds As DataTable
@@ -196,6 +196,8 @@ Public Class eResLog
 			Results = True
 
 		Catch exc As Data.SqlClient.SqlException
+			ErrorHandler.ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, exc), "eResLog_Save error: " & My.Resources.SP_eResLogSave)
+			Results = False
 		Catch ex As Exception
 			Results = False
 			Throw New Exception("eResLog_Save SQL Error - " & ex.Message.ToString())

@@ -145,8 +145,8 @@ Public Class RateGroupException
 
 
     ''' <summary>
-    ''' Returns True only when the procedure call completes. A SqlException returns False without
-    ''' being reported. The row state goes to the procedure as its enum name, such as "Added" or
+    ''' Returns True only when the procedure call completes. A SqlException is reported and
+    ''' returns False. The row state goes to the procedure as its enum name, such as "Added" or
     ''' "Modified".
     ''' </summary>
     Public Function Save() As Boolean
@@ -166,7 +166,8 @@ Public Class RateGroupException
             result = True
         Catch ex As SqlException
             ' Handle all SQL exceptions
-
+            ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RateGroupException_Save error: " & My.Resources.SP_RateGroupExceptionSave)
+            result = False
         Catch ex As Exception
             ProcessException(My.Application, New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), "RateGroupException_Create error: " & My.Resources.SP_RateGroupExceptionSave)
             result = False
