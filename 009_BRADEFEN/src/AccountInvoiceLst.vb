@@ -30,18 +30,20 @@ Public Class AccountInvoiceLst
                 ErrorHandler.ProcessException(My.Application, args, "AccountInvoiceLst_Create error: " & My.Resources.SP_AccountInvoiceRetrieveList)
             End Try
         End If
-        If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
-            ' Rows from every result set the procedure returns are added, not only the first.
-            Do
-                While dataReader.Read
-                    lst.Add(AccountInvoice.Create(dataReader))
-                End While
-            Loop While dataReader.NextResult
-        End If
-
-        If dataReader IsNot Nothing Then
-            dataReader.Close()
-        End If
+        Try
+            If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
+                ' Rows from every result set the procedure returns are added, not only the first.
+                Do
+                    While dataReader.Read
+                        lst.Add(AccountInvoice.Create(dataReader))
+                    End While
+                Loop While dataReader.NextResult
+            End If
+        Finally
+            If dataReader IsNot Nothing Then
+                dataReader.Close()
+            End If
+        End Try
         Return lst
     End Function
 

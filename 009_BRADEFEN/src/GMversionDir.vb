@@ -84,20 +84,22 @@ Public Class GMversionDir
 
 
         Dim Rec As New GMversionDir
-        If dr IsNot Nothing AndAlso dr.HasRows Then
-            dr.Read()
-            Rec.CreateGetInRec(Rec, dr)
-        Else
-            ' The setter marks Modified, and Added below replaces it so Save inserts. A key of 0
-            ' leaves the state untouched.
-            Rec.DirectoryKey = DirectoryKey
-            Rec.Exist = False
-            Rec.DataStateChanged(EntityStateEnum.Added)
-        End If
-
-        If dr IsNot Nothing Then
-            dr.Close()
-        End If
+        Try
+            If dr IsNot Nothing AndAlso dr.HasRows Then
+                dr.Read()
+                Rec.CreateGetInRec(Rec, dr)
+            Else
+                ' The setter marks Modified, and Added below replaces it so Save inserts. A key of 0
+                ' leaves the state untouched.
+                Rec.DirectoryKey = DirectoryKey
+                Rec.Exist = False
+                Rec.DataStateChanged(EntityStateEnum.Added)
+            End If
+        Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+        End Try
 
         Return Rec
     End Function

@@ -30,17 +30,19 @@ Public Class GMversionDirLst
 
         ' HasRows refers to the first result set; when that set is empty, later sets are not read.
         ' Otherwise rows from every result set are added.
-        If dr IsNot Nothing AndAlso dr.HasRows Then
-            Do
-                Do While dr.Read
-                    Lst.Add(GMversionDir.Create(dr))
-                Loop
-            Loop While dr.NextResult()
-        End If
-
-        If dr IsNot Nothing Then
-            dr.Close()
-        End If
+        Try
+            If dr IsNot Nothing AndAlso dr.HasRows Then
+                Do
+                    Do While dr.Read
+                        Lst.Add(GMversionDir.Create(dr))
+                    Loop
+                Loop While dr.NextResult()
+            End If
+        Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+        End Try
 
         Return Lst
     End Function

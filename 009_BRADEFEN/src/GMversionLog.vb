@@ -166,19 +166,21 @@ Public Class GMversionLog
 
 
         Dim Rec As New GMversionLog
-        If dr IsNot Nothing AndAlso dr.HasRows Then
-            dr.Read()
-            Rec.CreateGetInRec(Rec, dr)
-        Else
-            ' The setter marks Modified, and Added below replaces it so Save inserts.
-            Rec.Unqid = Unqid
-            Rec.Exist = False
-            Rec.DataStateChanged(EntityStateEnum.Added)
-        End If
-
-        If dr IsNot Nothing Then
-            dr.Close()
-        End If
+        Try
+            If dr IsNot Nothing AndAlso dr.HasRows Then
+                dr.Read()
+                Rec.CreateGetInRec(Rec, dr)
+            Else
+                ' The setter marks Modified, and Added below replaces it so Save inserts.
+                Rec.Unqid = Unqid
+                Rec.Exist = False
+                Rec.DataStateChanged(EntityStateEnum.Added)
+            End If
+        Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
+        End Try
 
         Return Rec
     End Function

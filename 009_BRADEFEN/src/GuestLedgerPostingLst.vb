@@ -31,18 +31,20 @@ Public Class GuestLedgerPostingLst
                 ErrorHandler.ProcessException(My.Application, args, "GuestLedgerPostingLst_Create error: " & My.Resources.SP_GuestLedgerPostingRetrieveList)
             End Try
         End If
-        If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
-            ' Rows from all result sets are added.
-            Do
-                While dataReader.Read
-                    lst.Add(GuestLedgerPosting.Create(dataReader))
-                End While
-            Loop While dataReader.NextResult
-        End If
-
-        If dataReader IsNot Nothing Then
-            dataReader.Close()
-        End If
+        Try
+            If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
+                ' Rows from all result sets are added.
+                Do
+                    While dataReader.Read
+                        lst.Add(GuestLedgerPosting.Create(dataReader))
+                    End While
+                Loop While dataReader.NextResult
+            End If
+        Finally
+            If dataReader IsNot Nothing Then
+                dataReader.Close()
+            End If
+        End Try
         Return lst
     End Function
 

@@ -23,18 +23,20 @@ Public Class RoomTypeLst
             Dim args As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, args, "RoomTypeLst_Create error: " & My.Resources.SP_RoomTypeRetrieveList)
         End Try
-        If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
-            ' Rows from all result sets are added.
-            Do
-                While dataReader.Read
-                    lst.Add(RoomType.Create(dataReader))
-                End While
-            Loop While dataReader.NextResult
-        End If
-
-        If dataReader IsNot Nothing Then
-            dataReader.Close()
-        End If
+        Try
+            If dataReader IsNot Nothing AndAlso dataReader.HasRows Then
+                ' Rows from all result sets are added.
+                Do
+                    While dataReader.Read
+                        lst.Add(RoomType.Create(dataReader))
+                    End While
+                Loop While dataReader.NextResult
+            End If
+        Finally
+            If dataReader IsNot Nothing Then
+                dataReader.Close()
+            End If
+        End Try
         Return lst
     End Function
 
