@@ -53,6 +53,9 @@ Public Class MstOptions
             dt = ExecuteDataTable(Dbtype.SQL, My.Resources.SP_MstOptionsRetrieveByProcess, _
             Parameter(CN_ProcessName, ProcessName))
         Catch ex As Exception
+            Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
+            New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "MstOptions_Create error: " & My.Resources.SP_MstOptionsRetrieveByProcess)
         End Try
         Dim rec As MstOptions = New MstOptions
         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
@@ -78,6 +81,9 @@ Public Class MstOptions
             Parameter(CN_ProcessName, ProcessName), Parameter(CN_AuxS1, AuxS1), _
             Parameter(CN_AuxL1, AuxL1), Parameter(CN_AuxL2, AuxL2))
         Catch ex As Exception
+            Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
+            New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "MstOptions_Create error: " & My.Resources.SP_MstOptionsRetrieveByProcessS1L1L2)
         End Try
         Dim rec As MstOptions = New MstOptions
         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
@@ -102,6 +108,9 @@ Public Class MstOptions
             dt = ExecuteDataTable(Dbtype.SQL, My.Resources.SP_MstOptionsRetrieveByProcessAuxL1, _
             Parameter(CN_ProcessName, ProcessName), Parameter(CN_AuxL1, AuxL1))
         Catch ex As Exception
+            Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
+            New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "MstOptions_Create error: " & My.Resources.SP_MstOptionsRetrieveByProcessAuxL1)
         End Try
         Dim rec As MstOptions = New MstOptions
         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
@@ -125,6 +134,9 @@ Public Class MstOptions
             dt = ExecuteDataTable(Dbtype.SQL, My.Resources.SP_MstOptionsRetrieveByProcessL1L2, _
             Parameter(CN_ProcessName, ProcessName), Parameter(CN_AuxL1, AuxL1), Parameter(CN_AuxL2, AuxL2))
         Catch ex As Exception
+            Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
+            New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "MstOptions_Create error: " & My.Resources.SP_MstOptionsRetrieveByProcessL1L2)
         End Try
         Dim rec As MstOptions = New MstOptions
         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
@@ -173,7 +185,10 @@ Public Class MstOptions
             Save = True
 
         Catch ex As Data.SqlClient.SqlException
-
+            Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
+            New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+            "MstOptions_Save error: " & My.Resources.SP_MstOptionsSave)
+            Save = False
         Catch ex As Exception
             Call GMIIdac.ErrorHandler.ProcessException(My.Application, _
             New ApplicationServices.UnhandledExceptionEventArgs(True, ex), _

@@ -94,14 +94,16 @@ Public Class ReservationType
             ' Two parameters: the key and the state name.
             params(1) = Parameter(CN_RowState, EntityState.ToString())
 
-            ' A SqlException returns False without a report; state and Exist stay as they
+            ' A SqlException is reported and returns False; state and Exist stay as they
             ' were.
             Dim dt As DataTable = ExecuteDataTable(sp, params)
             DataStateChanged(EntityStateEnum.Unchanged)
             Exist = True
             ret = True
         Catch ex As SqlClient.SqlException
-
+            ProcessException(My.Application, _
+                New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
+                "ReservationType_Save error:  " & My.Resources.SP_ReservationTypeSave.ToString())
         Catch ex As Exception
             ProcessException(My.Application, _
                 New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex), _
