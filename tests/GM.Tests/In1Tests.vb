@@ -274,6 +274,33 @@ Public Class In1Tests
     End Sub
 
     <Fact>
+    Public Sub J3_ASecondRateFromTheSecondNightPricesThatNight()
+        Dim id = NewId()
+        WithInterface(
+            Sub(f)
+                Try
+                    Dim arrival = BusDate().AddDays(180)
+                    Dim doc As New XmlDocument
+                    doc.LoadXml(Booking(id, Now, arrival, 2, "DBL", "Double"))
+                    Dim rate = doc.GetElementsByTagName("Rate")(0)
+                    Dim second = rate.CloneNode(True)
+                    second.Attributes("EffectiveDate").Value = arrival.AddDays(1).ToString("yyyy-MM-dd")
+                    second.FirstChild.Attributes("AmountAfterTax").Value = "150.00"
+                    rate.ParentNode.AppendChild(second)
+                    Queue(id, doc.OuterXml)
+                    Tick(f)
+
+                    Dim res = ReservationsFor(id)
+                    Assert.Equal(1, res.Rows.Count)
+                    Dim rates = TestDb.Rows(HotelDb, "SELECT Rate FROM RatePerDayAccom WHERE ResNo = @p0 ORDER BY PostDate", res.Rows(0)("ResNumber"))
+                    Assert.Equal({120D, 150D}, rates.Rows.Cast(Of DataRow).Select(Function(x) CDec(x("Rate"))).ToArray())
+                Finally
+                    RemoveBookings(id)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J3_UnmappedRoomCodeFallsBackToTheRoomTypeName()
         Dim id = NewId()
         WithInterface(

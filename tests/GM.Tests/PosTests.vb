@@ -317,6 +317,8 @@ Public Class PosInterfaceTests
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         ' A tax field that is not a number.
         Assert.Equal("Fail~BAR~" & trans & "~INVALID FORMAT", pos.Send("POS1~POST~P101~SMITH~BAR~" & trans & "~1500~1500~x~0~0~0~0~0~0~0~0~0~0~0"))
+        ' Parts (15.00 food + 8.00 bev + 2.00 tip) that do not add up to the total of 99.99.
+        Assert.Equal("Fail~BAR~" & trans & "~INVALID FORMAT", pos.Send("POS1~POST~P101~SMITH~BAR~" & trans & "~9999~1500~0~0~800~0~0~0~0~0~0~0~0~200"))
         ' Too few fields: with six or more, POSid and TransNo are echoed.
         Assert.Equal("Fail~BAR~" & trans & "~INVALID FORMAT", pos.Send("POS1~POST~P101~SMITH~BAR~" & trans & "~1500"))
         Assert.Equal("Fail~POST~INVALID ROOM 1", pos.Send("POS1~POST~P101~SMITH"))
@@ -475,8 +477,12 @@ Public Class PosSettingsTests
                     slots(1).DeptName = "POSlunch" : slots(1).StartTime = At(11, 0)
                     slots(2).DeptName = "POSdinner" : slots(2).StartTime = At(17, 0)
                     slots(3).DeptName = "POSbar"
+                    ' The fourth sales slot: breakfast 07:00, lunch 12:00.
+                    slots(9).DeptName = "POSbreakfast" : slots(9).StartTime = At(7, 0)
+                    slots(10).DeptName = "POSlunch" : slots(10).StartTime = At(12, 0)
                     Ctl(Of Button)(f, "btnCalEnd").PerformClick()
                     Assert.Equal({At(10, 59), At(16, 59), At(5, 59)}, slots.Take(3).Select(Function(s) s.EndTime).ToArray())
+                    Assert.Equal({At(11, 59), At(6, 59)}, {slots(9).EndTime, slots(10).EndTime})
 
                     Dim said = PressAnswering(f, "btnSave", DialogResult.OK)
                     Assert.Equal({"These departments do not exist in all the active databases." & vbCrLf & "Select <OK> to create them", "Settings have been saved successfuly."}, said.ToArray())
