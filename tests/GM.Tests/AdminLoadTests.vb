@@ -1,5 +1,5 @@
 ''' <summary>
-''' J13: GMIIadminLoad, run as a process the way the README starts it, registers its event sources
+''' GMIIadminLoad, run as a process the way the README starts it, registers its event sources
 ''' and copies the GHM\DBase1 server settings into HKLM\SOFTWARE\Guest Manager. Each run gets a
 ''' private Mono registry (HOME for the user store, MONO_REGISTRY_PATH for the machine store) and
 ''' a private local event log.

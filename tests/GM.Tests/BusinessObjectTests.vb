@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The databases of the business-object tests: a new hotel, master and eRes database made from
-''' db/ (TestDb), with their stored procedures deployed by the programs' own checks (J22, J23).
+''' db/ (TestDb), with their stored procedures deployed by the programs' own checks.
 ''' </summary>
 Public Class BusinessObjectDbs
     Public Const Hotel As String = "BOhotel"
@@ -20,7 +20,7 @@ Public Class BusinessObjectDbs
 End Class
 
 ''' <summary>
-''' J20, J22, J23: the schema and stored-procedure checks on new databases, and every group of
+''' The schema and stored-procedure checks on new databases, and every group of
 ''' business objects saving and loading its rows against the SQL Server stand-in, the way the
 ''' programs use them: Save as Added returns the new key, Create(key) reads back what was saved,
 ''' a change saves as Modified, Delete removes the row, and the lists load what was saved.
@@ -34,7 +34,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J22_J23_ChecksOnNewDatabases_CreateEveryProcedure_SecondRunFindsThemCurrent()
+    Public Sub ChecksOnNewDatabases_CreateEveryProcedure_SecondRunFindsThemCurrent()
         TestDb.MakeDatabase("BOnewHotel", TestDb.HotelScripts)
         TestDb.MakeDatabase("BOnewMaster", TestDb.MasterScripts)
         TestDb.MakeDatabase("BOnewERes", TestDb.EResScripts)
@@ -69,7 +69,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_GuestsAndOccupations_SaveLoadAndAmend()
+    Public Sub GuestsAndOccupations_SaveLoadAndAmend()
         ' The channel imports look a guest's country up by its two- or three-letter code.
         Dim za = BRADEFEN.Country.Create(0)
         za.Code2 = "ZA"
@@ -113,7 +113,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_Reservations_NewNumberGuestsAndRatesPerDay_LoadAndCancel()
+    Public Sub Reservations_NewNumberGuestsAndRatesPerDay_LoadAndCancel()
         Dim res = BRADEFEN.Reservation.Create("")
         res.AltType = "BO"
         res.AltKey = "BO-1"
@@ -158,7 +158,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_Rates_TableTypeRateAndExceptions()
+    Public Sub Rates_TableTypeRateAndExceptions()
         Dim table = BRADEFEN.RoomRateTable.Create("Summer")
         table.RoomRateStart = New Date(2026, 12, 1)
         table.RoomRateEnd = New Date(2027, 2, 28)
@@ -193,7 +193,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_PaymentsLedgersAndBanking_SaveAndListByReservation()
+    Public Sub PaymentsLedgersAndBanking_SaveAndListByReservation()
         Dim pay = BRADEFEN.Payment.Create(0)
         pay.ResNumber = "2612050001"
         pay.GuestNo = 1
@@ -242,7 +242,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_AccountsAndInvoices_SaveLoadAndList()
+    Public Sub AccountsAndInvoices_SaveLoadAndList()
         Dim acc = BRADEFEN.Accounts.Create("ACME")
         Assert.False(acc.Exist)
         acc.AccountHolder = "Acme Tours"
@@ -272,7 +272,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_DepartmentsAndStatistics_SaveLoadAndAmend()
+    Public Sub DepartmentsAndStatistics_SaveLoadAndAmend()
         Dim dept = BRADEFEN.Department.Create("Bar")
         dept.VAT = 15D
         dept.bGuestDeptYN = True
@@ -304,7 +304,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_Conference_RoomsItemsAndBookings()
+    Public Sub Conference_RoomsItemsAndBookings()
         Dim room = BRADEFEN.ConfRoom.Create("Boardroom")
         room.SeatTheatre = 40
         Assert.True(room.Save())
@@ -331,7 +331,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_PosAndTmsRecords_SaveLoadListAndDelete()
+    Public Sub PosAndTmsRecords_SaveLoadListAndDelete()
         Dim pt = BRADEFEN.POStrans.Create(0)
         pt.TransID = "T1"
         pt.Room = "101"
@@ -371,7 +371,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_OptionsAndGMsettings_SaveLoadByEveryKey()
+    Public Sub OptionsAndGMsettings_SaveLoadByEveryKey()
         Dim opt = BRADEFEN.Options.Create("BOtest", "S1", 3, 4)
         Assert.False(opt.Exist)
         opt.AuxS2 = "second"
@@ -402,7 +402,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_UsersSecurityAndAccessLevels_SaveLoadListAndDelete()
+    Public Sub UsersSecurityAndAccessLevels_SaveLoadListAndDelete()
         Dim user = BRADEFEN.Users.Create("JDOE")
         Assert.False(user.Exist)
         user.FullName = "Jane Doe"
@@ -443,7 +443,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_VersionRegister_FilesDirectoriesAndLog()
+    Public Sub VersionRegister_FilesDirectoriesAndLog()
         Dim dir = BRADEFEN.GMversionDir.Create(1)
         dir.SubDirectoryName = "Reports"
         Assert.True(dir.Save())
@@ -469,7 +469,7 @@ Public Class BusinessObjectTests
     End Sub
 
     <Fact>
-    Public Sub J20_EResRecords_ConfigProfilesCodesRoomTypesAvailabilityAndLog()
+    Public Sub EResRecords_ConfigProfilesCodesRoomTypesAvailabilityAndLog()
         Dim cfg = SeltaRel.Config.Create(1)
         cfg.HotelCode = "HTL1"
         cfg.DBname = BusinessObjectDbs.Hotel

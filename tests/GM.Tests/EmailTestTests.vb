@@ -1,6 +1,6 @@
 Imports GMemailTest
 
-''' <summary>J1: the SMTP test tool sends a test mail, or shows the error.</summary>
+''' <summary>The SMTP test tool sends a test mail, or shows the error.</summary>
 Public Class EmailTestTests
 
     Private Shared Function FillAndSend(ByVal port As String, ByVal body As String) As String
@@ -18,7 +18,7 @@ Public Class EmailTestTests
 
     <Fact>
     Public Sub SendsTheTestMessageToTheServer()
-        Dim body = "J1 test " & Guid.NewGuid().ToString("N")
+        Dim body = "GMemailTest test " & Guid.NewGuid().ToString("N")
         Dim result = FillAndSend(SmtpPort.ToString(), body)
         Assert.Contains("Message sent successfuly", result)
         Dim mail = ReceivedMail().FirstOrDefault(Function(m) m.Contains(body))

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports BRADEFEN
 
 ''' <summary>
-''' J10, J11 and J12: GMcommon's DBsetup program, the shared start of every GM program
+''' GMcommon's DBsetup program, the shared start of every GM program
 ''' (GMIIbase.LoadDatabase) and GMcommon's crash report. They run against the SQL Server stand-in
 ''' (stubs/SqlServer/start, started here as the README does), with the GHM\DBase1 settings as the
 ''' settings stand-in (stubs/GHMsettings/set) writes them, for a hotel database of their own.
@@ -18,7 +18,7 @@ Public Class GMcommonTests
         End Sub
     End Class
 
-    ''' <summary>The hotel database of these tests; J11 makes it anew.</summary>
+    ''' <summary>The hotel database of these tests; the shared start makes it anew.</summary>
     Private Const HotelDb As String = "GMcommonA"
 
     Private Shared ReadOnly SlotKeys As String() = {"Server", "UserID", "SQLpass", "Type", "DBname", "Short", "Company"}
@@ -189,7 +189,7 @@ Public Class GMcommonTests
     End Sub
 
     <Fact>
-    Public Sub J11_FirstStartCreatesProceduresAndTheDatabaseList_SecondStartFindsThemCurrent()
+    Public Sub FirstStartCreatesProceduresAndTheDatabaseList_SecondStartFindsThemCurrent()
         StartStandIn()
         TestDb.MakeDatabase(HotelDb, TestDb.HotelScripts)
         DeleteSecurityRows(HotelDb)
@@ -211,7 +211,7 @@ Public Class GMcommonTests
     End Sub
 
     <Fact>
-    Public Sub J11_TheErrorMailOptionsOfTheMasterAreLoaded()
+    Public Sub TheErrorMailOptionsOfTheMasterAreLoaded()
         StartStandIn()
         WithHotelSettings(
             Sub()
@@ -233,7 +233,7 @@ Public Class GMcommonTests
     End Sub
 
     <Fact>
-    Public Sub J10_DBsetupTestAddDbAndSave_KeepsTheAddedRowAndDropsRowsNoLongerListed()
+    Public Sub DBsetupTestAddDbAndSave_KeepsTheAddedRowAndDropsRowsNoLongerListed()
         StartStandIn()
         DeleteSecurityRows(HotelDb)
         DeleteSecurityRows("GMgone")
@@ -288,7 +288,7 @@ Public Class GMcommonTests
     End Sub
 
     <Fact>
-    Public Sub J10_DBsetupTestWithAWrongPassword_ReportsNotConnected()
+    Public Sub DBsetupTestWithAWrongPassword_ReportsNotConnected()
         StartStandIn()
         WithNoSavedConnections(
             Sub()
@@ -306,7 +306,7 @@ Public Class GMcommonTests
     End Sub
 
     <Fact>
-    Public Sub J12_AnUnhandledExceptionIsReportedToTheEventLogAndByMail()
+    Public Sub AnUnhandledExceptionIsReportedToTheEventLogAndByMail()
         StartStandIn()
         Dim mailsBefore = ReceivedMail().Count
         Dim log As String = ""

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Xml
 
 ''' <summary>
-''' J2 and J3: GMin1sol's timer uploads availability changes to the In1 channel and turns the bookings
+''' GMin1sol's timer uploads availability changes to the In1 channel and turns the bookings
 ''' it fetches into reservations, against the SQL Server stand-in (stubs/SqlServer), the In1 stand-in
 ''' (stubs/In1, on its default port 8443) and the hotel and channel settings of the In1 hotel set-up
 ''' stand-in (stubs/hotelsetup, for In1), each started by its script as the README does. Each test opens the
@@ -147,10 +147,10 @@ Public Class In1Tests
     End Sub
 #End Region
 
-    ' ---- J2: availability upload -------------------------------------------------------------
+    ' ---- Availability upload -----------------------------------------------------------------
 
     <Fact>
-    Public Sub J2_ChangedAvailabilityIsUploadedInPagesOfTenAndAnUnchangedOneIsNot()
+    Public Sub ChangedAvailabilityIsUploadedInPagesOfTenAndAnUnchangedOneIsNot()
         Dim room = "101"
         WithInterface(
             Sub(f)
@@ -213,10 +213,10 @@ Public Class In1Tests
             End Sub)
     End Sub
 
-    ' ---- J3: booking import ------------------------------------------------------------------
+    ' ---- Booking import ----------------------------------------------------------------------
 
     <Fact>
-    Public Sub J3_QueuedBookingBecomesReservationWithGuestRatesDepositAndLog()
+    Public Sub QueuedBookingBecomesReservationWithGuestRatesDepositAndLog()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -274,7 +274,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_ASecondRateFromTheSecondNightPricesThatNight()
+    Public Sub ASecondRateFromTheSecondNightPricesThatNight()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -301,7 +301,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_UnmappedRoomCodeFallsBackToTheRoomTypeName()
+    Public Sub UnmappedRoomCodeFallsBackToTheRoomTypeName()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -318,7 +318,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_SameBookingAgainIsRejectedAsDuplicate94()
+    Public Sub SameBookingAgainIsRejectedAsDuplicate94()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -340,7 +340,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_BookingCreatedBeforeTheBusinessDateIsRejected254()
+    Public Sub BookingCreatedBeforeTheBusinessDateIsRejected254()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -355,7 +355,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_UnknownRoomTypeIsRejected116()
+    Public Sub UnknownRoomTypeIsRejected116()
         Dim id = NewId()
         WithInterface(
             Sub(f)
@@ -370,7 +370,7 @@ Public Class In1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_BookingNoRoomCanBeAssignedToIsRejected104()
+    Public Sub BookingNoRoomCanBeAssignedToIsRejected104()
         Dim id = NewId()
         WithInterface(
             Sub(f)

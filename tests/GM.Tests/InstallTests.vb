@@ -1,7 +1,7 @@
 Imports GMinstall
 
 ''' <summary>
-''' J8: GMinstall's buttons run the installers from the media (stubs/media, built by
+''' GMinstall's buttons run the installers from the media (stubs/media, built by
 ''' stubs/media/build), whose stand-ins record each run in $GM_RUN/media/runs.txt.
 ''' </summary>
 Public Class InstallTests

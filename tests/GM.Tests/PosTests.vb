@@ -229,22 +229,22 @@ Public Class PosInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J4_RequestForAnOccupiedRoomGivesItsGuests()
+    Public Sub RequestForAnOccupiedRoomGivesItsGuests()
         Assert.Equal("Success~P101~SMITH~JONES", pos.Send("POS1~REQUEST~p101"))
     End Sub
 
     <Fact>
-    Public Sub J4_RequestForAnEmptyRoomFails()
+    Public Sub RequestForAnEmptyRoomFails()
         Assert.Equal("Fail~P102~INVALID ROOM 1", pos.Send("POS1~REQUEST~P102"))
     End Sub
 
     <Fact>
-    Public Sub J4_AnythingElseIsAnInvalidFormat()
+    Public Sub AnythingElseIsAnInvalidFormat()
         Assert.Equal("Fail~INVALID FORMAT", pos.Send("HELLO"))
     End Sub
 
     <Fact>
-    Public Sub J5_PostSplitsByRevenueCentreAndTimeSlotWithTheTip()
+    Public Sub PostSplitsByRevenueCentreAndTimeSlotWithTheTip()
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         ' Total 28.00 = food 15.00 + bev 8.00 + spare1 3.00 + tip 2.00 (amounts in cents).
         Dim msg = "POS1~POST~P101~SMITH~BAR~" & trans & "~2800~1500~100~0~800~50~0~300~0~0~0~0~0~200"
@@ -294,7 +294,7 @@ Public Class PosInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J5_PilotPosIgnoresTheTip()
+    Public Sub PilotPosIgnoresTheTip()
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim reply = pos.Send("PP01~POST~P101~JONES~BAR~" & trans & "~800~0~0~0~800~0~0~0~0~0~0~0~0~500")
         Assert.StartsWith("Success~BAR~" & trans & "~", reply)
@@ -305,7 +305,7 @@ Public Class PosInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J5_PostForAGuestNotInTheRoomIsRejectedAndWritesNothing()
+    Public Sub PostForAGuestNotInTheRoomIsRejectedAndWritesNothing()
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Assert.Equal("Fail~BAR~" & trans & "~INVALID ROOM 1", pos.Send("POS1~POST~P102~SMITH~BAR~" & trans & "~1500~1500~0~0~0~0~0~0~0~0~0~0~0~0"))
         Assert.Equal(0, TestDb.Rows(PosHotel.HotelA, "SELECT * FROM IntermediateTransactions WHERE PostDesc = @p0", "#" & trans).Rows.Count)
@@ -313,7 +313,7 @@ Public Class PosInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J5_MalformedPostsFail()
+    Public Sub MalformedPostsFail()
         Dim trans = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
         ' A tax field that is not a number.
         Assert.Equal("Fail~BAR~" & trans & "~INVALID FORMAT", pos.Send("POS1~POST~P101~SMITH~BAR~" & trans & "~1500~1500~x~0~0~0~0~0~0~0~0~0~0~0"))
@@ -327,7 +327,7 @@ Public Class PosInterfaceTests
 End Class
 
 ''' <summary>
-''' J5 test mode: the interface window GMposInt in this process (GHM\DBase1 = GMposA in this user's
+''' Test mode of the POST job: the interface window GMposInt in this process (GHM\DBase1 = GMposA in this user's
 ''' registry, put back afterwards) with Test ticked; the terminal's socket runs beside the window's
 ''' message loop, which the listener hands each message to.
 ''' </summary>
@@ -356,7 +356,7 @@ Public Class PosTestModeTests
     End Function
 
     <Fact>
-    Public Sub J5_TestModeAnswersFromItsBuiltInNamesAndOnlyWritesTheTestFile()
+    Public Sub TestModeAnswersFromItsBuiltInNamesAndOnlyWritesTheTestFile()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         Dim port = FreePort()
@@ -394,7 +394,7 @@ Public Class PosTestModeTests
 End Class
 
 ''' <summary>
-''' J9: the POS setup form GMposDB, in this process with GHM\DBase1 = GMposA and DBase2 = GMposB in
+''' The POS setup form GMposDB, in this process with GHM\DBase1 = GMposA and DBase2 = GMposB in
 ''' this user's registry (put back afterwards). Message boxes are answered by pressing their button.
 ''' </summary>
 Public Class PosSettingsTests
@@ -432,7 +432,7 @@ Public Class PosSettingsTests
     End Function
 
     <Fact>
-    Public Sub J9_SaveThenReloadShowsTheSameSettingsAndCreatesMissingDepartments()
+    Public Sub SaveThenReloadShowsTheSameSettingsAndCreatesMissingDepartments()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         For Each d In PosHotel.Departments
@@ -515,7 +515,7 @@ Public Class PosSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J9_ATimeTypedIntoTheGridIsStoredAsThatTime()
+    Public Sub ATimeTypedIntoTheGridIsStoredAsThatTime()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         PosHotel.SeedSettings(2334, False, Enumerable.Range(0, 12).Select(Function(i) (i \ 3 + 1, i Mod 3 + 1, "", 0, 0)).ToList())
@@ -537,7 +537,7 @@ Public Class PosSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J9_RemoveRevenueCentreDeletesItsTwelveRows()
+    Public Sub RemoveRevenueCentreDeletesItsTwelveRows()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         PosHotel.SeedSettings(2334, False, Enumerable.Range(0, 12).Select(Function(i) (i \ 3 + 1, i Mod 3 + 1, If(i = 0, "POSbar", ""), 0, 0)).ToList())
@@ -560,7 +560,7 @@ Public Class PosSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J9_TestPortTellsWhetherTheSocketIsInUse()
+    Public Sub TestPortTellsWhetherTheSocketIsInUse()
         PosHotel.Prepare()
         PosHotel.SeedHotelA()
         Dim l As New TcpListener(IPAddress.Loopback, 0)

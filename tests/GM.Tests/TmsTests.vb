@@ -3,8 +3,8 @@ Imports System.Net.Sockets
 Imports BRADEFEN
 
 ''' <summary>
-''' The TMS (telephone exchange) jobs on the SQL Server stand-in (stubs/SqlServer/start): J16 the
-''' settings screen (GMtelSettings, in this process), J17-J19 the interface (GMtmsInterface.exe, started
+''' The TMS (telephone exchange) jobs on the SQL Server stand-in (stubs/SqlServer/start): the
+''' settings screen (GMtelSettings, in this process), and the interface (GMtmsInterface.exe, started
 ''' as the README starts it, with its own registry folder). Two hotel databases GMtmsA and GMtmsB are
 ''' made from db/GMhotel.sql when missing; GMtmsA holds extensions 101 (guest checked in) and 102 (empty),
 ''' the bad-call account BADTEL and the department Telephone. The settings are TMS interface id 1.
@@ -249,7 +249,7 @@ Public Class TmsInterfaceTests
     End Function
 
     <Fact>
-    Public Sub J17_CheckInGetsAckAndTheMStelLine()
+    Public Sub CheckInGetsAckAndTheMStelLine()
         ' The start-up resync sends 102 (no guest) as out; a check-in from GM then sends it in.
         Assert.True(WaitFor(Function() OutLines().Contains("102,out"), 60), "resync line 102,out")
         Dim ci = "CI" & "102".PadRight(6) & "T102".PadRight(10) & "1".PadRight(4) & "Mr Newguest".PadRight(40) & "55".PadRight(6) & Now.ToString("ddMMyy") & Now.AddDays(2).ToString("ddMMyy")
@@ -262,7 +262,7 @@ Public Class TmsInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J18_CallLineIsChargedToTheGuestInTheRoom()
+    Public Sub CallLineIsChargedToTheGuestInTheRoom()
         tms.Drop(CallLine("0215550101", "101", "00:03:25", "12.50"))
         ' 12.50 + 100 % markup = 25.00, above the minimum of 2; 15 % VAT gives 28.75.
         Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows.Count > 0, 90), "posting for room 101")
@@ -282,7 +282,7 @@ Public Class TmsInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J18_ShortCallAndUnknownExtensionAreBadCalls()
+    Public Sub ShortCallAndUnknownExtensionAreBadCalls()
         tms.Drop(CallLine("0215550102", "101", "00:00:03", "1.00"), CallLine("0215550103", "999", "00:01:00", "4.00"), CallLine("0215550104", "101", "01:00:03", "12.50"))
         Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled IN ('0215550102','0215550103')").Rows.Count = 2, 90), "two bad records")
         ' Shorter than the 5 s minimum: a bad record of type 7 and nothing posted.
@@ -302,7 +302,7 @@ Public Class TmsInterfaceTests
     End Sub
 
     <Fact>
-    Public Sub J18_CleanAndDirtyLinesSetHousekeeping()
+    Public Sub CleanAndDirtyLinesSetHousekeeping()
         Dim stamp = Now.ToString("yyyy/MM/dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
         tms.Drop("?O,clean,0000,x,x,x,101,x," & stamp)
         Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "C", 90), "room 101 clean")
@@ -312,12 +312,12 @@ Public Class TmsInterfaceTests
 End Class
 
 ''' <summary>
-''' J17/J18 on a Midas exchange over TCP: a local TCP peer stands in for the exchange's service. The
+''' Messages and call records on a Midas exchange over TCP: a local TCP peer stands in for the exchange's service. The
 ''' interface sends it check-ins/outs, and the service's call records come in on the GM port.
 ''' </summary>
 Public Class TmsTcpTests
     <Fact>
-    Public Sub J18_MidasTcpSendsRoomsAndPostsTheCallRecord()
+    Public Sub MidasTcpSendsRoomsAndPostsTheCallRecord()
         Dim exchange As New TcpListener(Net.IPAddress.Loopback, 0)
         exchange.Start()
         Dim received As New List(Of String)
@@ -380,7 +380,7 @@ Public Class TmsTcpTests
     End Sub
 End Class
 
-''' <summary>J16: the settings screen saves what it shows, copies the bad-call account and department, and shows it again.</summary>
+''' <summary>The settings screen saves what it shows, copies the bad-call account and department, and shows it again.</summary>
 Public Class TmsSettingsTests
     ''' <summary>Presses a button and answers every message box it raises with OK; returns their captions.</summary>
     Private Shared Function PressAnsweringOK(ByVal f As Form, ByVal button As String) As List(Of String)
@@ -414,7 +414,7 @@ Public Class TmsSettingsTests
     End Sub
 
     <Fact>
-    Public Sub J16_SaveCopiesTheBadCallAccountAndReloads()
+    Public Sub SaveCopiesTheBadCallAccountAndReloads()
         Prepare()
         Configure(Midas.TMStype.MStel, Midas.ConnType.File, Path.Combine(TestEnv.RunDir, "tms", "calls.txt"), "COM1", 2032)
         WithHotelSlots(
@@ -485,7 +485,7 @@ Public Class TmsSettingsTests
 End Class
 
 ''' <summary>
-''' J19 in this process: ReSync Rooms rebuilds the extension table from both active databases, and
+''' In this process: ReSync Rooms rebuilds the extension table from both active databases, and
 ''' Room Status and the queue buttons show what the table and the queues hold.
 ''' </summary>
 Public Class TmsDisplayTests
@@ -499,7 +499,7 @@ Public Class TmsDisplayTests
     End Sub
 
     <Fact>
-    Public Sub J19_ResyncRoomStatusAndQueues()
+    Public Sub ResyncRoomStatusAndQueues()
         Prepare()
         Dim dir = Path.Combine(TestEnv.RunDir, "tms", "display")
         If Directory.Exists(dir) Then Directory.Delete(dir, True)

@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Xml
 
 ''' <summary>
-''' J14, J15 and J22: BririRoRES's eRes interface against the eRes stand-in (stubs/eRes) and the SQL
+''' BririRoRES's eRes interface against the eRes stand-in (stubs/eRes) and the SQL
 ''' Server stand-in (stubs/SqlServer), both started with their start scripts as the README does.
 ''' The program's own poll cycle (BririRoResWin.Run_Comms, which the timer runs) is driven directly,
 ''' on a hotel database of the test's own (eResTestHotel, built from db/GMhotel.sql and the program's
@@ -241,9 +241,9 @@ Public Class eResTests
     End Function
 #End Region
 
-#Region "J14: poll and import"
+#Region "Poll and import"
     <Fact>
-    Public Sub J14_NewReservationIsCreatedAndTheReplyCarriesItsNumber()
+    Public Sub NewReservationIsCreatedAndTheReplyCarriesItsNumber()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -278,7 +278,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_TheSameNewReservationTwiceGetsTheErrorReply()
+    Public Sub TheSameNewReservationTwiceGetsTheErrorReply()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -292,7 +292,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_UnknownCurrencyGetsErrorReply61AndNothingIsSaved()
+    Public Sub UnknownCurrencyGetsErrorReply61AndNothingIsSaved()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -304,7 +304,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_ModifyWithTheSameDatesUpdatesTheReservationInPlace()
+    Public Sub ModifyWithTheSameDatesUpdatesTheReservationInPlace()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -325,7 +325,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_ModifyWithOtherDatesCancelsAndRecreatesTheReservation()
+    Public Sub ModifyWithOtherDatesCancelsAndRecreatesTheReservation()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -347,7 +347,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_ModifyOfAnUnknownReservationGetsErrorReply87()
+    Public Sub ModifyOfAnUnknownReservationGetsErrorReply87()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -359,7 +359,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_CancelCancelsTheReservationAndRepliesCancelled()
+    Public Sub CancelCancelsTheReservationAndRepliesCancelled()
         StartOnce()
         Prepare()
         Dim eresNo = NewEresNo()
@@ -380,7 +380,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_CancelOfAnUnknownReservationGetsErrorReply87()
+    Public Sub CancelOfAnUnknownReservationGetsErrorReply87()
         StartOnce()
         Prepare()
         Queue(CancelMessage(NewEresNo()))
@@ -389,7 +389,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_ProfileCreateIsStoredAndAcknowledged()
+    Public Sub ProfileCreateIsStoredAndAcknowledged()
         StartOnce()
         Prepare()
         Dim code = "TA" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
@@ -420,7 +420,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_RatePlanNotificationIsStoredAndAcknowledged()
+    Public Sub RatePlanNotificationIsStoredAndAcknowledged()
         StartOnce()
         Prepare()
         Dim code = "BAR" & Guid.NewGuid().ToString("N").Substring(0, 5).ToUpper()
@@ -450,7 +450,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_UnsupportedMessageGetsThe9002Notice()
+    Public Sub UnsupportedMessageGetsThe9002Notice()
         StartOnce()
         Prepare()
         Queue("<OTA_HotelAvailNotifRQ xmlns=""" & OtaNs & """ EchoToken=""echo-x"" SequenceNmbr=""SEQ"" Target=""Production"" Version=""1.2""><AvailStatusMessages/></OTA_HotelAvailNotifRQ>")
@@ -460,7 +460,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J14_NothingWaitingPostsNothing()
+    Public Sub NothingWaitingPostsNothing()
         StartOnce()
         Prepare()
         Assert.Empty(Directory.GetFiles(Path.Combine(EresDir, "inbox")).Where(Function(f) Not Path.GetFileName(f).StartsWith(".")))
@@ -468,7 +468,7 @@ Public Class eResTests
     End Sub
 #End Region
 
-#Region "J15: availability upload"
+#Region "Availability upload"
     ''' <summary>The STD room type's inventories (start, end, available, sold) in the uploads posted.</summary>
     Private Shared Function StdInventories(ByVal posted As List(Of String)) As List(Of String)
         Dim found As New List(Of String)
@@ -486,7 +486,7 @@ Public Class eResTests
     End Function
 
     <Fact>
-    Public Sub J15_AvailabilityChangesAreUploadedAndAnUnchangedListSendsNothing()
+    Public Sub AvailabilityChangesAreUploadedAndAnUnchangedListSendsNothing()
         StartOnce()
         Prepare()
         Dim cache = Path.Combine(RunDir, "eres-test-temp", "AvailLst_eRes.sti" & TestDBid)
@@ -515,7 +515,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J15_NotDueYetUploadsNothing()
+    Public Sub NotDueYetUploadsNothing()
         StartOnce()
         Prepare()
         TestDb.Execute("BririRoRes", "UPDATE Config SET LastFullUpdate = @p0 WHERE DBid = @p1", Now, TestDBid)
@@ -523,9 +523,9 @@ Public Class eResTests
     End Sub
 #End Region
 
-#Region "J22: eRes database start"
+#Region "eRes database start"
     <Fact>
-    Public Sub J22_LoadeResDatabaseCreatesTheSchemaAndProcedures()
+    Public Sub LoadeResDatabaseCreatesTheSchemaAndProcedures()
         StartOnce()
         Prepare()
         Dim procs = TestDb.Rows("BririRoRes", "SELECT ROUTINE_NAME FROM INFORMATION_SCHEMA.ROUTINES WHERE ROUTINE_NAME LIKE '%[_]sp'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToList()
@@ -550,7 +550,7 @@ Public Class eResTests
     End Sub
 
     <Fact>
-    Public Sub J22_AnOutdatedProcedureIsReplaced()
+    Public Sub AnOutdatedProcedureIsReplaced()
         StartOnce()
         Prepare()
         TestDb.Execute("BririRoRes", "DROP PROCEDURE ConfigRetrieveByID_sp")

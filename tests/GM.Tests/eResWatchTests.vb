@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' J6 and J7: eResWatch sets up, tests and saves its log database connection, and browses the eRes
+''' eResWatch sets up, tests and saves its log database connection, and browses the eRes
 ''' Log table of BririRoRes on the SQL Server stand-in (stubs/SqlServer, started with its start
 ''' script as the README does). The connection lives where the program keeps it, in the user's
 ''' "eResWatch\DB\Connection" setting; each test puts back what was there before.
@@ -66,7 +66,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J6_RightPasswordTestsSavesAndConnects()
+    Public Sub RightPasswordTestsSavesAndConnects()
         StartStandIn()
         WithSavedConnection("",
             Sub()
@@ -90,7 +90,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J6_WrongPasswordFailsWithTheLoginError()
+    Public Sub WrongPasswordFailsWithTheLoginError()
         StartStandIn()
         WithSavedConnection("",
             Sub()
@@ -111,7 +111,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J6_SqlLoginWithoutUserAndPasswordIsRefusedAndNothingIsSaved()
+    Public Sub SqlLoginWithoutUserAndPasswordIsRefusedAndNothingIsSaved()
         WithSavedConnection("",
             Sub()
                 Using f As New Global.eResWatch.Database
@@ -131,7 +131,7 @@ Public Class eResWatchTests
             End Sub)
     End Sub
 
-    ' ---- J7: the Log Viewer -------------------------------------------------------------------
+    ' ---- The Log Viewer -------------------------------------------------------------------
 
     ''' <summary>
     ''' Writes one Log row the way the interfaces do, through the project's Log class (SeltaRel.Log,
@@ -209,7 +209,7 @@ Public Class eResWatchTests
         ("third", "OTA_HotelResNotifRQ", "<Res>O'Brien and Smith</Res>")}
 
     <Fact>
-    Public Sub J7_NextPreviousLastAndShowTheEntry()
+    Public Sub NextPreviousLastAndShowTheEntry()
         WithLogView(ThreeRows,
             Sub(v, dbid, ids)
                 ' Opening places the viewer on the DBid's first entry; Previous there shows it.
@@ -246,7 +246,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J7_SearchMovesOnlyBetweenEntriesWhosePayloadHasTheText()
+    Public Sub SearchMovesOnlyBetweenEntriesWhosePayloadHasTheText()
         WithLogView(ThreeRows,
             Sub(v, dbid, ids)
                 Ctl(Of TextBox)(v, "txtSearch").Text = "O'Brien"
@@ -271,7 +271,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J7_SaveLogWritesTheEntryOrItsPayloadToAFile()
+    Public Sub SaveLogWritesTheEntryOrItsPayloadToAFile()
         ' The program saves under c:\MSSQL (as made by GMinstall); here that is the folder c:/MSSQL
         ' under a scratch working folder, which Mono (MONO_IOMAP=all) maps the file name onto.
         Assert.True(Environment.GetEnvironmentVariable("MONO_IOMAP") = "all", "run the tests with MONO_IOMAP=all, as test.sh does")
@@ -296,7 +296,7 @@ Public Class eResWatchTests
     End Sub
 
     <Fact>
-    Public Sub J7_ClearLogRemovesPollingTrafficAndEmptyBookingFetches()
+    Public Sub ClearLogRemovesPollingTrafficAndEmptyBookingFetches()
         Dim rows As (inText As String, messType As String, payload As String)() = {
             ("poll", "OTA_HotelGetMsgRQ", "<OTA_HotelGetMsgRQ/>"),
             ("booking", "OTA_HotelResNotifRQ", "<Res>kept</Res>"),
