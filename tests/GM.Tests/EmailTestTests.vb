@@ -4,7 +4,7 @@ Imports GMemailTest
 Public Class EmailTestTests
 
     Private Shared Function FillAndSend(ByVal port As String, ByVal body As String) As String
-        Using f As New Form1
+        Using f As New EmailTester
             f.Show()
             Ctl(Of TextBox)(f, "tbTO").Text = "frontdesk@hotel.test"
             Ctl(Of TextBox)(f, "tbFrom").Text = "gm@hotel.test"

@@ -16,7 +16,7 @@ Namespace My
 
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = Global.GMemailTest.Form1
+            Me.MainForm = Global.GMemailTest.EmailTester
         End Sub
     End Class
 End Namespace

@@ -1,4 +1,4 @@
-Public Class Form1
+Public Class EmailTester
 
     Private Sub tbTO_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbTO.Validated
         ' This runs when focus leaves the recipient box, and ToLower makes the match ignore case.

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form1
+Partial Class EmailTester
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -224,14 +224,14 @@ Partial Class Form1
         Me.Panel2.Size = New System.Drawing.Size(421, 262)
         Me.Panel2.TabIndex = 0
         '
-        'Form1
+        'EmailTester
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(437, 330)
         Me.Controls.Add(Me.Panel2)
         Me.Controls.Add(Me.Panel1)
-        Me.Name = "Form1"
+        Me.Name = "EmailTester"
         Me.Text = "SMTP email Tester"
         Me.Panel1.ResumeLayout(False)
         Me.Panel1.PerformLayout()
