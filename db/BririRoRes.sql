@@ -1,5 +1,5 @@
--- Guest Manager II eRes/In1 channel database BririRoRes: every table the SeltaRel (006) business
--- objects and the QuateTec (013) procedures read and write:
+-- Guest Manager II eRes/In1 channel database BririRoRes: every table the SeltaRel business
+-- objects and the QuateTec procedures read and write:
 --   Config            one channel configuration per DBid (Config_Entity, ConfigRetrieve/Save_sp)
 --   Control           local ("L") and remote ("R") sequence numbers per DBid (Control, SeqNo)
 --   Log               every message sent and received (Log, LogSave_sp, CleanLog_sp; eResWatch reads it)
@@ -9,8 +9,8 @@
 --   RoomTypes         GM room type to OTA room type map, per DBid
 --   OTAcode           OTA code tables (CodeType, CodeValue -> CodeName)
 --   Profile           company, agent and tour-operator profiles from the channel
---   erOptions         the schema version row, as 013 SchemaCheckeRes creates and upgrades it
--- Columns and types come from the procedure texts in 013 SPverCheck.FillTable and the classes.
+--   erOptions         the schema version row, as QuateTec SchemaCheckeRes creates and upgrades it
+-- Columns and types come from the procedure texts in QuateTec SPverCheck.FillTable and the classes.
 -- At eRes schema version 1.0.3 (SchemaCheckeRes: Config.EnableComs char(1), Config.PayType), so no
 -- upgrade step runs. The stored procedures are not here: the programs create them (QuateTec SPverCheck).
 
@@ -189,7 +189,7 @@ GO
 -- The OTA codes the programs look up (OTAcode.Create): the ADT row whose presence marks the code
 -- tables as loaded (BririRoRES LoadOTAcodes), and the text of every error either channel raises
 -- (ErrorMessage.Create), named as in the OpenTravel error code list; OTA2004B/OTA_CodeTable.xml
--- (019) lists the same ERR codes.
+-- (in BririRoRES) lists the same ERR codes.
 INSERT INTO dbo.OTAcode (CodeName, CodeType, CodeValue) VALUES
 ('Additional Detail Type', 'ADT', '0'),
 ('Invalid currency code', 'ERR', '61'),

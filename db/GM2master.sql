@@ -2,7 +2,7 @@
 -- Dbtype (SQL, GMIIA, GMIIstatic, MSSQL, GMIIMon; and SMAX, used only by TMSlog):
 --   Security      hotel-database register (BRADEFEN security/SecurityList, procedures in SPverCheckG2M)
 --   ErrorLog      error log (ErrorLogSave_sp / ErrorLogRetrieveByID_sp in SPverCheckG2M)
---   MstOptions    master options (BRADEFEN MstOptions, Midas, POSdb, RevCentre, TMSdb), as 016 SchemaCheckG2M creates it
+--   MstOptions    master options (BRADEFEN MstOptions, Midas, POSdb, RevCentre, TMSdb), as RalveRel SchemaCheckG2M creates it
 --   MstPOStrans   POS transaction copies (BRADEFEN MstPOStrans), as SchemaCheckG2M's 1.0.1 step creates it
 --   GMversion, GMversionDir, GMversionLog   program version register
 --   TMSlog        TMS traffic log (BRADEFEN TMSlog)

@@ -1,5 +1,5 @@
 -- Guest Manager II hotel database (GMhotel, and every other hotel database made from this script):
--- first the tables that the BRADEFEN business objects in files A..M (and BRADEFEN*.vb) read and save, at schema version 3.4.194 / 1.0.4 (016 SchemaCheck):
+-- first the tables that the BRADEFEN business objects in files A..M (and BRADEFEN*.vb) read and save, at schema version 3.4.194 / 1.0.4 (RalveRel SchemaCheck):
 -- the columns the 3.4.188..3.4.194 and 1.0.1..1.0.4 upgrades add are already in place.
 -- Columns come from each class's Create (columns read) and Save (parameters sent); keys are
 -- IDENTITY where Save reads the new key back. The stored procedures are not here: the programs
@@ -827,7 +827,7 @@ GO
 
 
 -- Hotel database (GM2), tables of the BRADEFEN classes whose files are named N to Z.
--- Schema version 3.4.194 / DB2 version 1.0.4 as 016 SchemaCheck expects, so no upgrade runs on a new database:
+-- Schema version 3.4.194 / DB2 version 1.0.4 as RalveRel SchemaCheck expects, so no upgrade runs on a new database:
 -- the columns and widths those upgrades add are already here, and POStrans, TelBadRecords, TelCallData and
 -- TelCallsProcessed are as the upgrades to 1.0.3 / 1.0.4 create them.
 
@@ -1709,7 +1709,7 @@ GO
 CREATE INDEX PayMent_AddidIDX ON Payment (AddID)
 GO
 
--- The schema version rows 016 SchemaCheck reads (Select AuxS1 from Options where ProcessName='DBversion' / 'DB2version').
+-- The schema version rows RalveRel SchemaCheck reads (Select AuxS1 from Options where ProcessName='DBversion' / 'DB2version').
 INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DBversion', '3.4.194', '3', 4, 194)
 GO
 INSERT INTO Options (ProcessName, AuxS1, AuxS2, AuxL1, AuxL2) VALUES ('DB2version', '1.0.4', '1', 0, 4)

@@ -165,7 +165,7 @@ Public Module TmsEnv
 
     ''' <summary>Starts GMtmsInterface.exe /TMS1 as the README does and waits until its GM port listens.</summary>
     Public Function StartInterface(ByVal gmPort As Integer) As Process
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(TestDb.RepoDir, "021_GMtmsInterface", "src", "bin", "Debug", "net48", "GMtmsInterface.exe") & """ /TMS1") With {.UseShellExecute = False}
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(TestDb.RepoDir, "GMtmsInterface", "src", "bin", "Debug", "net48", "GMtmsInterface.exe") & """ /TMS1") With {.UseShellExecute = False}
         psi.EnvironmentVariables("HOME") = ProgramHome()
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Dim p = Process.Start(psi)
