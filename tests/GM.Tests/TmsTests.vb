@@ -263,7 +263,7 @@ Public Class TmsInterfaceTests
 
     <Fact>
     Public Sub CallLineIsChargedToTheGuestInTheRoom()
-        tms.Drop(CallLine("0215550101", "101", "00:03:25", "12.50"))
+        tms.Drop(CallLine("0215550101", "101", "00:03:25", "12.50"), CallLine("0215550104", "101", "01:00:03", "12.50"))
         ' 12.50 + 100 % markup = 25.00, above the minimum of 2; 15 % VAT gives 28.75.
         Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows.Count > 0, 90), "posting for room 101")
         Dim it = TestDb.Rows(HotelA, "SELECT * FROM IntermediateTransactions WHERE UserId = 'TMS' AND RoomName = '101'").Rows(0)
@@ -279,11 +279,14 @@ Public Class TmsInterfaceTests
         Assert.Equal(12.5D, CDec(cd("Cost")))
         ' The raw line is logged in the master's TMSlog.
         Assert.True(TestDb.Rows("GM2master", "SELECT * FROM TMSlog WHERE TMStrans LIKE '%0215550101%'").Rows.Count > 0)
+        ' 01:00:03 is an hour and 3 s, not a short call: charged to the room, no bad record.
+        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550104' AND Status = 'G'").Rows.Count = 1, 30), "the hour-long call charged")
+        Assert.Equal(0, TestDb.Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled = '0215550104'").Rows.Count)
     End Sub
 
     <Fact>
     Public Sub ShortCallAndUnknownExtensionAreBadCalls()
-        tms.Drop(CallLine("0215550102", "101", "00:00:03", "1.00"), CallLine("0215550103", "999", "00:01:00", "4.00"), CallLine("0215550104", "101", "01:00:03", "12.50"))
+        tms.Drop(CallLine("0215550102", "101", "00:00:03", "1.00"), CallLine("0215550103", "999", "00:01:00", "4.00"))
         Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled IN ('0215550102','0215550103')").Rows.Count = 2, 90), "two bad records")
         ' Shorter than the 5 s minimum: a bad record of type 7 and nothing posted.
         Assert.Equal(7, CInt(TestDb.Rows(HotelA, "SELECT BadType FROM TelBadRecords WHERE NoCalled = '0215550102'").Rows(0)(0)))
@@ -296,9 +299,6 @@ Public Class TmsInterfaceTests
         Assert.Equal("A", it("ITtype").ToString)
         Assert.Equal(TelDept, it("DeptName").ToString)
         Assert.Equal("B", TestDb.Rows(HotelA, "SELECT Status FROM CallsProcessed WHERE CalledNumber = '0215550103'").Rows(0)(0).ToString)
-        ' 01:00:03 is an hour and 3 s, not a short call: charged to the room, no bad record.
-        Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT * FROM TelCallsProcessed WHERE CalledNumber = '0215550104' AND Status = 'G'").Rows.Count = 1, 30), "the hour-long call charged")
-        Assert.Equal(0, TestDb.Rows(HotelA, "SELECT * FROM TelBadRecords WHERE NoCalled = '0215550104'").Rows.Count)
     End Sub
 
     <Fact>
