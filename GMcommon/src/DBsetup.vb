@@ -135,6 +135,9 @@ Public Class DBsetup
     End Sub
     Private Sub btnSaveDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveDB.Click
 
+        Dim secList As SecurityList = TryCast(Me.SecurityListBindingSource.DataSource, SecurityList)
+        ' With no list (no connection yet) only the master is saved; the stored databases stay.
+        If secList Is Nothing Then SaveMaster() : Exit Sub
         'Clear all connection strings: reset
         Dim x As Integer = 1
         Dim connstring As String
@@ -151,7 +154,6 @@ Public Class DBsetup
             End If
         Loop
 
-        Dim secList As SecurityList = TryCast(Me.SecurityListBindingSource.DataSource, SecurityList)
         For Each sl As security In secList
         Next
         ' The master and release strings use the login typed on screen; the company strings below

@@ -301,6 +301,10 @@ Public Class GMcommonTests
                     Assert.Equal(Drawing.Color.Red, status.BackColor)
                     Assert.Contains("Login failed", Part(Of ToolTip)(f, "ToolTip1").GetToolTip(status))
                     Assert.False(Ctl(Of Button)(f, "btnDBadd").Visible)
+                    ' Save without a connection keeps the databases already stored.
+                    DBconfig.Instance.WriteEncryptedConnectionStringSection("DBase1", "Data Source=" & TestDb.ServerName & ";Initial Catalog=" & HotelDb, "System.Data.SqlClient")
+                    Click(f, "btnSaveDB")
+                    Assert.Equal(HotelDb, New SqlConnectionStringBuilder(DBconfig.Instance.GetConnString("DBase1").ConnectionString).InitialCatalog)
                 End Using
             End Sub)
     End Sub
@@ -318,19 +322,19 @@ Public Class GMcommonTests
                         SetErrorMailOptions(1, "gm-errors@gm.test", "gmii@gm.test", SmtpPort, "gmii", "secret", "127.0.0.1")
                         StartAProgram()
 
-                        ' The GMcommon program (DBsetup); Save before any connection test fails in the program.
+                        ' The GMcommon program (DBsetup), where a handler of its Save button throws.
                         log = EventLogOf(Sub() WithNoSavedConnections(AddressOf CrashDBsetup))
                     End Sub)
             End Sub)
 
         Assert.Contains("UNX~", log)
-        Assert.Contains("btnSaveDB_Click", log)
+        Assert.Contains("ThrowOnSave", log)
         Dim mail = ReceivedMail()
         Assert.True(mail.Count > mailsBefore, "no crash report mail arrived")
         Assert.Contains(mail, Function(m) m.Contains("Automated GMII Error report" & Environment.MachineName))
     End Sub
 
-    ''' <summary>Runs the GMcommon program as its Main does, and clicks Save before any connection test.</summary>
+    ''' <summary>Runs the GMcommon program as its Main does, and clicks Save, which ThrowOnSave also handles.</summary>
     Private Shared Sub CrashDBsetup()
         Dim entry = GetType(GMcommon.DBsetup).Assembly.EntryPoint
         Dim program As New Thread(Sub() entry.Invoke(Nothing, New Object() {New String() {}}))
@@ -353,11 +357,16 @@ Public Class GMcommonTests
                 Dim tm As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler tm.Tick, Sub()
                                         tm.Stop()
+                                        AddHandler Ctl(Of Button)(f, "btnSaveDB").Click, AddressOf ThrowOnSave
                                         Ctl(Of Button)(f, "btnSaveDB").PerformClick()
                                     End Sub
                 tm.Start()
             End Sub))
         Assert.True(program.Join(TimeSpan.FromMinutes(2)), "the program did not end after the exception")
+    End Sub
+
+    Private Shared Sub ThrowOnSave(ByVal sender As Object, ByVal e As EventArgs)
+        Throw New InvalidOperationException("a fault in a Save handler")
     End Sub
 
 End Class
