@@ -240,7 +240,7 @@ Public Class BririRoResWin
             Application.DoEvents()
             bDebugMode = False
 
-            If (Now - timComms).Minutes > CheckCommsMins Then
+            If Int((Now - timComms).TotalMinutes) > CheckCommsMins Then
                 Run_Comms()
                 timComms = Now()
             End If
@@ -531,40 +531,44 @@ Public Class BririRoResWin
     Private Sub Run_Comms()
         If bBusy Then Exit Sub
         bBusy = True
-        cfList = ConfigList.Create
-        For Each cRec As Config In cfList
-            If cRec.Locked = "N" And cRec.EngineType = "eRes" Then
+        Try
+            cfList = ConfigList.Create
+            For Each cRec As Config In cfList
+                If cRec.Locked = "N" And cRec.EngineType = "eRes" Then
 
-                CheckCommsMins = cRec.CheckComms - 1
-                If CheckCommsMins < 0 Then CheckCommsMins = 0
-                SendAvailUpdates = cRec.SendFullUpdates
-                If SendAvailUpdates < 0 Then SendAvailUpdates = 1
+                    CheckCommsMins = cRec.CheckComms - 1
+                    If CheckCommsMins < 0 Then CheckCommsMins = 0
+                    SendAvailUpdates = cRec.SendFullUpdates
+                    If SendAvailUpdates < 0 Then SendAvailUpdates = 1
 
-                bldr.DataSource = cRec.Server.ToString
-                bldr.InitialCatalog = cRec.DBname.ToString
-                bldr.IntegratedSecurity = False
-                bldr.Pooling = True
-                bldr.UserID = cRec.UserID.ToString
-                bldr.Password = cRec.SQLpass.ToString
+                    bldr.DataSource = cRec.Server.ToString
+                    bldr.InitialCatalog = cRec.DBname.ToString
+                    bldr.IntegratedSecurity = False
+                    bldr.Pooling = True
+                    bldr.UserID = cRec.UserID.ToString
+                    bldr.Password = cRec.SQLpass.ToString
 
-                DBconnGM2(bldr.ConnectionString.ToString)
+                    DBconnGM2(bldr.ConnectionString.ToString)
 
-                ProcessCRS(cRec)
+                    ProcessCRS(cRec)
 
-                cRec.LastResCheck = Now
-                cRec.Save()
-                lblLastUpdate.Text = cRec.LastResCheck.ToString(("dd/MM/yyyy HH:mm:ss"))
-                lblLastUpdate.Refresh()
+                    cRec.LastResCheck = Now
+                    cRec.Save()
+                    lblLastUpdate.Text = cRec.LastResCheck.ToString(("dd/MM/yyyy HH:mm:ss"))
+                    lblLastUpdate.Refresh()
 
+                End If
+            Next
+
+            If LastClearDownDate.Date <> Now.Date Then
+                SeltaRel.Log.LogCleanUp(6)
+                LastClearDownDate = Now
             End If
-        Next
 
-        If LastClearDownDate.Date <> Now.Date Then
-            SeltaRel.Log.LogCleanUp(6)
-            LastClearDownDate = Now
-        End If
-
-        bBusy = False
+        Finally
+            ' Also after an error, so that the next timer tick runs the comms again.
+            bBusy = False
+        End Try
 
     End Sub
 
@@ -590,7 +594,7 @@ Public Class BririRoResWin
 
         ts = Now() - CFrec.LastFullUpdate
 
-        If ts.Minutes > SendAvailUpdates Then
+        If Int(ts.TotalMinutes) > SendAvailUpdates Then
             Dim MT As New eResComms
 
             UpdateAvailability(CFrec)

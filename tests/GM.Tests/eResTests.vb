@@ -512,6 +512,14 @@ Public Class eResTests
                       Ymd(busDate.AddDays(5)) & ".." & Ymd(busDate.AddDays(6)) & " avail 2 sold 0",
                       Ymd(busDate.AddDays(7)) & ".." & Ymd(last) & " avail 3 sold 0"}, StdInventories(PollCycle()).ToArray())
         TestDb.Execute(HotelDb, "DELETE FROM RoomStatus")
+
+        ' Due every 60 minutes and last sent two hours ago: the list, back as it was, goes up.
+        TestDb.Execute("BririRoRes", "UPDATE Config SET SendFullUpdates = 60, LastFullUpdate = @p0 WHERE DBid = @p1", Now.AddMinutes(-120), TestDBid)
+        Try
+            Assert.Equal({Ymd(busDate) & ".." & Ymd(last) & " avail 3 sold 0"}, StdInventories(PollCycle()).ToArray())
+        Finally
+            TestDb.Execute("BririRoRes", "UPDATE Config SET SendFullUpdates = 1 WHERE DBid = @p0", TestDBid)
+        End Try
     End Sub
 
     <Fact>
