@@ -223,9 +223,10 @@ Public Class eResComms
                 _EmptyBody = True
                 _SoapBodyRec = ""
             Else
-                ' A body starting with "E " is stored without changing EmptyBody. Only a non-blank
-                ' body without that prefix sets EmptyBody to False.
+                ' A body starting with "E " (a body that could not be read) is not empty either, so
+                ' the senders report it as an error.
                 If value.StartsWith("E ") Then
+                    _EmptyBody = False
                     _SoapBodyRec = value
                 Else
                     _EmptyBody = False
@@ -462,9 +463,9 @@ ExitFn:
         End If
         Try
             Dim body As String
-            ' The In1 service takes credentials and the XML as form fields rather than a raw XML
-            ' body.
-            body = "apiusername=" & sxml.CFrec.UserName.ToString & "&apipassword=" & sxml.CFrec.UserPassword.ToString & "&data=" & sxml.XMLcode.ToString
+            ' The In1 service takes credentials and the XML as URL-encoded form fields rather than
+            ' a raw XML body.
+            body = "apiusername=" & WebUtility.UrlEncode(sxml.CFrec.UserName.ToString) & "&apipassword=" & WebUtility.UrlEncode(sxml.CFrec.UserPassword.ToString) & "&data=" & WebUtility.UrlEncode(sxml.XMLcode.ToString)
 
             'Write the request
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(body)

@@ -4,8 +4,8 @@
 ' It listens with HTTPS on 127.0.0.1 (port: first argument, else IN1_PORT, else 8443; certificate: the .pfx in
 ' IN1_PFX with password IN1_PFX_PASSWORD, made by ./start) for
 '     POST /in1api-interface/XMLFeedServlet
-' with the form fields apiusername, apipassword and data, as SeltaRel.eResComms.SendPostIn1 posts them (not
-' URL-encoded, data last; a URL-encoded form is read too). The credentials must be IN1_USER / IN1_PASSWORD.
+' with the form fields apiusername, apipassword and data, URL-encoded as SeltaRel.eResComms.SendPostIn1 posts
+' them (a raw form with data last, holding the XML as it is, is read too). The credentials must be IN1_USER / IN1_PASSWORD.
 ' Folders under ${GM_RUN:-/tmp/gm-run}/in1:
 '     inbox   bookings waiting to be fetched, one OTA_HotelResNotifRQ per file (a file holding a whole
 '             In1_FetchBookingsRS gives its bookings). A bookings request gets every waiting file for its
@@ -183,8 +183,8 @@ Module In1Stub
     End Function
 
     ''' <summary>
-    ''' SendPostIn1 posts "apiusername=..&amp;apipassword=..&amp;data=&lt;xml&gt;" without URL-encoding, so data runs
-    ''' to the end of the body whatever it holds. A body without any "&lt;" is taken as a URL-encoded form.
+    ''' A body without any "&lt;" is a URL-encoded form, as SendPostIn1 posts it. In a raw form
+    ''' "apiusername=..&amp;apipassword=..&amp;data=&lt;xml&gt;" data runs to the end of the body whatever it holds.
     ''' </summary>
     Private Sub ReadForm(ByVal body As String, ByRef user As String, ByRef password As String, ByRef data As String)
         Dim raw As Boolean = body.Contains("<")

@@ -32,6 +32,8 @@ Public Class In1Tests
     ''' </summary>
     Private Shared Sub Prepare()
         If prepared Then Return
+        ' A password with "&" and "+" in it reaches the channel only when the form fields are URL-encoded.
+        Environment.SetEnvironmentVariable("IN1_PASSWORD", "gmin1&pass+1")
         TestDb.RunScript("stubs/SqlServer/start")
         TestDb.RunScript("stubs/In1/start")
         TestDb.RunScript("stubs/GHMsettings/set")
