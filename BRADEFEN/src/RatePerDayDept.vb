@@ -125,8 +125,8 @@ Public Class RatePerDayDept
 
     ' SHARED (low-level) METHOD to retrieve RatePerDayDept
     Public Shared Function Create(ByVal Department As String, ByVal GuestNo As Integer, ByVal PostDate As Integer, ByVal ResNo As String) As RatePerDayDept
-        ' If the retrieval throws, dt stays Nothing and the code below builds a new Added entity,
-        ' the same as when no row is found.
+        ' If the retrieval throws, the error is reported and thrown on, so a failed read is not
+        ' taken for a missing row.
         Dim dt As DataTable = Nothing
         Try
             ' setup parameters for stored procedure
@@ -142,6 +142,7 @@ Public Class RatePerDayDept
         Catch ex As Exception
             Dim handler As New Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs(True, ex)
             ErrorHandler.ProcessException(My.Application, handler, "RatePerDayDept_Create error: " & My.Resources.SP_RatePerDayDeptRetrieveByID)
+            Throw
         End Try
 
         ' allocate New instance of our business entity.

@@ -62,12 +62,12 @@ Public Class SchemaCheckeRes
             sSql += "CONSTRAINT [PK_erOptions_1] PRIMARY KEY CLUSTERED "
             sSql += "(" & vbTab & "[UnqID] ASC "
             sSql += ")WITH (PAD_INDEX  = OFF, STATISTICS_NORECOMPUTE  = OFF, IGNORE_DUP_KEY = OFF, ALLOW_ROW_LOCKS  = ON, ALLOW_PAGE_LOCKS  = ON) ON [PRIMARY]) ON [PRIMARY]"
-            SQLexecute(sSql)
+            If Not SQLexecute(sSql) Then Return False
             sSql = "Insert into erOptions(ProcessName,AuxL1,AuxS1,AuxD1,AuxD2,AuxD3,AuxD4) "
             ' Seeding '1.0.0' means every upgrade step runs on a new table.
             sSql += "Values('DBversion',1,'1.0.0','2009-12-31','2009-12-31','2009-12-31','2009-12-31')"
 
-            SQLexecute(sSql)
+            If Not SQLexecute(sSql) Then Return False
             DBversion = "1.0.0"
         End If
 
@@ -89,7 +89,8 @@ Public Class SchemaCheckeRes
         End If
 
 
-        ' Always True. Failed upgrade statements are not reported here.
+        ' False only when the table or its version row could not be made above. Failed upgrade
+        ' statements are not reported here.
         RetVal = True
 
         Return RetVal
