@@ -214,7 +214,12 @@ Public Class GMtmsInt
             Me.tmrGM.Interval = 17000
             Me.tmrGM.Enabled = True
         Catch ex As Exception
-
+            msgMess = "There are errors in starting the TMS interface." & vbCrLf & _
+                      ex.Message & vbCrLf & _
+                      "Will now TERMINATE."
+            msgButtons = MessageBoxButtons.OK
+            MessageBox.Show(msgMess, msgCaption, msgButtons, MessageBoxIcon.Hand)
+            End
         End Try
 
     End Sub
@@ -436,7 +441,18 @@ Public Class GMtmsInt
                         Application.DoEvents()
                         System.Threading.Thread.Sleep(100)
                     Case Midas.ConnType.TCP_IP
-                        SendM(currTMS)
+                        Try
+                            SendM(currTMS)
+                        Catch ex As Exception
+                            ' Not sent (SendM shows why): the message goes back to the head of the queue for the next tick.
+                            SyncLock TMSOutQ
+                                TMSOutQ.Enqueue(currTMS)
+                                For i As Integer = 2 To TMSOutQ.Count
+                                    TMSOutQ.Enqueue(TMSOutQ.Dequeue)
+                                Next
+                            End SyncLock
+                            Exit While
+                        End Try
                     Case Else
 
 

@@ -318,8 +318,8 @@ End Class
 Public Class TmsTcpTests
     <Fact>
     Public Sub MidasTcpSendsRoomsAndPostsTheCallRecord()
-        Dim exchange As New TcpListener(Net.IPAddress.Loopback, 0)
-        exchange.Start()
+        ' The exchange's service is down when the interface starts, and comes up after its first send.
+        Dim exchange As New TcpListener(Net.IPAddress.Loopback, FreePort())
         Dim received As New List(Of String)
         Dim serve As New Threading.Thread(
             Sub()
@@ -337,7 +337,6 @@ Public Class TmsTcpTests
                 Catch
                 End Try
             End Sub) With {.IsBackground = True}
-        serve.Start()
         Dim p As Process = Nothing
         Try
             Dim port = FreePort()
@@ -349,6 +348,10 @@ Public Class TmsTcpTests
             m.TMSport = CType(exchange.LocalEndpoint, Net.IPEndPoint).Port
             m.Save()
             p = StartInterface(port)
+            Threading.Thread.Sleep(20000)
+            Assert.False(p.HasExited, "the interface stopped when the exchange could not be reached")
+            exchange.Start()
+            serve.Start()
             ' The start-up resync sends the exchange every extension: 101 checked in, 102 out.
             Assert.True(WaitFor(Function()
                                     SyncLock received
@@ -374,7 +377,7 @@ Public Class TmsTcpTests
             send("RS1422 " & "101".PadRight(5) & " 02")
             Assert.True(WaitFor(Function() TestDb.Rows(HotelA, "SELECT Status FROM Housekeeping WHERE RoomName = '101'").Rows(0)(0).ToString = "D", 90), "room 101 dirty")
         Finally
-            If p IsNot Nothing Then p.Kill()
+            If p IsNot Nothing AndAlso Not p.HasExited Then p.Kill()
             exchange.Stop()
         End Try
     End Sub
