@@ -2229,16 +2229,15 @@ Public Class GMsettings
         End Set
     End Property
     ''' <summary>
-    ''' The getter returns "D" when AuxS2 is blank. RateWizRND_NearestValue parses the same AuxS2 as
-    ''' a number, so the two properties share one field.
+    ''' The type letter in AuxS1, as RateWizRND_Type reads it. The getter returns "D" when AuxS1 is blank.
     ''' </summary>
     Public Property RateWizRND_TypeValue() As String
         Get
             Dim Value As String = "D"
-            If _RateWizRND.AuxS2 IsNot DBNull.Value Then
-                If _RateWizRND.AuxS2.Trim = "" Then
+            If _RateWizRND.AuxS1 IsNot DBNull.Value Then
+                If _RateWizRND.AuxS1.Trim = "" Then
                 Else
-                    Value = _RateWizRND.AuxS2
+                    Value = _RateWizRND.AuxS1
                 End If
             End If
             Return Value
@@ -2248,8 +2247,8 @@ Public Class GMsettings
             ' without an error and without reporting Modified.
             Select Case value
                 Case "U", "D", "N"
-                    If _RateWizRND.AuxS2 <> value Then
-                        _RateWizRND.AuxS2 = value
+                    If _RateWizRND.AuxS1 <> value Then
+                        _RateWizRND.AuxS1 = value
                         DataStateChanged(EntityStateEnum.Modified)
                     End If
             End Select

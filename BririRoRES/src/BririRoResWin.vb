@@ -1025,10 +1025,10 @@ Public Class BririRoResWin
                                 Dim r7 As Decimal
                                 Dim earray As Integer
                                 Dim eDate As Date
+                                sttime = 0 ' each room rate goes on to the next room of the stay
                                 For Each hmRSR In hmRS.RoomRates
-                                    sttime = 0
                                     stoffset = 0
-                                    If PPDay Then
+                                    If PPDay And hmRSR Is hmRS.RoomRates(0) Then ' the day entries once, for every room
                                         For Each gro2 As GuestRoomOccupation In ghostlist
                                             Dim sttmdate As Date = gro2.ArrivalDate
                                             For stmethind = 1 To gro2.NumberOfDays
@@ -1796,10 +1796,10 @@ Public Class BririRoResWin
                                 Dim r7 As Decimal
                                 Dim earray As Integer
                                 Dim eDate As Date
+                                sttime = 0 ' each room rate goes on to the next room of the stay
                                 For Each hmRSR In hmRS.RoomRates
-                                    sttime = 0
                                     stoffset = 0
-                                    If PPDay Then
+                                    If PPDay And hmRSR Is hmRS.RoomRates(0) Then ' the day entries once, for every room
                                         For Each gro2 As GuestRoomOccupation In ghostlist
                                             Dim sttmdate As Date = gro2.ArrivalDate
                                             For stmethind = 1 To gro2.NumberOfDays
@@ -2150,7 +2150,7 @@ Public Class BririRoResWin
                                 lm.CurrentUserName = sxml.CFrec.GMuser
 
                                 ' look for General Details information for the main part of the reservation..
-                                If hrmnt.ResGlobalInfo.Guarantee.GuaranteeType1Specified Then
+                                If Not hrmnt.ResGlobalInfo.Guarantee Is Nothing AndAlso hrmnt.ResGlobalInfo.Guarantee.GuaranteeType1Specified Then
                                     lm.SpecialInstructions &= "CRS G/tee: " & CType(hrmnt.ResGlobalInfo.Guarantee.GuaranteeType1, OTA_HRMNrq.GuaranteeTypeGuaranteeType).ToString
                                     If Not hrmnt.ResGlobalInfo.Guarantee.GuaranteesAccepted Is Nothing Then
                                         Dim GuarantAcc As OTA_HRMNrq.GuaranteeTypeGuaranteeAccepted
@@ -2212,7 +2212,7 @@ Public Class BririRoResWin
                                 Next
 
                                 Dim cCust As OTA_HRMNrq.ProfilesTypeProfileInfo
-                                For Each cCust In hrmnt.ResGlobalInfo.Profiles
+                                For Each cCust In If(hrmnt.ResGlobalInfo.Profiles, New OTA_HRMNrq.ProfilesTypeProfileInfo() {})
                                     SeqOK1 = cCust.Profile.ShareAllMarketInd
                                     SeqOK1 = cCust.Profile.ShareAllSynchInd
                                     If Not cCust.UniqueID Is Nothing Then
@@ -3059,7 +3059,7 @@ Public Class BririRoResWin
                     hrpn = m.RatePlans
                     For Each hrpnrop As OTA_HRPNrq.RatePlansRatePlan In hrpn.RatePlan
                         hrpnlist = BRADEFEN.RatePlans.Create(0)
-                        hrpnlist.DBid = 1
+                        hrpnlist.DBid = sxml.CFrec.DBid
                         hrpnlist.IsCommissionable = hrpnrop.IsCommissionable.ToString
                         hrpnlist.StartDate = ToDate(hrpnrop.Start)
                         hrpnlist.EndDate = ToDate(hrpnrop.End)

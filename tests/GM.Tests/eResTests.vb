@@ -275,6 +275,16 @@ Public Class eResTests
         Assert.NotNull(reply.SelectSingleNode("/o:ResResponse/o:Success", m))
         Assert.Equal(eresNo, reply.SelectSingleNode("//o:HotelReservation/o:UniqueID[@Type='14']/@ID", m).Value)
         Assert.Equal(resNo, reply.SelectSingleNode("//o:HotelReservationID[@ResID_Type='2']/@ResID_Value", m).Value)
+
+        ' Two rooms in one stay, a room rate each: each room gets its own rate, one row a night.
+        eresNo = NewEresNo()
+        Queue(NewResMessage(ReservationBody(eresNo, busDate.AddDays(5), 2, "Jones", "Two rooms") _
+            .Replace("</RoomTypes>", "<RoomType RoomTypeCode=""STD"" NumberOfUnits=""1""/></RoomTypes>") _
+            .Replace("</RoomRates>", "<RoomRate RoomTypeCode=""STD""><Rates><Rate EffectiveDate=""" & Ymd(busDate.AddDays(5)) & """ AgeQualifyingCode=""10"" UnitMultiplier=""2"" Duration=""P2D""><Base AmountAfterTax=""800.00"" CurrencyCode=""ZAR""/></Rate></Rates></RoomRate></RoomRates>")))
+        PollCycle()
+        resNo = Reservations(eresNo).Rows(0)("ResNumber").ToString()
+        Dim rates = TestDb.Rows(HotelDb, "SELECT g.RoomType, g.Rate1, r.PostDate, r.Rate FROM GuestRoomOccupation g JOIN RatePerDayAccom r ON r.ResNo = g.ResNumber AND r.GuestNo = g.GuestNo WHERE g.ResNumber = @p0 ORDER BY g.RoomType, r.PostDate", resNo)
+        Assert.Equal({"DBL 1200 1200", "DBL 1200 1200", "STD 800 800", "STD 800 800"}, rates.Rows.Cast(Of DataRow).Select(Function(r) r("RoomType").ToString() & " " & CDec(r("Rate1")).ToString("0") & " " & CDec(r("Rate")).ToString("0")).ToArray())
     End Sub
 
     <Fact>
@@ -322,6 +332,13 @@ Public Class eResTests
         Assert.Contains("Needs a cot", res.Rows(0)("SpecialInstructions").ToString())
         Assert.Equal("AFTER", TestDb.Rows(HotelDb, "SELECT u.Surname FROM GuestRoomOccupation g JOIN Guest u ON u.AddID = g.Addid WHERE g.ResNumber = @p0", resNo).Rows(0)(0).ToString())
         Assert.Equal(1, TestDb.Rows(HotelDb, "SELECT * FROM eResLog WHERE eResNo = @p0 AND RecType = 'Modified by eRes'", eresNo).Rows.Count)
+
+        ' A modify with neither a guarantee nor profiles in its global info is applied and answered too.
+        Queue(ModifyMessage(ReservationBody(eresNo, busDate.AddDays(10), 2, "After", "Sea view") _
+            .Replace("<Guarantee GuaranteeType=""CC/DC/Voucher""/>", "").Replace("<Profiles><ProfileInfo><Profile/></ProfileInfo></Profiles>", "")))
+        reply = Load(PollCycle().Single(Function(f) f.EndsWith("-ResResponse.xml")))
+        Assert.Equal(resNo, reply.SelectSingleNode("//o:HotelReservationID[@ResID_Type='2']/@ResID_Value", Ns(reply)).Value)
+        Assert.Contains("Sea view", Reservations(eresNo).Rows(0)("SpecialInstructions").ToString())
     End Sub
 
     <Fact>
@@ -437,6 +454,7 @@ Public Class eResTests
 
         Dim plans = TestDb.Rows(HotelDb, "SELECT * FROM RatePlans WHERE RatePlanCode = @p0", code)
         Assert.Equal(1, plans.Rows.Count)
+        Assert.Equal(TestDBid, CInt(plans.Rows(0)("DBid")))
         Assert.Equal("ZAR", plans.Rows(0)("Currency").ToString())
         Assert.Equal(busDate.Date, CDate(plans.Rows(0)("StartDate")).Date)
         Dim rate = TestDb.Rows(HotelDb, "SELECT * FROM RatePlan WHERE RatePlansID = @p0", plans.Rows(0)("Unqid"))
