@@ -225,13 +225,8 @@ Public Class eResComms
             Else
                 ' A body starting with "E " (a body that could not be read) is not empty either, so
                 ' the senders report it as an error.
-                If value.StartsWith("E ") Then
-                    _EmptyBody = False
-                    _SoapBodyRec = value
-                Else
-                    _EmptyBody = False
-                    _SoapBodyRec = value
-                End If
+                _EmptyBody = False
+                _SoapBodyRec = value
             End If
         End Set
     End Property
